@@ -1,0 +1,77 @@
+Option Strict On
+Option Explicit On
+
+Partial Public Class ConsultaAnexos
+
+    '''<summary>
+    '''lblNum control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents lblNum As Global.System.Web.UI.WebControls.Label
+
+    '''<summary>
+    '''lblAssunto control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents lblAssunto As Global.System.Web.UI.WebControls.Label
+
+    '''<summary>
+    '''lblIDUsuario control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents lblIDUsuario As Global.System.Web.UI.WebControls.Label
+
+    '''<summary>
+    '''lblIDProcesso control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents lblIDProcesso As Global.System.Web.UI.WebControls.Label
+
+    '''<summary>
+    '''lblVolume control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents lblVolume As Global.System.Web.UI.WebControls.Label
+
+    '''<summary>
+    '''GridArquivos control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents GridArquivos As Global.System.Web.UI.WebControls.DataGrid
+
+    '''<summary>
+    '''lblIDTipo control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents lblIDTipo As Global.System.Web.UI.WebControls.Label
+
+    '''<summary>
+    '''ImageButton2 control.
+    '''</summary>
+    '''<remarks>
+    '''Auto-generated field.
+    '''To modify move field declaration from designer file to code-behind file.
+    '''</remarks>
+    Protected WithEvents ImageButton2 As Global.System.Web.UI.WebControls.ImageButton
+End Class

@@ -1,0 +1,56 @@
+Imports CLSSCPE
+Public Class DetalhesAuditoriaProcAdmin
+    Inherits System.Web.UI.Page
+
+    ''' <summary>
+    ''' Runs only on the first request; the back button's postback reads the decrypted ids from the
+    ''' labels.
+    ''' </summary>
+    Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        If (Not IsPostBack) Then
+            If Not Session("User") Is Nothing Then
+                Dim cript As New Criptografia
+                ' Every parameter must be present, or ToString throws on Nothing.
+                lblIDProc.Text = cript.DescriptografarURL(Request.QueryString("idproc").ToString, "CHAVE_URL_PLACEHOLDER")
+                lblIDAcao.Text = cript.DescriptografarURL(Request.QueryString("idacao").ToString, "CHAVE_URL_PLACEHOLDER")
+                lblIDUsuario.Text = cript.DescriptografarURL(Request.QueryString("iduser").ToString, "CHAVE_URL_PLACEHOLDER")
+                lblProcessoNumero.Text = cript.DescriptografarURL(Request.QueryString("numproc").ToString, "CHAVE_URL_PLACEHOLDER")
+                lblData.Text = cript.DescriptografarURL(Request.QueryString("data").ToString, "CHAVE_URL_PLACEHOLDER")
+                PopulaGrid()
+            Else
+                ' Clearing the controls makes the expiry message the only output.
+                Me.Controls.Clear()
+                Response.Write("A SESSÃO EXPIROU FAVOR EFETUAR O LOGIN NOVAMENTE")
+            End If
+        End If
+    End Sub
+
+    Private Sub PopulaGrid()
+        Dim auditoria As New Auditoria
+        Dim DsAuditoria As New DsDetalhesAuditoria1
+        Dim dsPartes As New DsDetalhesPartesAuditoria1
+        ' Audit rows come by action id, parties by case id; non-numeric label text makes
+        ' Convert.ToInt32 throw.
+        DsAuditoria = auditoria.ListarDetalheAuditoriaProcessoAdmin(Convert.ToInt32(lblIDAcao.Text))
+        dsPartes = auditoria.ListarDetalheAuditoriaPartesProcessoAdmin(Convert.ToInt32(lblIDProc.Text))
+        With GridAuditoria
+            .DataSource = DsAuditoria
+            .DataMember = "TbAuditoria"
+            .DataBind()
+        End With
+
+        With GridAuditoria1
+            .DataSource = dsPartes
+            .DataMember = "TbPartes"
+            .DataBind()
+        End With
+    End Sub
+
+    Protected Sub ImageButton2_Click(ByVal sender As System.Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles ImageButton2.Click
+        Dim Cript As New Criptografia
+        ' Only the user and case ids go back, encrypted with the key used to read them.
+        Response.Redirect("AuditoriaProcAdmin.aspx?iduser=" & Cript.CriptografarURL(lblIDUsuario.Text, "CHAVE_URL_PLACEHOLDER") & "&idproc=" & Cript.CriptografarURL(lblIDProc.Text, "CHAVE_URL_PLACEHOLDER"))
+    End Sub
+
+
+End Class

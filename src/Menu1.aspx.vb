@@ -1,0 +1,29 @@
+Imports System.Web.UI.WebControls
+Imports System.Web.UI.HtmlControls
+Partial Class Menu1
+        Inherits System.Web.UI.Page
+
+        Private Sub Page_Init(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Init
+            'CODEGEN: This method call is required by the Web Form Designer
+            'Do not modify it using the code editor.
+            InitializeComponent()
+        End Sub
+
+#Region " Web Form Designer Generated Code "
+
+        'This call is required by the Web Form Designer.
+        <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+
+        End Sub
+
+        'NOTE: The following placeholder declaration is required by the Web Form Designer.
+        'Do not delete or move it.
+        Private designerPlaceholderDeclaration As System.Object
+
+#End Region
+
+        Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+
+        End Sub
+
+    End Class
