@@ -1,0 +1,8 @@
+-- What a fresh install needs to log in: one city hall, a Supervisor and a "Nível 2" user.
+INSERT INTO TbPrefeituraJU (Nome, Banner) VALUES ('PREFEITURA MUNICIPAL', 'Imagens/imagem.png');
+
+INSERT INTO TbUsuarioJU (IDPrefeitura, Perfil, Login, Senha, Nome, Secretaria, Ativar)
+VALUES (1, 'Supervisor', 'supervisor', 'supervisor123', 'SUPERVISOR DO SISTEMA', 'SECRETARIA DOS NEGÓCIOS JURÍDICOS', 'SIM');
+
+INSERT INTO TbUsuarioJU (IDPrefeitura, Perfil, Login, Senha, Nome, Secretaria, Ativar)
+VALUES (1, 'Nível 2', 'usuario', 'usuario123', 'USUÁRIO NÍVEL 2', 'SECRETARIA DOS NEGÓCIOS JURÍDICOS', 'SIM');

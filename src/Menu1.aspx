@@ -1,0 +1,11 @@
+<%@ Page Language="vb" AutoEventWireup="false" CodeBehind="Menu1.aspx.vb" Inherits="TELBEVIA.Menu1" %>
+<!DOCTYPE html>
+<html>
+<head runat="server">
+    <title>Controle de Processos</title>
+</head>
+<body>
+    <form id="form1" runat="server">
+    </form>
+</body>
+</html>

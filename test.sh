@@ -1,0 +1,20 @@
+#!/bin/bash
+# Builds the site, serves a copy of it on a fresh database (port 18080) and runs the tests against it.
+set -e
+raiz=$(cd "$(dirname "$0")" && pwd)
+"$raiz/scripts/preparar.sh"
+trabalho=$(mktemp -d /tmp/telbevia-teste.XXXXXX)
+site="$trabalho/site"
+cp -a "$raiz/src" "$site"
+rm -rf "$site/App_Data" "$site/Processos/ImagensA" "$site/Processos/ImagensJ"
+sed -i 's|127.0.0.1:8080/|127.0.0.1:18080/|' "$site/Web.config"
+mkdir -p "$site/App_Data"
+mono "$raiz/stubs/SqlServer/CriarBanco/bin/saida/CriarBanco.exe" "$site/App_Data/SCPE.db" "$raiz/CLSSCPE/sql/schema.sql" "$raiz/CLSSCPE/sql/seed.sql"
+trap '"$raiz/scripts/parar.sh" "$trabalho"' EXIT
+"$raiz/scripts/servir.sh" "$site" 18080 "$trabalho"
+export SITE_URL=http://127.0.0.1:18080/ SITE_PASTA="$site" CORREIO="$trabalho/correio"
+set +e
+dotnet test "$raiz/tests/Testes.vbproj" -nologo 2>&1 | tee "$trabalho/testes.log"
+status=${PIPESTATUS[0]}
+sed -n 's/.*Failed: *\([0-9]*\), Passed: *\([0-9]*\),.*/\2 passed, \1 failed/p' "$trabalho/testes.log" | tail -n 1
+exit $status
