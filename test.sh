@@ -2,6 +2,9 @@
 # Builds the site, serves a copy of it on a fresh database (port 18080) and runs the tests against it.
 set -e
 raiz=$(cd "$(dirname "$0")" && pwd)
+# One test run at a time on this machine (its port is fixed).
+exec 9>/tmp/telbevia-teste.lock
+flock 9
 "$raiz/scripts/preparar.sh"
 trabalho=$(mktemp -d /tmp/telbevia-teste.XXXXXX)
 site="$trabalho/site"
@@ -14,7 +17,7 @@ trap '"$raiz/scripts/parar.sh" "$trabalho"' EXIT
 "$raiz/scripts/servir.sh" "$site" 18080 "$trabalho"
 export SITE_URL=http://127.0.0.1:18080/ SITE_PASTA="$site" CORREIO="$trabalho/correio"
 set +e
-dotnet test "$raiz/tests/Testes.vbproj" -nologo 2>&1 | tee "$trabalho/testes.log"
+dotnet test "$raiz/tests/Testes.vbproj" -nologo "$@" 2>&1 | tee "$trabalho/testes.log"
 status=${PIPESTATUS[0]}
 sed -n 's/.*Failed: *\([0-9]*\), Passed: *\([0-9]*\),.*/\2 passed, \1 failed/p' "$trabalho/testes.log" | tail -n 1
 exit $status

@@ -13,5 +13,8 @@ if [ -n "$faltam" ]; then
     DEBIAN_FRONTEND=noninteractive apt-get install -y -qq $faltam >/dev/null
 fi
 export DOTNET_CLI_TELEMETRY_OPTOUT=1 DOTNET_NOLOGO=1
+# One build at a time on this checkout.
+exec 8>"$raiz/src/obj.lock"
+flock 8
 dotnet build "$raiz/src/TELBEVIA.vbproj" -nologo -v q
 dotnet build "$raiz/stubs/SqlServer/CriarBanco/CriarBanco.vbproj" -nologo -v q -o "$raiz/stubs/SqlServer/CriarBanco/bin/saida"
