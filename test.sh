@@ -10,12 +10,13 @@ trabalho=$(mktemp -d /tmp/telbevia-teste.XXXXXX)
 site="$trabalho/site"
 cp -a "$raiz/src" "$site"
 rm -rf "$site/App_Data" "$site/Processos/ImagensA" "$site/Processos/ImagensJ"
-sed -i 's|127.0.0.1:8080/|127.0.0.1:18080/|' "$site/Web.config"
+cp -a "$raiz/stubs/Servicos" "$trabalho/servicos"
+sed -i 's|127.0.0.1:8080/|127.0.0.1:18080/|g' "$site/Web.config"
 mkdir -p "$site/App_Data"
 mono "$raiz/stubs/SqlServer/CriarBanco/bin/saida/CriarBanco.exe" "$site/App_Data/SCPE.db" "$raiz/CLSSCPE/sql/schema.sql" "$raiz/CLSSCPE/sql/seed.sql"
 trap '"$raiz/scripts/parar.sh" "$trabalho"' EXIT
-"$raiz/scripts/servir.sh" "$site" 18080 "$trabalho"
-export SITE_URL=http://127.0.0.1:18080/ SITE_PASTA="$site" CORREIO="$trabalho/correio"
+"$raiz/scripts/servir.sh" "$site" 18080 "$trabalho" "$trabalho/servicos"
+export SITE_URL=http://127.0.0.1:18080/ SITE_PASTA="$site" CORREIO="$trabalho/correio" SMS_PASTA="$trabalho/servicos/App_Data/sms"
 set +e
 dotnet test "$raiz/tests/Testes.vbproj" -nologo "$@" 2>&1 | tee "$trabalho/testes.log"
 status=${PIPESTATUS[0]}

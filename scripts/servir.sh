@@ -1,9 +1,10 @@
 #!/bin/bash
 # Serves a copy of the site: aiosmtpd, mono-fastcgi-server4 and nginx on 127.0.0.1, in the background.
-# Usage: servir.sh <site folder> <http port> <work folder>; the work folder gets logs, pids and mail.
+# Usage: servir.sh <site folder> <http port> <work folder> [<services folder>]; the work folder gets
+# logs, pids and mail; the services folder (default stubs/Servicos) is served as /servicos.
 set -e
 raiz=$(cd "$(dirname "$0")/.." && pwd)
-site=$1; porta=$2; trabalho=$3
+site=$1; porta=$2; trabalho=$3; servicos=${4:-$raiz/stubs/Servicos}
 mkdir -p "$trabalho/nginx" "$trabalho/correio" "$site/App_Data" "$site/Processos/ImagensA" "$site/Processos/ImagensJ"
 porta_fcgi=$((porta + 1))
 
@@ -14,7 +15,7 @@ if ! (exec 3<>/dev/tcp/127.0.0.1/25) 2>/dev/null; then
 fi
 
 PATH="$raiz/stubs:$PATH" MONO_IOMAP=all DOTNET_CLI_TELEMETRY_OPTOUT=1 DOTNET_NOLOGO=1 \
-    nohup fastcgi-mono-server4 /applications=/:"$site/" /socket=tcp:127.0.0.1:$porta_fcgi \
+    nohup fastcgi-mono-server4 /applications=/:"$site/",/servicos:"$servicos/" /socket=tcp:127.0.0.1:$porta_fcgi \
     >"$trabalho/fastcgi.log" 2>&1 &
 echo $! >"$trabalho/fastcgi.pid"
 
@@ -26,6 +27,7 @@ events { worker_connections 64; }
 http {
     access_log off;
     client_max_body_size 20m;
+    client_body_buffer_size 32m;
     client_body_temp_path $trabalho/nginx;
     fastcgi_temp_path $trabalho/nginx;
     proxy_temp_path $trabalho/nginx;

@@ -82,6 +82,11 @@ Public Class AlterarParte
         txtCelular.Text = tbParte.TbParteJU.Item(0).Celular
         txtEmail.Text = tbParte.TbParteJU.Item(0).Email
         txtObs.Text = tbParte.TbParteJU.Item(0).Obs
+        txtContato.Text = tbParte.TbParteJU.Item(0).NomeContato
+        ddlEstado.SelectedValue = tbParte.TbParteJU.Item(0).Estado
+        ddlPermite.SelectedValue = tbParte.TbParteJU.Item(0).Permite
+        TextBox1.Text = tbParte.TbParteJU.Item(0).Extra1
+        TextBox2.Text = tbParte.TbParteJU.Item(0).Extra2
 
         If tbParte.TbParteJU.Item(0).TipoPessoa = "FÍSICA" Then
             rbtFisica.Checked = True

@@ -137,6 +137,7 @@ Public Class AlterarUsuario
         txtCEP.Text = dsUsuario.TbUsuarioJU(0).CEP
         txtBairro.Text = dsUsuario.TbUsuarioJU(0).Bairro
         txtCidade.Text = dsUsuario.TbUsuarioJU(0).Cidade
+        ddlEstado.SelectedValue = dsUsuario.TbUsuarioJU(0)("Estado")
         txtCelular.Text = dsUsuario.TbUsuarioJU(0).Celular
         txtFoneRes.Text = dsUsuario.TbUsuarioJU(0).Fone
         txtFoneRec.Text = dsUsuario.TbUsuarioJU(0).FoneRecado

@@ -62,7 +62,7 @@ Public Class CadPrognostico
 
     Protected Sub ImageButton1_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles ImageButton1.Click
         Dim processo As New CLSSCPE.ProcessoJudicial
-        If processo.IncluirRito(CInt(Me.lblIDPrefeitura.Text), Me.txtPrognostico.Text) > 0 Then
+        If processo.IncluirPrognostico(CInt(Me.lblIDPrefeitura.Text), Me.txtPrognostico.Text) > 0 Then
             Me.lblMsg.Text = "O Prognostico foi incluso com sucesso."
             Dim Auditoria As New CLSSCPE.Auditoria
             Auditoria.RegistrarAcaoEfetuada(CInt(Me.lblIDPrefeitura.Text), "USUÁRIO CADASTROU PROGNOSTICO: " & Me.txtPrognostico.Text.ToUpper, Convert.ToInt32(Me.lblIDUsuario.Text))

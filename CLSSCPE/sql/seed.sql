@@ -6,3 +6,8 @@ VALUES (1, 'Supervisor', 'supervisor', 'supervisor123', 'SUPERVISOR DO SISTEMA',
 
 INSERT INTO TbUsuarioJU (IDPrefeitura, Perfil, Login, Senha, Nome, Secretaria, Ativar)
 VALUES (1, 'Nível 2', 'usuario', 'usuario123', 'USUÁRIO NÍVEL 2', 'SECRETARIA DOS NEGÓCIOS JURÍDICOS', 'SIM');
+
+-- The secretarias a new user of city hall 1 is placed in (the seeded users' one among them).
+INSERT INTO TbSecretariaJU (IDPrefeitura, Secretaria) VALUES (1, 'SECRETARIA DOS NEGÓCIOS JURÍDICOS');
+INSERT INTO TbSecretariaJU (IDPrefeitura, Secretaria) VALUES (1, 'SECRETARIA DE ADMINISTRAÇÃO');
+INSERT INTO TbSecretariaJU (IDPrefeitura, Secretaria) VALUES (1, 'SECRETARIA DA FAZENDA');

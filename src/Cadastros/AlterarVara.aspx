@@ -1,0 +1,28 @@
+<%@ Page Language="vb" AutoEventWireup="false" CodeBehind="../AlterarVara.aspx.vb" Inherits="TELBEVIA.AlterarVara" %>
+<!DOCTYPE html>
+<html>
+<head runat="server">
+    <title>Controle de Processos - Alterar Vara</title>
+</head>
+<body>
+    <form id="form1" runat="server">
+        <h2>Alterar Vara</h2>
+        <table>
+            <tr>
+                <td>Vara:</td>
+                <td><asp:TextBox ID="txtVara" runat="server" MaxLength="100" Width="300px" />
+                    <asp:RequiredFieldValidator ID="RequiredFieldValidator1" runat="server" ControlToValidate="txtVara" ErrorMessage="Informe a vara." Text="*" /></td>
+            </tr>
+            <tr>
+                <td></td>
+                <td><asp:ImageButton ID="ImageButton1" runat="server" ImageUrl="~/Imagens/imagem.png" AlternateText="Salvar" /> Salvar
+                    <asp:ImageButton ID="ImageButton2" runat="server" ImageUrl="~/Imagens/imagem.png" AlternateText="Voltar" CausesValidation="False" /> Voltar</td>
+            </tr>
+        </table>
+        <asp:ValidationSummary ID="ValidationSummary1" runat="server" />
+        <asp:Label ID="lblMsg" runat="server" ForeColor="Red" />
+        <asp:Label ID="lblIDUsuario" runat="server" Visible="False" />
+        <asp:Label ID="lblIDVara" runat="server" Visible="False" />
+    </form>
+</body>
+</html>

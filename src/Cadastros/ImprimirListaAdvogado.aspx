@@ -1,0 +1,37 @@
+<%@ Page Language="vb" AutoEventWireup="false" CodeBehind="../ImprimirListaAdvogado.aspx.vb" Inherits="TELBEVIA.ImprimirListaAdvogado" %>
+<!DOCTYPE html>
+<html>
+<head runat="server">
+    <title>Controle de Processos - Lista de Advogados</title>
+</head>
+<body>
+    <form id="form1" runat="server">
+        <h2>Lista de Advogados</h2>
+        <p><a href="javascript:window.print()">Imprimir</a></p>
+        <asp:Repeater ID="lstadvogado" runat="server">
+            <HeaderTemplate>
+                <table border="1" cellspacing="0" cellpadding="2">
+                    <tr><th>Nome</th><th>OAB</th><th>CPF</th><th>Endereço</th><th>Cidade</th><th>UF</th><th>Telefone</th><th>Celular</th><th>E-mail</th><th>Ativo</th></tr>
+            </HeaderTemplate>
+            <ItemTemplate>
+                    <tr>
+                        <td><%# DataBinder.Eval(Container.DataItem, "Nome") %></td>
+                        <td><%# DataBinder.Eval(Container.DataItem, "OAB") %></td>
+                        <td><%# DataBinder.Eval(Container.DataItem, "CPF") %></td>
+                        <td><%# DataBinder.Eval(Container.DataItem, "Endereco") %>, <%# DataBinder.Eval(Container.DataItem, "Numero") %></td>
+                        <td><%# DataBinder.Eval(Container.DataItem, "Cidade") %></td>
+                        <td><%# DataBinder.Eval(Container.DataItem, "Estado") %></td>
+                        <td><%# DataBinder.Eval(Container.DataItem, "Fone") %></td>
+                        <td><%# DataBinder.Eval(Container.DataItem, "Celular") %></td>
+                        <td><%# DataBinder.Eval(Container.DataItem, "Email") %></td>
+                        <td><%# DataBinder.Eval(Container.DataItem, "Ativo") %></td>
+                    </tr>
+            </ItemTemplate>
+            <FooterTemplate>
+                </table>
+            </FooterTemplate>
+        </asp:Repeater>
+        <asp:Label ID="lblIDUsuario" runat="server" Visible="False" />
+    </form>
+</body>
+</html>
