@@ -7,4 +7,34 @@ Public Class Auditoria
                        "@pref", idPrefeitura, "@user", idUsuario, "@acao", acao, "@data", Date.Now)
     End Sub
 
+    ''' <summary>ID of the newest audit row of the city hall with exactly this action text.</summary>
+    Public Function PegaIDAuditoria(ByVal idPrefeitura As Integer, ByVal acao As String) As Integer
+        Return banco.Numero("SELECT MAX(IDAuditoria) FROM TbAuditoriaJU WHERE IDPrefeitura = @pref AND Acao = @acao",
+                            "@pref", idPrefeitura, "@acao", acao)
+    End Function
+
+    ''' <summary>The audit rows of the city hall whose action names the process ("... PROCESSO JUDICIAL N° 123").</summary>
+    Public Function ListarAuditoriaProcesso(ByVal idPrefeitura As Integer, ByVal processo As String) As DsDetalhesAuditoria1
+        Dim ds As New DsDetalhesAuditoria1
+        banco.Preencher(ds.TbAuditoria, "SELECT a.IDAuditoria, a.IDUsuario, a.DataHora, u.Login, a.Acao FROM TbAuditoriaJU a " &
+                        "INNER JOIN TbUsuarioJU u ON u.IDUsuario = a.IDUsuario WHERE a.IDPrefeitura = @pref AND a.Acao LIKE @texto " &
+                        "ORDER BY a.IDAuditoria DESC", "@pref", idPrefeitura, "@texto", "%" & processo)
+        Return ds
+    End Function
+
+    Public Function ListarDetalheAuditoriaProcessoJudicial(ByVal idAcao As Integer) As DsDetalhesAuditoria1
+        Return ListarDetalheAuditoria(idAcao)
+    End Function
+
+    Public Function ListarDetalheAuditoriaProcessoAdmin(ByVal idAcao As Integer) As DsDetalhesAuditoria1
+        Return ListarDetalheAuditoria(idAcao)
+    End Function
+
+    Private Function ListarDetalheAuditoria(ByVal idAcao As Integer) As DsDetalhesAuditoria1
+        Dim ds As New DsDetalhesAuditoria1
+        banco.Preencher(ds.TbAuditoria, "SELECT a.DataHora, u.Login, u.Nome, a.Acao FROM TbAuditoriaJU a " &
+                        "INNER JOIN TbUsuarioJU u ON u.IDUsuario = a.IDUsuario WHERE a.IDAuditoria = @id", "@id", idAcao)
+        Return ds
+    End Function
+
 End Class

@@ -142,3 +142,11 @@ CREATE TABLE TbAdvogadoJU (
     Ativo VARCHAR(3) NOT NULL DEFAULT 'SIM',
     AdvogadoPrefeitura VARCHAR(3) NOT NULL DEFAULT 'NÃO'
 );
+
+CREATE TABLE TbArquivoAnexo (
+    IDArquivo INT IDENTITY(1,1) PRIMARY KEY,
+    Tipo INT NOT NULL,
+    IDRegistro INT NOT NULL,
+    Nome VARCHAR(255) NOT NULL DEFAULT '',
+    Arquivo VARCHAR(255) NOT NULL DEFAULT ''
+);
