@@ -82,4 +82,33 @@ Public Class Usuario
         Return ds
     End Function
 
+    Public Function PegaLoginUsuario(ByVal idUsuario As Integer) As String
+        Return banco.Texto("SELECT Login FROM TbUsuarioJU WHERE IDUsuario = @id", "@id", idUsuario)
+    End Function
+
+    Public Function PegaCelularUsuario(ByVal idUsuario As Integer) As String
+        Return banco.Texto("SELECT Celular FROM TbUsuarioJU WHERE IDUsuario = @id", "@id", idUsuario)
+    End Function
+
+    Public Function PegaEmailUsuario(ByVal idUsuario As Integer) As String
+        Return banco.Texto("SELECT Email1 FROM TbUsuarioJU WHERE IDUsuario = @id", "@id", idUsuario)
+    End Function
+
+    ''' <summary>ID of the user of the city hall with this name (as the lists show it).</summary>
+    Public Function PegaIDUsuario(ByVal idPrefeitura As Integer, ByVal nome As String) As Integer
+        Return banco.Numero("SELECT IDUsuario FROM TbUsuarioJU WHERE IDPrefeitura = @pref AND Nome = @nome", "@pref", idPrefeitura, "@nome", nome)
+    End Function
+
+    Public Function PegaIDUsuarioPorLogin(ByVal idPrefeitura As Integer, ByVal login As String) As Integer
+        Return banco.Numero("SELECT IDUsuario FROM TbUsuarioJU WHERE IDPrefeitura = @pref AND Login = @login", "@pref", idPrefeitura, "@login", login)
+    End Function
+
+    ''' <summary>Active users that may be an administrative process's adviser (UsuarioAssessor = 'SIM').</summary>
+    Public Function ListarUsuariosAssessores(ByVal idPrefeitura As Integer) As DsUsuarioJU
+        Dim ds As New DsUsuarioJU
+        banco.Preencher(ds.TbUsuarioJU, "SELECT " & Colunas & " FROM TbUsuarioJU WHERE IDPrefeitura = @pref AND UsuarioAssessor = 'SIM' AND Ativar = 'SIM' ORDER BY Login",
+                        "@pref", idPrefeitura)
+        Return ds
+    End Function
+
 End Class

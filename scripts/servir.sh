@@ -49,7 +49,7 @@ CONF
 nginx -c "$trabalho/nginx/nginx.conf" -p "$trabalho/nginx"
 
 for i in $(seq 1 60); do
-    if curl -s -o /dev/null "http://127.0.0.1:$porta/Acesso.aspx"; then exit 0; fi
+    if [ "$(curl -s -o /dev/null -w "%{http_code}" "http://127.0.0.1:$porta/Acesso.aspx")" = 200 ]; then exit 0; fi
     sleep 1
 done
 echo "O site não respondeu em http://127.0.0.1:$porta/" >&2

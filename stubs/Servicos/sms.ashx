@@ -1,7 +1,9 @@
 <%@ WebHandler Language="vb" Class="GatewaySMS" %>
 ' Stand-in for the SMS gateway that CLSSCPE.EnvioSMS posts to (Web.config "UrlSMS"): it records each
 ' message it is sent as a text file in its App_Data/sms/ folder and answers "OK".
+Imports System
 Imports System.IO
+Imports Microsoft.VisualBasic
 Imports System.Web
 
 Public Class GatewaySMS
