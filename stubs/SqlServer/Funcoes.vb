@@ -13,7 +13,7 @@ Friend NotInheritable Class Funcoes
         registradas = True
         For Each tipo In {GetType(ComparacaoCI), GetType(FuncaoLike), GetType(FuncaoGetDate), GetType(FuncaoYear),
                           GetType(FuncaoMonth), GetType(FuncaoDay), GetType(FuncaoLen), GetType(FuncaoIsNull),
-                          GetType(FuncaoUpper), GetType(FuncaoLower)}
+                          GetType(FuncaoUpper), GetType(FuncaoLower), GetType(FuncaoLeft), GetType(FuncaoConvert)}
             SqliteFunction.RegisterFunction(tipo)
         Next
     End Sub
@@ -148,5 +148,28 @@ Friend Class FuncaoIsNull
     Inherits SqliteFunction
     Public Overrides Function Invoke(args() As Object) As Object
         Return If(IsDBNull(args(0)), args(1), args(0))
+    End Function
+End Class
+
+' LEFT(x, n): LEFT is a join keyword in SQLite, so TSql renames the call.
+<SqliteFunction(Name:="tsql_left", Arguments:=2, FuncType:=FunctionType.Scalar)>
+Friend Class FuncaoLeft
+    Inherits SqliteFunction
+    Public Overrides Function Invoke(args() As Object) As Object
+        If IsDBNull(args(0)) OrElse IsDBNull(args(1)) Then Return DBNull.Value
+        Dim texto = Convert.ToString(args(0), CultureInfo.InvariantCulture)
+        Return texto.Substring(0, Math.Min(texto.Length, Math.Max(0, Convert.ToInt32(args(1)))))
+    End Function
+End Class
+
+' CONVERT(varchar, x, style): style 3 is dd/mm/yy; a value that is not a date stays as text.
+<SqliteFunction(Name:="tsql_convert", Arguments:=2, FuncType:=FunctionType.Scalar)>
+Friend Class FuncaoConvert
+    Inherits SqliteFunction
+    Public Overrides Function Invoke(args() As Object) As Object
+        If IsDBNull(args(0)) Then Return DBNull.Value
+        Dim d = Funcoes.Data(args(0))
+        If d Is Nothing OrElse Convert.ToInt32(args(1)) <> 3 Then Return Convert.ToString(args(0), CultureInfo.InvariantCulture)
+        Return CDate(d).ToString("dd/MM/yy", CultureInfo.InvariantCulture)
     End Function
 End Class
