@@ -6,6 +6,8 @@ raiz=$(cd "$(dirname "$0")" && pwd)
 exec 9>/tmp/telbevia-teste.lock
 flock 9
 "$raiz/scripts/preparar.sh"
+# The mail port is shared: a site started by start.sh is stopped first.
+"$raiz/scripts/parar.sh" "$raiz/.servidor"
 trabalho=$(mktemp -d /tmp/telbevia-teste.XXXXXX)
 site="$trabalho/site"
 cp -a "$raiz/src" "$site"

@@ -66,4 +66,9 @@ Public Class Advogado
         banco.Executar("UPDATE TbAdvogadoJU SET Ativo = 'NÃO' WHERE IDAdvogado = @id", "@id", idAdvogado)
     End Sub
 
+    ''' <summary>ID of the city hall's lawyer with exactly this name; 0 when there is none.</summary>
+    Public Function PegaIDAdvogado(ByVal idPrefeitura As Integer, ByVal nome As String) As Integer
+        Return banco.Numero("SELECT MIN(IDAdvogado) FROM TbAdvogadoJU WHERE IDPrefeitura = @pref AND Nome = @nome", "@pref", idPrefeitura, "@nome", nome)
+    End Function
+
 End Class

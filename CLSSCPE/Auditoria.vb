@@ -37,4 +37,12 @@ Public Class Auditoria
         Return ds
     End Function
 
+    ''' <summary>The process's interested parties as they are now, beside the audited action.</summary>
+    Public Function ListarDetalheAuditoriaPartesProcessoAdmin(ByVal idProcesso As Integer) As DsDetalhesPartesAuditoria1
+        Dim ds As New DsDetalhesPartesAuditoria1
+        banco.Preencher(ds.TbPartes, "SELECT p.Nome, p.TipoPessoa, p.CPF FROM TbInteressadoJU i INNER JOIN TbParteJU p ON p.IDParte = i.IDParte " &
+                        "WHERE i.IDProcessoA = @proc ORDER BY p.Nome", "@proc", idProcesso)
+        Return ds
+    End Function
+
 End Class

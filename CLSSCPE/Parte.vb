@@ -69,4 +69,30 @@ Public Class Parte
         banco.Executar("UPDATE TbParteJU SET Ativo = 'NÃO' WHERE IDParte = @id", "@id", idParte)
     End Sub
 
+    ''' <summary>The process's interested parties, Nome1 being the name as PegaIDParte finds it again.</summary>
+    Public Function ListarPartesPorProcessoAdmin(ByVal idPrefeitura As Integer, ByVal idProcesso As Integer) As DsParteConcatenada
+        Dim ds As New DsParteConcatenada
+        banco.Preencher(ds.TbParteJU, "SELECT p.Nome AS Nome1 FROM TbInteressadoJU i INNER JOIN TbParteJU p ON p.IDParte = i.IDParte " &
+                        "WHERE p.IDPrefeitura = @pref AND i.IDProcessoA = @proc ORDER BY p.Nome", "@pref", idPrefeitura, "@proc", idProcesso)
+        Return ds
+    End Function
+
+    ''' <summary>Name of the party (active or not).</summary>
+    Public Function PegaNomeParte(ByVal idParte As Integer) As String
+        Return banco.Texto("SELECT Nome FROM TbParteJU WHERE IDParte = @id", "@id", idParte)
+    End Function
+
+    ''' <summary>ID of the city hall's party with exactly this name; 0 when there is none.</summary>
+    Public Function PegaIDParte(ByVal nome As String, ByVal idPrefeitura As Integer) As Integer
+        Return banco.Numero("SELECT MIN(IDParte) FROM TbParteJU WHERE IDPrefeitura = @pref AND Nome = @nome", "@pref", idPrefeitura, "@nome", nome)
+    End Function
+
+    ''' <summary>The creditors (interested parties) of a precatório of the city hall.</summary>
+    Public Function ListarPartesPorProcessoPrecatorio(ByVal idPrefeitura As Integer, ByVal idPrecatorio As Integer) As DsParteJU
+        Dim ds As New DsParteJU
+        banco.Preencher(ds.TbParteJU, "SELECT " & Colunas & " FROM TbParteJU WHERE IDPrefeitura = @pref AND IDParte IN (SELECT IDParte FROM TbInteressadoPrecatorioJU WHERE IDPrecatorio = @id) ORDER BY Nome",
+                        "@pref", idPrefeitura, "@id", idPrecatorio)
+        Return ds
+    End Function
+
 End Class

@@ -64,4 +64,142 @@ Public Class ProcessoJudicial
 
 #End Region
 
+    ''' <summary>ID of the city hall's judicial process with this number, distributed in that year; 0 when there is none.</summary>
+    Public Function PegaIDProcessoJudic(ByVal idPrefeitura As Integer, ByVal numero As String, ByVal ano As Integer) As Integer
+        Return banco.Numero("SELECT MAX(IDProcessoJ) FROM TbProcessoJJU WHERE IDPrefeitura = @pref AND Numero = @num AND YEAR(DataDistribuicao) = @ano",
+                            "@pref", idPrefeitura, "@num", numero, "@ano", ano)
+    End Function
+
+    Private Const ColunasProcesso As String = "IDProcessoJ, IDPrefeitura, IDUsuario, Numero, DataDistribuicao, QtdeVolume, TipoProcesso, " &
+        "NumProcessoOrigem, AnoProcessoOrigem, NumOrdem, AnoOrdem, NomeForum, CartorioVara, Assunto, Obs, Classificacao, TemProcAdmin, " &
+        "NumProcAdmin, AnoProcAdmin, ValorCausa, TemAnexos, PrefeituraComo, NossoNumero, AnoNovoNumero, IDOrigem, Setor, Rito, " &
+        "Classificacao1, Arquivado, Importado, Assessor"
+
+    ''' <summary>Number of judicial processes of the user's city hall.</summary>
+    Public Function PegaTotalProcessosJudiciaisCadastrados(ByVal idUsuario As Integer) As Integer
+        Return banco.Numero("SELECT COUNT(*) FROM TbProcessoJJU WHERE IDPrefeitura = (SELECT IDPrefeitura FROM TbUsuarioJU WHERE IDUsuario = @user)",
+                            "@user", idUsuario)
+    End Function
+
+    ''' <summary>One process of the city hall (row 0).</summary>
+    Public Function ListarProcessoJudic(ByVal idPrefeitura As Integer, ByVal idProcessoJ As Integer) As DsProcessoJJU
+        Dim ds As New DsProcessoJJU
+        banco.Preencher(ds.TbProcessoJJU, "SELECT " & ColunasProcesso & " FROM TbProcessoJJU WHERE IDPrefeitura = @pref AND IDProcessoJ = @id",
+                        "@pref", idPrefeitura, "@id", idProcessoJ)
+        Return ds
+    End Function
+
+    ''' <summary>Processes of the city hall that match the WHERE fragment the search page builds.</summary>
+    Public Function ListarProcessoJudicPorFiltro(ByVal idPrefeitura As Integer, ByVal filtro As String) As DsProcessoJJU
+        Dim ds As New DsProcessoJJU
+        banco.Preencher(ds.TbProcessoJJU, "SELECT " & ColunasProcesso & " FROM TbProcessoJJU WHERE IDPrefeitura = @pref AND (" & filtro & ") ORDER BY Numero",
+                        "@pref", idPrefeitura)
+        Return ds
+    End Function
+
+    Public Function ListarClassificacaoTalrefen(ByVal idPrefeitura As Integer) As DsClassificacaoJU
+        Return ListarClassificacao(idPrefeitura)
+    End Function
+
+    Public Function ListarClassificacaoDiego(ByVal idPrefeitura As Integer) As DsClassificacaoJU
+        Return ListarClassificacao(idPrefeitura)
+    End Function
+
+    Private Function ListarClassificacao(ByVal idPrefeitura As Integer) As DsClassificacaoJU
+        Dim ds As New DsClassificacaoJU
+        banco.Preencher(ds.TbClassificacaoJU, "SELECT IDClassificacao, Classificacao FROM TbClassificacaoJU WHERE IDPrefeitura = @pref ORDER BY Classificacao",
+                        "@pref", idPrefeitura)
+        Return ds
+    End Function
+
+    ''' <summary>Registers the process; 0 when the city hall already has one with that number, else the new ID.</summary>
+    Public Function IncluirProcessoJudic(ByVal idPrefeitura As Integer, ByVal idUsuario As Integer, ByVal numero As String, ByVal dataDistribuicao As String,
+                                         ByVal qtdeVolume As String, ByVal tipoProcesso As String, ByVal numProcOrigem As String, ByVal anoProcOrigem As Integer,
+                                         ByVal numOrdem As String, ByVal anoOrdem As Integer, ByVal nomeForum As String, ByVal cartorioVara As String,
+                                         ByVal assunto As String, ByVal obs As String, ByVal classificacao As String, ByVal temProcAdmin As String,
+                                         ByVal numProcAdmin As String, ByVal anoProcAdmin As Integer, ByVal valorCausa As Double, ByVal temAnexos As String,
+                                         ByVal prefeituraComo As String, ByVal nossoNumero As String, ByVal anoNovoNumero As Integer, ByVal idOrigem As Integer,
+                                         ByVal setor As String, ByVal rito As String, ByVal classificacao1 As String) As Integer
+        If banco.Numero("SELECT COUNT(*) FROM TbProcessoJJU WHERE IDPrefeitura = @pref AND Numero = @numero", "@pref", idPrefeitura, "@numero", numero) > 0 Then Return 0
+        Return banco.Inserir("INSERT INTO TbProcessoJJU (IDPrefeitura, IDUsuario, DataHora, Numero, DataDistribuicao, QtdeVolume, TipoProcesso, NumProcessoOrigem, " &
+                             "AnoProcessoOrigem, NumOrdem, AnoOrdem, NomeForum, CartorioVara, Assunto, Obs, Classificacao, TemProcAdmin, NumProcAdmin, AnoProcAdmin, " &
+                             "ValorCausa, TemAnexos, PrefeituraComo, NossoNumero, AnoNovoNumero, IDOrigem, Setor, Rito, Classificacao1) " &
+                             "VALUES (@pref, @user, @agora, @numero, @data, @volume, @tipo, @origem, @anoOrigem, @ordem, @anoOrdem, @forum, @vara, @assunto, @obs, " &
+                             "@classif, @temAdmin, @numAdmin, @anoAdmin, @valor, @anexos, @como, @nosso, @anoNovo, @idOrigem, @setor, @rito, @classif1)",
+                             "@pref", idPrefeitura, "@user", idUsuario, "@agora", Date.Now, "@numero", numero, "@data", BancoDados.Data(dataDistribuicao),
+                             "@volume", qtdeVolume, "@tipo", tipoProcesso, "@origem", numProcOrigem, "@anoOrigem", anoProcOrigem, "@ordem", numOrdem,
+                             "@anoOrdem", anoOrdem, "@forum", nomeForum, "@vara", cartorioVara, "@assunto", assunto, "@obs", obs, "@classif", classificacao,
+                             "@temAdmin", temProcAdmin, "@numAdmin", numProcAdmin, "@anoAdmin", anoProcAdmin, "@valor", valorCausa, "@anexos", temAnexos,
+                             "@como", prefeituraComo, "@nosso", nossoNumero, "@anoNovo", anoNovoNumero, "@idOrigem", idOrigem, "@setor", setor,
+                             "@rito", rito, "@classif1", classificacao1)
+    End Function
+
+    ''' <summary>Updates the process (the user who registered it stays).</summary>
+    Public Sub AlterarProcessoJudic(ByVal idUsuario As Integer, ByVal idProcessoJ As Integer, ByVal numero As String, ByVal dataDistribuicao As String,
+                                    ByVal qtdeVolume As String, ByVal tipoProcesso As String, ByVal numProcOrigem As String, ByVal anoProcOrigem As Integer,
+                                    ByVal numOrdem As String, ByVal anoOrdem As Integer, ByVal nomeForum As String, ByVal cartorioVara As String,
+                                    ByVal assunto As String, ByVal obs As String, ByVal classificacao As String, ByVal temProcAdmin As String,
+                                    ByVal numProcAdmin As String, ByVal anoProcAdmin As Integer, ByVal valorCausa As Double, ByVal temAnexos As String,
+                                    ByVal prefeituraComo As String, ByVal nossoNumero As String, ByVal anoNovoNumero As Integer, ByVal idOrigem As Integer,
+                                    ByVal setor As String, ByVal rito As String, ByVal classificacao1 As String, ByVal arquivado As String)
+        banco.Executar("UPDATE TbProcessoJJU SET Numero = @numero, DataDistribuicao = @data, QtdeVolume = @volume, TipoProcesso = @tipo, " &
+                       "NumProcessoOrigem = @origem, AnoProcessoOrigem = @anoOrigem, NumOrdem = @ordem, AnoOrdem = @anoOrdem, NomeForum = @forum, " &
+                       "CartorioVara = @vara, Assunto = @assunto, Obs = @obs, Classificacao = @classif, TemProcAdmin = @temAdmin, NumProcAdmin = @numAdmin, " &
+                       "AnoProcAdmin = @anoAdmin, ValorCausa = @valor, TemAnexos = @anexos, PrefeituraComo = @como, NossoNumero = @nosso, " &
+                       "AnoNovoNumero = @anoNovo, IDOrigem = @idOrigem, Setor = @setor, Rito = @rito, Classificacao1 = @classif1, Arquivado = @arquivado " &
+                       "WHERE IDProcessoJ = @id",
+                       "@numero", numero, "@data", BancoDados.Data(dataDistribuicao), "@volume", qtdeVolume, "@tipo", tipoProcesso,
+                       "@origem", numProcOrigem, "@anoOrigem", anoProcOrigem, "@ordem", numOrdem, "@anoOrdem", anoOrdem, "@forum", nomeForum,
+                       "@vara", cartorioVara, "@assunto", assunto, "@obs", obs, "@classif", classificacao, "@temAdmin", temProcAdmin,
+                       "@numAdmin", numProcAdmin, "@anoAdmin", anoProcAdmin, "@valor", valorCausa, "@anexos", temAnexos, "@como", prefeituraComo,
+                       "@nosso", nossoNumero, "@anoNovo", anoNovoNumero, "@idOrigem", idOrigem, "@setor", setor, "@rito", rito,
+                       "@classif1", classificacao1, "@arquivado", arquivado, "@id", idProcessoJ)
+    End Sub
+
+    ''' <summary>Deletes the process with its parties, lawyers and attachment records.</summary>
+    Public Sub ExcluirProcessoJudic(ByVal idProcessoJ As Integer)
+        For Each tabela In {"TbRequerenteJU", "TbRequeridoJU", "TbProcAdvogadoJU", "TbProcessoJJU"}
+            banco.Executar("DELETE FROM " & tabela & " WHERE IDProcessoJ = @id", "@id", idProcessoJ)
+        Next
+        banco.Executar("DELETE FROM TbArquivoAnexo WHERE Tipo = 2 AND IDRegistro = @id", "@id", idProcessoJ)
+    End Sub
+
+    ''' <summary>Table of the parties of one side: 1 = requerentes, 2 = requeridos.</summary>
+    Private Shared Function TabelaPartes(ByVal tipo As Integer) As String
+        Return If(tipo = 1, "TbRequerenteJU", "TbRequeridoJU")
+    End Function
+
+    Public Sub IncluirPartesNoProcesso(ByVal idProcessoJ As Integer, ByVal tipo As Integer, ByVal idParte As Integer)
+        banco.Executar("INSERT INTO " & TabelaPartes(tipo) & " (IDProcessoJ, IDParte) VALUES (@id, @parte)", "@id", idProcessoJ, "@parte", idParte)
+    End Sub
+
+    Public Sub RemoverParteProcesso(ByVal idProcessoJ As Integer, ByVal tipo As Integer)
+        banco.Executar("DELETE FROM " & TabelaPartes(tipo) & " WHERE IDProcessoJ = @id", "@id", idProcessoJ)
+    End Sub
+
+    Public Function ListarPartesDoProcesso(ByVal idProcessoJ As Integer, ByVal tipo As Integer) As DsParteJU
+        Dim ds As New DsParteJU
+        banco.Preencher(ds.TbParteJU, "SELECT IDParte, TipoPessoa, Nome, CPF, RG, Cidade, Estado, Celular, Fone, Email FROM TbParteJU " &
+                        "WHERE IDParte IN (SELECT IDParte FROM " & TabelaPartes(tipo) & " WHERE IDProcessoJ = @id) ORDER BY Nome", "@id", idProcessoJ)
+        Return ds
+    End Function
+
+    ''' <summary>Links a lawyer to one side of the process: 1 = requerente, 2 = requerido.</summary>
+    Public Sub IncluirAdvogadosNoProcesso(ByVal idProcessoJ As Integer, ByVal tipo As Integer, ByVal idAdvogado As Integer)
+        banco.Executar("INSERT INTO TbProcAdvogadoJU (IDProcessoJ, IDAdvogado, Tipo) VALUES (@id, @adv, @tipo)",
+                       "@id", idProcessoJ, "@adv", idAdvogado, "@tipo", tipo)
+    End Sub
+
+    Public Sub RemoverAdvogadosNoProcesso(ByVal idProcessoJ As Integer, ByVal tipo As Integer)
+        banco.Executar("DELETE FROM TbProcAdvogadoJU WHERE IDProcessoJ = @id AND Tipo = @tipo", "@id", idProcessoJ, "@tipo", tipo)
+    End Sub
+
+    Public Function ListarAdvogadosNoProcesso(ByVal idProcessoJ As Integer, ByVal tipo As Integer) As DsAdvogadoJU
+        Dim ds As New DsAdvogadoJU
+        banco.Preencher(ds.TbAdvogadoJU, "SELECT IDAdvogado, Nome, OAB, CPF, Celular, Fone, Email FROM TbAdvogadoJU " &
+                        "WHERE IDAdvogado IN (SELECT IDAdvogado FROM TbProcAdvogadoJU WHERE IDProcessoJ = @id AND Tipo = @tipo) ORDER BY Nome",
+                        "@id", idProcessoJ, "@tipo", tipo)
+        Return ds
+    End Function
+
 End Class

@@ -5,7 +5,7 @@
 set -e
 raiz=$(cd "$(dirname "$0")/.." && pwd)
 site=$1; porta=$2; trabalho=$3; servicos=${4:-$raiz/stubs/Servicos}
-mkdir -p "$trabalho/nginx" "$trabalho/correio" "$site/App_Data" "$site/Processos/ImagensA" "$site/Processos/ImagensJ"
+mkdir -p "$trabalho/nginx" "$trabalho/correio/cur" "$trabalho/correio/new" "$trabalho/correio/tmp" "$site/App_Data" "$site/Processos/ImagensA" "$site/Processos/ImagensJ" "$site/Processos/ImagensC"
 porta_fcgi=$((porta + 1))
 
 if ! (exec 3<>/dev/tcp/127.0.0.1/25) 2>/dev/null; then

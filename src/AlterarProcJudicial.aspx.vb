@@ -68,6 +68,12 @@ Public Class AlterarProcJudicial
                 CarregaDadosAdvogadoRequerente()
                 CarregaDadosRequerido()
                 CarregaDadosAdvogadoRequerido()
+                ' The attachments are listed, since saving removes them and adds back the ones in the list.
+                Dim dsArq As CLSSCPE.DsArquivoAnexo = New CLSSCPE.ArquivoAnexo().ListarArquivosAnexados(2, Convert.ToInt32(lblIDProc.Text))
+                lstArquivosAnexos.Items.Clear()
+                For j As Integer = 0 To dsArq.TbArquivoAnexo.Count - 1
+                    lstArquivosAnexos.Items.Add(dsArq.TbArquivoAnexo(j).Nome)
+                Next
             Else
                 Me.Controls.Clear()
                 Response.Write("A SESSÃO EXPIROU FAVOR EFETUAR O LOGIN NOVAMENTE")
@@ -590,6 +596,13 @@ Public Class AlterarProcJudicial
     Private Sub lstPesquisados1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstPesquisados1.SelectedIndexChanged
         If Me.lstPesquisados1.Items.Count > 0 Then
             Me.lstRequerido.Items.Add(Me.lstPesquisados1.SelectedValue)
+        End If
+    End Sub
+    Private Sub Linkbutton12_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Linkbutton12.Click
+        If txtImagem.Value <> "" Then
+            nomeArqFinal = System.IO.Path.GetFileName(txtImagem.PostedFile.FileName)
+            txtImagem.PostedFile.SaveAs(Server.MapPath(".") & "\ImagensJ\" & nomeArqFinal)
+            lstArquivosAnexos.Items.Add(nomeArqFinal)
         End If
     End Sub
     Protected Sub LinkButton27_Click(sender As Object, e As EventArgs) Handles Linkbutton27.Click

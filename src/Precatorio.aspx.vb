@@ -173,10 +173,9 @@ Public Class Precatorio
             ObjDsProcesso = ObjProcesso.ListarProcessoPrecatorio(IdentPref, 0)
         Else
             ' The replacement is written back to the text box, so the user sees it after the
-            ' postback. Non-numeric text makes Convert.ToInt64 throw FormatException, and a number
-            ' beyond the Int32 range makes CInt throw OverflowException.
+            ' postback. The typed text is the precatório's order number.
             txtPesquisa.Text = txtPesquisa.Text.Replace("-", " ")
-            ObjDsProcesso = ObjProcesso.ListarProcessoPrecatorio(IdentPref, CInt(Convert.ToInt64(txtPesquisa.Text)))
+            ObjDsProcesso = ObjProcesso.ListarPrecatoriosPorNumero(IdentPref, txtPesquisa.Text)
         End If
 
         GridProcessos.DataSource = ObjDsProcesso

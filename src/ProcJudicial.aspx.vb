@@ -143,7 +143,7 @@ Public Class ProcJudicial
     Dim nomeArqFinal As String
     Dim sExtensao As String
 
-    Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load, Me.Load
+    Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         If Not IsPostBack Then
             If Not Session("User") Is Nothing Then
                 lblIDUsuario.Text = CStr(Session("User"))

@@ -6,3 +6,17 @@ function formatar(campo, mascara) {
         campo.value += texto.charAt(0);
     }
 }
+
+// onkeypress="return ValidaCampoNumerico(event);": lets only digits (and control keys) through.
+function ValidaCampoNumerico(evento) {
+    var tecla = evento.which || evento.keyCode;
+    return tecla < 32 || (tecla >= 48 && tecla <= 57);
+}
+
+// onBlur="formataValorMonetario(this,'2');": writes the typed amount with that many decimals and a decimal comma.
+function formataValorMonetario(campo, casas) {
+    var valor = parseFloat(campo.value.replace(/\./g, '').replace(',', '.'));
+    if (!isNaN(valor)) {
+        campo.value = valor.toFixed(parseInt(casas, 10)).replace('.', ',');
+    }
+}

@@ -60,6 +60,21 @@ Public Class Navegador
         Return Receber(cliente.PostAsync(New Uri(Endereco, acao), New FormUrlEncodedContent(campos)).Result)
     End Function
 
+    ''' <summary>Posts the form as multipart/form-data with a file in the given file input, as a browser uploads it.</summary>
+    Public Function EnviarArquivo(campoArquivo As String, nomeArquivo As String, conteudo As Byte(), alterados As IDictionary(Of String, String)) As String
+        Dim campos = Me.Campos()
+        For Each par In alterados
+            campos(par.Key) = par.Value
+        Next
+        Dim corpo As New MultipartFormDataContent
+        For Each par In campos
+            corpo.Add(New StringContent(par.Value), par.Key)
+        Next
+        corpo.Add(New ByteArrayContent(conteudo), campoArquivo, nomeArquivo)
+        Dim acao = WebUtility.HtmlDecode(Regex.Match(Pagina, "<form[^>]*action=""([^""]*)""").Groups(1).Value)
+        Return Receber(cliente.PostAsync(New Uri(Endereco, acao), corpo).Result)
+    End Function
+
     Public Function ClicarImagem(botao As String, Optional alterados As IDictionary(Of String, String) = Nothing) As String
         Dim campos As New Dictionary(Of String, String) From {{botao & ".x", "5"}, {botao & ".y", "5"}}
         If alterados IsNot Nothing Then

@@ -62,7 +62,7 @@ Public Class ParteAdvogadoTestes
     Public Sub PartesListaPesquisaEImprime()
         Dim n = Navegador.ComoSupervisor()
         AbrirPartes(n)
-        Dim nome = NomeUnico("Lista Parte")
+        Dim nome = NomeUnico("0 Lista Parte")
         IncluirParte(n, nome)
         Dim total = Regex.Match(n.Abrir("Cadastros/CadParte.aspx?lk=1"), "id=""lblTotal"">([\d.]+)<").Groups(1).Value
         Assert.True(CInt(total.Replace(".", "")) >= 1)

@@ -150,3 +150,237 @@ CREATE TABLE TbArquivoAnexo (
     Nome VARCHAR(255) NOT NULL DEFAULT '',
     Arquivo VARCHAR(255) NOT NULL DEFAULT ''
 );
+
+-- Correspondence (ofício, memorando, circular...), its document species and its dispatches to users.
+CREATE TABLE TbEspecieDocJU (
+    IDEspecie INT IDENTITY(1,1) PRIMARY KEY,
+    IDPrefeitura INT NOT NULL,
+    EspecieDocto VARCHAR(100) NOT NULL DEFAULT ''
+);
+
+CREATE TABLE TbCorrespondenciaJU (
+    IDCorrespondencia INT IDENTITY(1,1) PRIMARY KEY,
+    IDPrefeitura INT NOT NULL,
+    IDUsuario INT NOT NULL,
+    IDRemetente INT NOT NULL,
+    Especie VARCHAR(100) NOT NULL DEFAULT '',
+    Numero VARCHAR(50) NOT NULL DEFAULT '',
+    Data DATETIME,
+    DataRecebimento DATETIME,
+    Assunto VARCHAR(1000) NOT NULL DEFAULT '',
+    TemProcAdmin VARCHAR(3) NOT NULL DEFAULT 'NÃO',
+    NumProcAdmin VARCHAR(50) NOT NULL DEFAULT '',
+    NumProcJud VARCHAR(50) NOT NULL DEFAULT '',
+    AnoProcAdmin INT NOT NULL DEFAULT 0,
+    Autor VARCHAR(150) NOT NULL DEFAULT '',
+    Destinatario VARCHAR(150) NOT NULL DEFAULT '',
+    DocInterno VARCHAR(3) NOT NULL DEFAULT '',
+    Andamento VARCHAR(1000) NOT NULL DEFAULT '',
+    NumProcJudicial VARCHAR(50) NOT NULL DEFAULT ''
+);
+
+CREATE TABLE TbRemessaCJU (
+    IDRemessa INT IDENTITY(1,1) PRIMARY KEY,
+    IDCorrespondencia INT NOT NULL,
+    IDOrigem INT NOT NULL,
+    IDDestino INT NOT NULL,
+    Providencia VARCHAR(200) NOT NULL DEFAULT '',
+    Prazo INT NOT NULL DEFAULT 0,
+    PrazoData DATETIME,
+    DataHoraEnvio DATETIME NOT NULL,
+    Lido VARCHAR(3) NOT NULL DEFAULT 'NÃO',
+    Recebido VARCHAR(3) NOT NULL DEFAULT 'NÃO',
+    DataHoraRecebimento DATETIME
+);
+
+-- Document control (ControleDeDocumentos): the five types and the documents, numbered per type.
+CREATE TABLE TbTipoDocumento (
+    IDTipo INT IDENTITY(1,1) PRIMARY KEY,
+    Documento VARCHAR(50) NOT NULL DEFAULT ''
+);
+
+CREATE TABLE TbDocumento (
+    IDDocumento INT IDENTITY(1,1) PRIMARY KEY,
+    IDTipo INT NOT NULL,
+    Numero INT NOT NULL,
+    Data DATETIME,
+    Assunto VARCHAR(500) NOT NULL DEFAULT '',
+    IDUsuario INT NOT NULL,
+    Destinatario VARCHAR(200) NOT NULL DEFAULT '',
+    Andamento VARCHAR(1000) NOT NULL DEFAULT '',
+    Referencia VARCHAR(200) NOT NULL DEFAULT '',
+    Recebido VARCHAR(200) NOT NULL DEFAULT '',
+    Orgao VARCHAR(100) NOT NULL DEFAULT ''
+);
+
+-- Judicial processes (ProcJudicial), their parties and lawyers, and the classifications some city halls use.
+CREATE TABLE TbProcessoJJU (
+    IDProcessoJ INT IDENTITY(1,1) PRIMARY KEY,
+    IDPrefeitura INT NOT NULL,
+    IDUsuario INT NOT NULL,
+    DataHora DATETIME NOT NULL,
+    Numero VARCHAR(50) NOT NULL DEFAULT '',
+    DataDistribuicao DATETIME NULL,
+    QtdeVolume VARCHAR(20) NOT NULL DEFAULT '',
+    TipoProcesso VARCHAR(20) NOT NULL DEFAULT '',
+    NumProcessoOrigem VARCHAR(50) NOT NULL DEFAULT '',
+    AnoProcessoOrigem INT NOT NULL DEFAULT 0,
+    NumOrdem VARCHAR(50) NOT NULL DEFAULT '',
+    AnoOrdem INT NOT NULL DEFAULT 0,
+    NomeForum VARCHAR(100) NOT NULL DEFAULT '',
+    CartorioVara VARCHAR(150) NOT NULL DEFAULT '',
+    Assunto VARCHAR(200) NOT NULL DEFAULT '',
+    Obs VARCHAR(2000) NOT NULL DEFAULT '',
+    Classificacao VARCHAR(100) NOT NULL DEFAULT '',
+    TemProcAdmin VARCHAR(3) NOT NULL DEFAULT 'NÃO',
+    NumProcAdmin VARCHAR(50) NOT NULL DEFAULT '',
+    AnoProcAdmin INT NOT NULL DEFAULT 0,
+    ValorCausa DECIMAL(18,2) NOT NULL DEFAULT 0,
+    TemAnexos VARCHAR(3) NOT NULL DEFAULT 'NÃO',
+    PrefeituraComo VARCHAR(20) NOT NULL DEFAULT '',
+    NossoNumero VARCHAR(50) NOT NULL DEFAULT '',
+    AnoNovoNumero INT NOT NULL DEFAULT 0,
+    IDOrigem INT NOT NULL DEFAULT 0,
+    Setor VARCHAR(100) NOT NULL DEFAULT '',
+    Rito VARCHAR(100) NOT NULL DEFAULT '',
+    Classificacao1 VARCHAR(100) NOT NULL DEFAULT '',
+    Arquivado VARCHAR(3) NOT NULL DEFAULT 'NÃO',
+    Importado VARCHAR(3) NOT NULL DEFAULT 'NÃO',
+    Assessor VARCHAR(50) NOT NULL DEFAULT ''
+);
+
+CREATE TABLE TbRequerenteJU (
+    IDRequerente INT IDENTITY(1,1) PRIMARY KEY,
+    IDProcessoJ INT NOT NULL,
+    IDParte INT NOT NULL
+);
+
+CREATE TABLE TbRequeridoJU (
+    IDRequerido INT IDENTITY(1,1) PRIMARY KEY,
+    IDProcessoJ INT NOT NULL,
+    IDParte INT NOT NULL
+);
+
+CREATE TABLE TbProcAdvogadoJU (
+    IDProcAdvogado INT IDENTITY(1,1) PRIMARY KEY,
+    IDProcessoJ INT NOT NULL,
+    IDAdvogado INT NOT NULL,
+    Tipo INT NOT NULL
+);
+
+CREATE TABLE TbClassificacaoJU (
+    IDClassificacao INT IDENTITY(1,1) PRIMARY KEY,
+    IDPrefeitura INT NOT NULL,
+    Classificacao VARCHAR(100) NOT NULL DEFAULT ''
+);
+
+-- Administrative processes: the process (IDAtual = the user holding it; Cartorio 'NÃO' = not in the
+-- cartório), its interested parties, its dispatches (Recebido 'NÃO' until the recipient receives it)
+-- and the providências a dispatch chooses from.
+CREATE TABLE TbProcessoAJU (
+    IDProcessoA INT IDENTITY(1,1) PRIMARY KEY,
+    IDPrefeitura INT NOT NULL,
+    IDUsuario INT NOT NULL,
+    IDAtual INT NOT NULL,
+    Numero VARCHAR(20) NOT NULL DEFAULT '',
+    Data DATETIME,
+    DataHora DATETIME NOT NULL,
+    QtdeVolume VARCHAR(10) NOT NULL DEFAULT '',
+    Tipo VARCHAR(10) NOT NULL DEFAULT '',
+    NumProcPrincipal VARCHAR(20) NOT NULL DEFAULT '',
+    AnoProcPrincipal INT NOT NULL DEFAULT 0,
+    Assunto VARCHAR(200) NOT NULL DEFAULT '',
+    Obs VARCHAR(1000) NOT NULL DEFAULT '',
+    Classificacao VARCHAR(50) NOT NULL DEFAULT '',
+    TemProcJudicial VARCHAR(3) NOT NULL DEFAULT '',
+    NumProcJudicial VARCHAR(30) NOT NULL DEFAULT '',
+    AnoProcJudicial INT NOT NULL DEFAULT 0,
+    TemAnexo VARCHAR(3) NOT NULL DEFAULT '',
+    ExpAviso VARCHAR(10) NOT NULL DEFAULT '',
+    NumOrdem VARCHAR(20) NOT NULL DEFAULT '',
+    AssessorResp VARCHAR(50) NOT NULL DEFAULT '',
+    Importado VARCHAR(3) NOT NULL DEFAULT 'NÃO',
+    ArqInterno VARCHAR(3) NOT NULL DEFAULT 'NÃO',
+    Cartorio VARCHAR(3) NOT NULL DEFAULT 'NÃO'
+);
+
+CREATE TABLE TbInteressadoJU (
+    IDInteressado INT IDENTITY(1,1) PRIMARY KEY,
+    IDProcessoA INT NOT NULL,
+    IDParte INT NOT NULL
+);
+
+CREATE TABLE TbRemessaAJU (
+    IDRemessa INT IDENTITY(1,1) PRIMARY KEY,
+    IDProcessoA INT NOT NULL,
+    IDOrigem INT NOT NULL,
+    IDDestino INT NOT NULL,
+    Providencia VARCHAR(200) NOT NULL DEFAULT '',
+    Prazo INT NOT NULL DEFAULT 0,
+    PrazoData DATETIME,
+    ExpAviso VARCHAR(3) NOT NULL DEFAULT '',
+    ExpDocs VARCHAR(3) NOT NULL DEFAULT '',
+    Lido VARCHAR(3) NOT NULL DEFAULT 'NÃO',
+    DataHoraEnvio DATETIME NOT NULL,
+    Recebido VARCHAR(3) NOT NULL DEFAULT 'NÃO',
+    DataHoraRecebimento DATETIME
+);
+
+CREATE TABLE TbProvidenciaJU (
+    IDProvidencia INT IDENTITY(1,1) PRIMARY KEY,
+    IDPrefeitura INT NOT NULL,
+    Providencia VARCHAR(200) NOT NULL DEFAULT ''
+);
+
+-- Precatórios: the precatório, its creditors (interested parties), its instalments and the
+-- currencies its three values are given in.
+CREATE TABLE TbPrecatorioJU (
+    IDPrecatorio INT IDENTITY(1,1) PRIMARY KEY,
+    IDPrefeitura INT NOT NULL,
+    IDUsuario INT NOT NULL,
+    DataHora DATETIME NOT NULL,
+    NumOrdem VARCHAR(20) NOT NULL DEFAULT '',
+    Natureza VARCHAR(20) NOT NULL DEFAULT '',
+    NumOrdemTribunal VARCHAR(20) NOT NULL DEFAULT '',
+    AnoOrdemTribunal INT NOT NULL DEFAULT 0,
+    NumExecucao VARCHAR(30) NOT NULL DEFAULT '',
+    AnoExecucao INT NOT NULL DEFAULT 0,
+    NumProcJudicial VARCHAR(30) NOT NULL DEFAULT '',
+    AnoProcJudicial INT NOT NULL DEFAULT 0,
+    NumOrdemProcJudicial VARCHAR(20) NOT NULL DEFAULT '',
+    AnoOrdemProcJudicial INT NOT NULL DEFAULT 0,
+    NumProcAdmin VARCHAR(30) NOT NULL DEFAULT '',
+    AnoProcAdmin INT NOT NULL DEFAULT 0,
+    Obs VARCHAR(1000) NOT NULL DEFAULT '',
+    ValorCondenacao FLOAT NOT NULL DEFAULT 0,
+    ValorRequisitado FLOAT NOT NULL DEFAULT 0,
+    ValorDevidoAtualizado FLOAT NOT NULL DEFAULT 0,
+    DataValorAtualizado DATETIME,
+    Assunto VARCHAR(200) NOT NULL DEFAULT '',
+    TipoMoedaCond VARCHAR(20) NOT NULL DEFAULT '',
+    TipoMoedaReq VARCHAR(20) NOT NULL DEFAULT '',
+    TipoMoedaDev VARCHAR(20) NOT NULL DEFAULT '',
+    Quitado VARCHAR(3) NOT NULL DEFAULT 'NÃO'
+);
+
+CREATE TABLE TbInteressadoPrecatorioJU (
+    IDInteressadoPrecatorio INT IDENTITY(1,1) PRIMARY KEY,
+    IDPrecatorio INT NOT NULL,
+    IDParte INT NOT NULL
+);
+
+CREATE TABLE TbParcelaPrecatorioJU (
+    IDParcela INT IDENTITY(1,1) PRIMARY KEY,
+    IDPrecatorio INT NOT NULL,
+    Item INT NOT NULL,
+    AnoPgto INT NOT NULL DEFAULT 0,
+    ValorPago FLOAT NOT NULL DEFAULT 0,
+    DataPgto DATETIME,
+    ValorDep FLOAT NOT NULL DEFAULT 0,
+    NumDocto VARCHAR(50) NOT NULL DEFAULT ''
+);
+
+CREATE TABLE TbMoedaJU (
+    IDMoeda INT IDENTITY(1,1) PRIMARY KEY,
+    TipoMoeda VARCHAR(20) NOT NULL DEFAULT ''
+);

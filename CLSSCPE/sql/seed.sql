@@ -11,3 +11,36 @@ VALUES (1, 'Nível 2', 'usuario', 'usuario123', 'USUÁRIO NÍVEL 2', 'SECRETARIA
 INSERT INTO TbSecretariaJU (IDPrefeitura, Secretaria) VALUES (1, 'SECRETARIA DOS NEGÓCIOS JURÍDICOS');
 INSERT INTO TbSecretariaJU (IDPrefeitura, Secretaria) VALUES (1, 'SECRETARIA DE ADMINISTRAÇÃO');
 INSERT INTO TbSecretariaJU (IDPrefeitura, Secretaria) VALUES (1, 'SECRETARIA DA FAZENDA');
+
+-- The document species of city hall 1's correspondence (the five that internal documents number by themselves).
+INSERT INTO TbEspecieDocJU (IDPrefeitura, EspecieDocto) VALUES (1, 'OFICIO');
+INSERT INTO TbEspecieDocJU (IDPrefeitura, EspecieDocto) VALUES (1, 'MEMORANDO');
+INSERT INTO TbEspecieDocJU (IDPrefeitura, EspecieDocto) VALUES (1, 'CIRCULAR');
+INSERT INTO TbEspecieDocJU (IDPrefeitura, EspecieDocto) VALUES (1, 'REQUISIÇÃO');
+INSERT INTO TbEspecieDocJU (IDPrefeitura, EspecieDocto) VALUES (1, 'ORDEM DE SERVIÇO');
+
+-- Document types of ControleDeDocumentos (IDTipo 1 to 5, in this order).
+INSERT INTO TbTipoDocumento (Documento) VALUES ('Ofício');
+INSERT INTO TbTipoDocumento (Documento) VALUES ('Memorando');
+INSERT INTO TbTipoDocumento (Documento) VALUES ('Circular');
+INSERT INTO TbTipoDocumento (Documento) VALUES ('Requisição');
+INSERT INTO TbTipoDocumento (Documento) VALUES ('Ordem de Serviço');
+
+-- ControleDeDocumentos lets only the user IDs it names register and edit documents (11, 23 and 44
+-- for every type): user 11 makes that job possible on a fresh install.
+SET IDENTITY_INSERT TbUsuarioJU ON;
+INSERT INTO TbUsuarioJU (IDUsuario, IDPrefeitura, Perfil, Login, Senha, Nome, Secretaria, Ativar)
+VALUES (11, 1, 'Nível 1', 'documentos', 'documentos123', 'CONTROLE DE DOCUMENTOS', 'SECRETARIA DOS NEGÓCIOS JURÍDICOS', 'SIM');
+SET IDENTITY_INSERT TbUsuarioJU OFF;
+
+-- The providências a dispatch of city hall 1 chooses from (no screen registers them).
+INSERT INTO TbProvidenciaJU (IDPrefeitura, Providencia) VALUES (1, 'PARA CONHECIMENTO');
+INSERT INTO TbProvidenciaJU (IDPrefeitura, Providencia) VALUES (1, 'PARA MANIFESTAÇÃO');
+INSERT INTO TbProvidenciaJU (IDPrefeitura, Providencia) VALUES (1, 'PARA PARECER');
+INSERT INTO TbProvidenciaJU (IDPrefeitura, Providencia) VALUES (1, 'PARA PROVIDÊNCIAS');
+INSERT INTO TbProvidenciaJU (IDPrefeitura, Providencia) VALUES (1, 'PARA ARQUIVAR');
+
+-- The currencies a precatório's values are given in (no screen registers them).
+INSERT INTO TbMoedaJU (TipoMoeda) VALUES ('R$');
+INSERT INTO TbMoedaJU (TipoMoeda) VALUES ('UFESP');
+INSERT INTO TbMoedaJU (TipoMoeda) VALUES ('UFIR');

@@ -12,7 +12,7 @@ Friend NotInheritable Class Funcoes
         If registradas Then Return
         registradas = True
         For Each tipo In {GetType(ComparacaoCI), GetType(FuncaoLike), GetType(FuncaoGetDate), GetType(FuncaoYear),
-                          GetType(FuncaoMonth), GetType(FuncaoDay), GetType(FuncaoLen), GetType(FuncaoIsNull),
+                          GetType(FuncaoMonth), GetType(FuncaoDay), GetType(FuncaoLen),
                           GetType(FuncaoUpper), GetType(FuncaoLower), GetType(FuncaoLeft), GetType(FuncaoConvert)}
             SqliteFunction.RegisterFunction(tipo)
         Next
@@ -143,13 +143,6 @@ Friend Class FuncaoLower
     End Function
 End Class
 
-<SqliteFunction(Name:="isnull", Arguments:=2, FuncType:=FunctionType.Scalar)>
-Friend Class FuncaoIsNull
-    Inherits SqliteFunction
-    Public Overrides Function Invoke(args() As Object) As Object
-        Return If(IsDBNull(args(0)), args(1), args(0))
-    End Function
-End Class
 
 ' LEFT(x, n): LEFT is a join keyword in SQLite, so TSql renames the call.
 <SqliteFunction(Name:="tsql_left", Arguments:=2, FuncType:=FunctionType.Scalar)>

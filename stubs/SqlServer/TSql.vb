@@ -9,7 +9,8 @@ Public NotInheritable Class TSql
 
     Private Shared ReadOnly Regras As New List(Of KeyValuePair(Of Regex, String)) From {
         Regra("\bINT\s+IDENTITY\s*\(\s*\d+\s*,\s*\d+\s*\)\s+PRIMARY\s+KEY", "INTEGER PRIMARY KEY AUTOINCREMENT"),
-        Regra("\bSCOPE_IDENTITY\s*\(\s*\)|@@IDENTITY\b", "last_insert_rowid()")
+        Regra("\bSCOPE_IDENTITY\s*\(\s*\)|@@IDENTITY\b", "last_insert_rowid()"),
+        Regra("\bSET\s+IDENTITY_INSERT\s+\w+\s+(ON|OFF)\s*;?", "")
     }
 
     ' Text columns compare without regard to case, as on SQL Server.
@@ -33,6 +34,7 @@ Public NotInheritable Class TSql
             If Palavra(t(i), "SELECT") Then Apelidos(t, i)
             If Palavra(t(i), "ORDER") AndAlso Palavra(Proximo(t, i), "BY") Then OrdemSemCaixa(t, i)
             If Palavra(t(i), "LEFT") AndAlso Proximo(t, i) = "(" Then t(i) = "tsql_left"
+            If Palavra(t(i), "ISNULL") AndAlso Proximo(t, i) = "(" Then t(i) = "ifnull"
             If Palavra(t(i), "CONVERT") Then Conversao(t, i)
             If t(i) = "+" AndAlso (Literal(Proximo(t, i)) OrElse Literal(Anterior(t, i))) Then t(i) = "||"
             If Literal(t(i)) Then t(i) = DataComparada(t, i)
