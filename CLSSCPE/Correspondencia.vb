@@ -131,4 +131,32 @@ Public Class Correspondencia
         Return ds
     End Function
 
+    ''' <summary>The correspondences the user holds, in the columns the send pages' grid shares with the processes.</summary>
+    Public Function ListarCorrespondenciaPorUsuarioEnvio(ByVal idUsuario As Integer) As DsCorrespondenciaJU
+        Dim ds As New DsCorrespondenciaJU
+        banco.Preencher(ds.TbCorrespondenciaJU, "SELECT c.IDCorrespondencia AS Codigo, c.IDCorrespondencia, c.Numero, c.Data, c.Assunto, c.Especie AS Tipo, " &
+                        "'' AS AssessorResp, (SELECT Login FROM TbUsuarioJU WHERE IDUsuario = @user) AS UsuarioAtual FROM TbCorrespondenciaJU c " &
+                        "WHERE (c.IDUsuario = @user AND NOT EXISTS (SELECT 1 FROM TbRemessaCJU r WHERE r.IDCorrespondencia = c.IDCorrespondencia)) " &
+                        "OR EXISTS (SELECT 1 FROM TbRemessaCJU r WHERE r.IDCorrespondencia = c.IDCorrespondencia AND r.IDDestino = @user AND r.Recebido = 'SIM' " &
+                        "AND r.IDRemessa = (SELECT MAX(IDRemessa) FROM TbRemessaCJU WHERE IDCorrespondencia = c.IDCorrespondencia)) ORDER BY c.Especie, c.Numero",
+                        "@user", idUsuario)
+        Return ds
+    End Function
+
+    ''' <summary>The correspondences dispatched to the user and not received yet, with sender, providência and deadline.</summary>
+    Public Function ListarCorrespondenciaPorUsuario(ByVal idUsuario As Integer) As DsCorrespondenciaJU
+        Dim ds As New DsCorrespondenciaJU
+        banco.Preencher(ds.TbCorrespondenciaJU, "SELECT c.IDCorrespondencia AS Codigo, c.IDCorrespondencia, c.Numero, c.Data, c.Assunto, c.Especie AS Tipo, " &
+                        "o.Login AS Origem, r.Providencia, r.PrazoData FROM TbRemessaCJU r INNER JOIN TbCorrespondenciaJU c ON c.IDCorrespondencia = r.IDCorrespondencia " &
+                        "INNER JOIN TbUsuarioJU o ON o.IDUsuario = r.IDOrigem WHERE r.IDDestino = @user AND r.Recebido = 'NÃO' ORDER BY c.Especie, c.Numero",
+                        "@user", idUsuario)
+        Return ds
+    End Function
+
+    ''' <summary>The recipient of the correspondence's pending dispatch receives it.</summary>
+    Public Sub ReceberCorrespondencia(ByVal idCorrespondencia As Integer)
+        banco.Executar("UPDATE TbRemessaCJU SET Recebido = 'SIM', DataHoraRecebimento = @agora WHERE IDCorrespondencia = @id AND Recebido = 'NÃO'",
+                       "@id", idCorrespondencia, "@agora", Date.Now)
+    End Sub
+
 End Class

@@ -136,4 +136,165 @@ Public Class ProcessoAdministrativo
         Return ds
     End Function
 
+    ''' <summary>ID of the city hall's administrative process with this number, of that year; 0 when there is none.</summary>
+    Public Function PegaIDProcessoAdmin(ByVal idPrefeitura As Integer, ByVal numero As String, ByVal ano As Integer) As Integer
+        Return banco.Numero("SELECT MAX(IDProcessoA) FROM TbProcessoAJU WHERE IDPrefeitura = @pref AND Numero = @num AND YEAR(Data) = @ano",
+                            "@pref", idPrefeitura, "@num", numero, "@ano", ano)
+    End Function
+
+    ''' <summary>Processes of the city hall matching the condition, with the login of the user holding each one.</summary>
+    Private Function RelatorioProcAdmin(ByVal condicao As String, ByVal ordem As Integer, ByVal ParamArray parametros() As Object) As DsRelatorioProcAdmin
+        Dim ds As New DsRelatorioProcAdmin
+        ' ordem: the values of the page's ddlOrdenar (1 number, 2 date, 3 subject).
+        Dim ordenacao As String = "p.Numero"
+        If ordem = 2 Then ordenacao = "p.Data, p.Numero"
+        If ordem = 3 Then ordenacao = "p.Assunto, p.Numero"
+        banco.Preencher(ds.TbProcessoAJU, "SELECT p.IDProcessoA, p.Numero, p.Data, p.DataHora, p.Tipo, p.Assunto, p.Classificacao, p.Obs, u.Login AS UsuarioAtual " &
+                        "FROM TbProcessoAJU p LEFT JOIN TbUsuarioJU u ON u.IDUsuario = p.IDAtual WHERE " & condicao & " ORDER BY " & ordenacao, parametros)
+        Return ds
+    End Function
+
+    ''' <summary>The day after the date the page passes as text: periods include their last day.</summary>
+    Private Shared Function FimPeriodoRelatorio(ByVal data As String) As Date
+        Return CDate(BancoDados.Data(data)).AddDays(1)
+    End Function
+
+    Public Function ListarDadosRelatorioProcAdmin(ByVal idPrefeitura As Integer, ByVal ordem As Integer) As DsRelatorioProcAdmin
+        Return RelatorioProcAdmin("p.IDPrefeitura = @pref", ordem, "@pref", idPrefeitura)
+    End Function
+
+    ''' <summary>Processes registered in the system within the period.</summary>
+    Public Function ListarDadosRelatorioProcAdminPorPeriodo(ByVal idPrefeitura As Integer, ByVal dataInicio As String, ByVal dataFim As String, ByVal ordem As Integer) As DsRelatorioProcAdmin
+        Return RelatorioProcAdmin("p.IDPrefeitura = @pref AND p.DataHora >= @ini AND p.DataHora < @fim", ordem,
+                                  "@pref", idPrefeitura, "@ini", BancoDados.Data(dataInicio), "@fim", FimPeriodoRelatorio(dataFim))
+    End Function
+
+    ''' <summary>Processes whose date (autuação) is within the period.</summary>
+    Public Function ListarDadosRelatorioProcAdminPorPeriodoAutuado(ByVal idPrefeitura As Integer, ByVal dataInicio As String, ByVal dataFim As String, ByVal ordem As Integer) As DsRelatorioProcAdmin
+        Return RelatorioProcAdmin("p.IDPrefeitura = @pref AND p.Data >= @ini AND p.Data < @fim", ordem,
+                                  "@pref", idPrefeitura, "@ini", BancoDados.Data(dataInicio), "@fim", FimPeriodoRelatorio(dataFim))
+    End Function
+
+    Public Function ListarDadosRelatorioProcAdminPorNumero(ByVal idPrefeitura As Integer, ByVal numero As String) As DsRelatorioProcAdmin
+        Return RelatorioProcAdmin("p.IDPrefeitura = @pref AND p.Numero = @num", 1, "@pref", idPrefeitura, "@num", numero.Trim())
+    End Function
+
+    ''' <summary>Processes whose number lies between the two numbers.</summary>
+    Public Function ListarDadosRelatorioProcAdminPorFaixa(ByVal idPrefeitura As Integer, ByVal numeroInicial As String, ByVal numeroFinal As String, ByVal ordem As Integer) As DsRelatorioProcAdmin
+        Return RelatorioProcAdmin("p.IDPrefeitura = @pref AND CAST(p.Numero AS INT) BETWEEN @ini AND @fim", ordem,
+                                  "@pref", idPrefeitura, "@ini", CLng(Val(numeroInicial)), "@fim", CLng(Val(numeroFinal)))
+    End Function
+
+    ''' <summary>Processes held by the user.</summary>
+    Public Function ListarDadosRelatorioProcAdminPorUsuario(ByVal idPrefeitura As Integer, ByVal idUsuario As Integer, ByVal ordem As Integer) As DsRelatorioProcAdmin
+        Return RelatorioProcAdmin("p.IDPrefeitura = @pref AND p.IDAtual = @user", ordem, "@pref", idPrefeitura, "@user", idUsuario)
+    End Function
+
+    Public Function ListarDadosRelatorioProcAdminPorAssunto(ByVal idPrefeitura As Integer, ByVal assunto As String, ByVal ordem As Integer) As DsRelatorioProcAdmin
+        Return RelatorioProcAdmin("p.IDPrefeitura = @pref AND p.Assunto LIKE @assunto", ordem, "@pref", idPrefeitura, "@assunto", "%" & assunto & "%")
+    End Function
+
+    Public Function ListarDadosRelatorioProcAdminPorClassific(ByVal idPrefeitura As Integer, ByVal classificacao As String, ByVal ordem As Integer) As DsRelatorioProcAdmin
+        Return RelatorioProcAdmin("p.IDPrefeitura = @pref AND p.Classificacao = @classif", ordem, "@pref", idPrefeitura, "@classif", classificacao)
+    End Function
+
+    Public Function ListarDadosRelatorioProcAdminPorObservacao(ByVal idPrefeitura As Integer, ByVal obs As String, ByVal ordem As Integer) As DsRelatorioProcAdmin
+        Return RelatorioProcAdmin("p.IDPrefeitura = @pref AND p.Obs LIKE @obs", ordem, "@pref", idPrefeitura, "@obs", "%" & obs & "%")
+    End Function
+
+    Public Function ListarDadosRelatorioProcAdminPorInteressado(ByVal idPrefeitura As Integer, ByVal nome As String, ByVal ordem As Integer) As DsRelatorioProcAdmin
+        Return RelatorioProcAdmin("p.IDPrefeitura = @pref AND p.IDProcessoA IN (SELECT i.IDProcessoA FROM TbInteressadoJU i INNER JOIN TbParteJU t ON t.IDParte = i.IDParte WHERE t.Nome LIKE @nome)",
+                                  ordem, "@pref", idPrefeitura, "@nome", "%" & nome & "%")
+    End Function
+
+    ''' <summary>All filters at once; the page passes no city hall, so the user's one scopes the list.</summary>
+    Public Function ListarDadosRelatorioProcAdminPorTodosFiltros(ByVal dataInicio As String, ByVal dataFim As String, ByVal classificacao As String, ByVal assunto As String,
+                                                                ByVal idUsuario As Integer, ByVal ordem As Integer, ByVal obs As String) As DsRelatorioProcAdmin
+        Return RelatorioProcAdmin("p.IDPrefeitura = (SELECT IDPrefeitura FROM TbUsuarioJU WHERE IDUsuario = @user) AND p.IDAtual = @user AND p.DataHora >= @ini AND p.DataHora < @fim " &
+                                  "AND p.Classificacao = @classif AND p.Assunto LIKE @assunto AND p.Obs LIKE @obs", ordem,
+                                  "@user", idUsuario, "@ini", BancoDados.Data(dataInicio), "@fim", FimPeriodoRelatorio(dataFim), "@classif", classificacao,
+                                  "@assunto", "%" & assunto & "%", "@obs", "%" & obs & "%")
+    End Function
+
+    ' The send pages' grid also shows correspondences: Codigo is the id in both lists.
+    Private Const ConsultaEnviar As String = "SELECT p.IDProcessoA AS Codigo, p.IDProcessoA, p.Numero, p.Data, p.Assunto, p.Obs, p.Tipo, p.AssessorResp, " &
+        "u.Login AS UsuarioAtual FROM TbProcessoAJU p INNER JOIN TbUsuarioJU u ON u.IDUsuario = p.IDAtual WHERE p.IDAtual = @user"
+
+    Private Function ListarEnviar(ByVal filtro As String, ByVal ParamArray parametros() As Object) As DsProcessoAJU
+        Dim ds As New DsProcessoAJU
+        banco.Preencher(ds.TbProcessoAJU, ConsultaEnviar & filtro & " ORDER BY CAST(p.Numero AS INT)", parametros)
+        Return ds
+    End Function
+
+    ''' <summary>The processes the user holds.</summary>
+    Public Function ListarProcessoAdminPorUsuarioEnviar(ByVal idUsuario As Integer) As DsProcessoAJU
+        Return ListarEnviar("", "@user", idUsuario)
+    End Function
+
+    Public Function ListarProcessoAdminPorUsuarioEnviar1(ByVal idUsuario As Integer) As DsProcessoAJU
+        Return ListarProcessoAdminPorUsuarioEnviar(idUsuario)
+    End Function
+
+    Public Function ListarProcessoAdminPorUsuarioEnviarPorNumero(ByVal idUsuario As Integer, ByVal numero As String) As DsProcessoAJU
+        Return ListarEnviar(" AND p.Numero = @num", "@user", idUsuario, "@num", numero)
+    End Function
+
+    Public Function ListarProcessoAdminPorUsuarioEnviarPorNumero1(ByVal idUsuario As Integer, ByVal numero As String) As DsProcessoAJU
+        Return ListarProcessoAdminPorUsuarioEnviarPorNumero(idUsuario, numero)
+    End Function
+
+    Public Function ListarProcessoAdminPorUsuarioEnviarPorAssunto(ByVal idUsuario As Integer, ByVal assunto As String) As DsProcessoAJU
+        Return ListarEnviar(" AND p.Assunto LIKE @texto", "@user", idUsuario, "@texto", "%" & assunto & "%")
+    End Function
+
+    Public Function ListarProcessoAdminPorUsuarioEnviarPorObservacao(ByVal idUsuario As Integer, ByVal obs As String) As DsProcessoAJU
+        Return ListarEnviar(" AND p.Obs LIKE @texto", "@user", idUsuario, "@texto", "%" & obs & "%")
+    End Function
+
+    Public Function ListarProcessoAdminPorUsuarioEnviarPorInteressado(ByVal idUsuario As Integer, ByVal nome As String) As DsProcessoAJU
+        Return ListarEnviar(" AND p.IDProcessoA IN (SELECT i.IDProcessoA FROM TbInteressadoJU i INNER JOIN TbParteJU t ON t.IDParte = i.IDParte WHERE t.Nome LIKE @texto)",
+                            "@user", idUsuario, "@texto", "%" & nome & "%")
+    End Function
+
+    ''' <summary>
+    ''' True while the process waits to be received: dispatched to a user, or returned by the cartório.
+    ''' The holder changes at dispatch, so the wait blocks whoever acts on the process.
+    ''' </summary>
+    Public Function VerificaSeProcessoAdminJaFoiEnviado(ByVal idProcesso As Integer, ByVal idUsuario As Integer) As Boolean
+        Return banco.Numero("SELECT COUNT(*) FROM TbRemessaAJU WHERE IDProcessoA = @id AND Recebido = 'NÃO'", "@id", idProcesso) +
+               banco.Numero("SELECT COUNT(*) FROM TbCartorioDevolveJU WHERE IDProcessoA = @id AND Recebido = 'NÃO'", "@id", idProcesso) > 0
+    End Function
+
+    Public Function PegaNumeroProcessoAdmin(ByVal idProcesso As Integer) As String
+        Return banco.Texto("SELECT Numero FROM TbProcessoAJU WHERE IDProcessoA = @id", "@id", idProcesso)
+    End Function
+
+    ''' <summary>1 for a principal process, 2 for an apenso (which moves only with its principal).</summary>
+    Public Function PegaTipoProcesso(ByVal idProcesso As Integer) As Integer
+        Return banco.Numero("SELECT CASE WHEN Tipo = 'APENSO' THEN 2 ELSE 1 END FROM TbProcessoAJU WHERE IDProcessoA = @id", "@id", idProcesso)
+    End Function
+
+    ''' <summary>
+    ''' The processes waiting for the user's receipt: dispatched to him (sender, providência, deadline),
+    ''' then returned to him by the cartório.
+    ''' </summary>
+    Public Function ListarProcessoAdminPorUsuario(ByVal idUsuario As Integer) As DsProcessoAJU
+        Dim ds As New DsProcessoAJU
+        banco.Preencher(ds.TbProcessoAJU, "SELECT p.IDProcessoA AS Codigo, p.IDProcessoA, p.Numero, p.Data, p.Assunto, p.Tipo, o.Login AS Origem, r.Providencia, r.PrazoData " &
+                        "FROM TbRemessaAJU r INNER JOIN TbProcessoAJU p ON p.IDProcessoA = r.IDProcessoA INNER JOIN TbUsuarioJU o ON o.IDUsuario = r.IDOrigem " &
+                        "WHERE r.IDDestino = @user AND r.Recebido = 'NÃO' ORDER BY CAST(p.Numero AS INT)", "@user", idUsuario)
+        banco.Preencher(ds.TbProcessoAJU, "SELECT p.IDProcessoA AS Codigo, p.IDProcessoA, p.Numero, p.Data, p.Assunto, p.Tipo, 'CARTÓRIO' AS Origem, " &
+                        "'DEVOLVIDO PELO CARTÓRIO' AS Providencia, NULL AS PrazoData FROM TbCartorioDevolveJU d INNER JOIN TbProcessoAJU p ON p.IDProcessoA = d.IDProcessoA " &
+                        "WHERE d.IDUsuario = @user AND d.Recebido = 'NÃO' ORDER BY CAST(p.Numero AS INT)", "@user", idUsuario)
+        Return ds
+    End Function
+
+    ''' <summary>The user receives what waits for him of the process (the dispatch to him, or its return from the cartório).</summary>
+    Public Sub ReceberProcessoAdmin(ByVal idProcesso As Integer, ByVal idUsuario As Integer)
+        banco.Executar("UPDATE TbRemessaAJU SET Recebido = 'SIM', DataHoraRecebimento = @agora WHERE IDProcessoA = @id AND IDDestino = @user AND Recebido = 'NÃO'",
+                       "@id", idProcesso, "@user", idUsuario, "@agora", Date.Now)
+        banco.Executar("UPDATE TbCartorioDevolveJU SET Recebido = 'SIM' WHERE IDProcessoA = @id AND IDUsuario = @user AND Recebido = 'NÃO'",
+                       "@id", idProcesso, "@user", idUsuario)
+    End Sub
+
 End Class

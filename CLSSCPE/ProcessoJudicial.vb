@@ -156,9 +156,9 @@ Public Class ProcessoJudicial
                        "@classif1", classificacao1, "@arquivado", arquivado, "@id", idProcessoJ)
     End Sub
 
-    ''' <summary>Deletes the process with its parties, lawyers and attachment records.</summary>
+    ''' <summary>Deletes the process with its parties, lawyers, phases and attachment records.</summary>
     Public Sub ExcluirProcessoJudic(ByVal idProcessoJ As Integer)
-        For Each tabela In {"TbRequerenteJU", "TbRequeridoJU", "TbProcAdvogadoJU", "TbProcessoJJU"}
+        For Each tabela In {"TbRequerenteJU", "TbRequeridoJU", "TbProcAdvogadoJU", "TbFasesJU", "TbProcessoJJU"}
             banco.Executar("DELETE FROM " & tabela & " WHERE IDProcessoJ = @id", "@id", idProcessoJ)
         Next
         banco.Executar("DELETE FROM TbArquivoAnexo WHERE Tipo = 2 AND IDRegistro = @id", "@id", idProcessoJ)
@@ -200,6 +200,109 @@ Public Class ProcessoJudicial
                         "WHERE IDAdvogado IN (SELECT IDAdvogado FROM TbProcAdvogadoJU WHERE IDProcessoJ = @id AND Tipo = @tipo) ORDER BY Nome",
                         "@id", idProcessoJ, "@tipo", tipo)
         Return ds
+    End Function
+
+#Region "Fases (andamentos)"
+
+    Private Const ColunasFase As String = "SELECT IDFase, IDProcessoJ, DataHoraEnvio, Providencia AS Andamento, PrazoDias, PrazoData, ExpAviso FROM TbFasesJU "
+
+    ''' <summary>The phases of the process, newest first.</summary>
+    Public Function ListarFaseProcessoJudic(ByVal idProcessoJ As Integer) As DsFasesJU
+        Dim ds As New DsFasesJU
+        banco.Preencher(ds.TbFasesJU, ColunasFase & "WHERE IDProcessoJ = @id ORDER BY DataHoraEnvio DESC, IDFase DESC", "@id", idProcessoJ)
+        Return ds
+    End Function
+
+    ''' <summary>One phase (row 0).</summary>
+    Public Function ListarFaseProcessoJudicEspecifica(ByVal idFase As Integer) As DsFasesJU
+        Dim ds As New DsFasesJU
+        banco.Preencher(ds.TbFasesJU, ColunasFase & "WHERE IDFase = @id", "@id", idFase)
+        Return ds
+    End Function
+
+    ''' <summary>Records a phase: its text, the deadline (days and date), the alert and e-mail flags, its date and who registered it.</summary>
+    Public Sub IncluirFaseProcessoJudic(ByVal idProcessoJ As Integer, ByVal andamento As String, ByVal prazoDias As Integer, ByVal dataPrazo As String,
+                                        ByVal expAviso As String, ByVal email As String, ByVal dataCadastro As String, ByVal idUsuario As Integer)
+        banco.Executar("INSERT INTO TbFasesJU (IDProcessoJ, IDUsuario, Providencia, PrazoDias, PrazoData, ExpAviso, Email, DataHoraEnvio) " &
+                       "VALUES (@proc, @user, @andamento, @dias, @prazo, @aviso, @email, @data)",
+                       "@proc", idProcessoJ, "@user", idUsuario, "@andamento", andamento, "@dias", prazoDias, "@prazo", BancoDados.Data(dataPrazo),
+                       "@aviso", expAviso, "@email", email, "@data", BancoDados.Data(dataCadastro))
+    End Sub
+
+    Public Sub AlterarFaseProcessoJudic(ByVal idFase As Integer, ByVal andamento As String, ByVal prazoDias As Integer, ByVal prazoData As String, ByVal expAviso As String)
+        banco.Executar("UPDATE TbFasesJU SET Providencia = @andamento, PrazoDias = @dias, PrazoData = @prazo, ExpAviso = @aviso WHERE IDFase = @id",
+                       "@andamento", andamento, "@dias", prazoDias, "@prazo", BancoDados.Data(prazoData), "@aviso", expAviso, "@id", idFase)
+    End Sub
+
+    Public Sub ExcluirFaseProcessoJudic(ByVal idFase As Integer)
+        banco.Executar("DELETE FROM TbFasesJU WHERE IDFase = @id", "@id", idFase)
+    End Sub
+
+#End Region
+
+    ''' <summary>ID of the city hall's judicial process with this number (compared without . , / -); 0 when there is none.</summary>
+    Public Function PegaIDProcessoJudicPorNumero(ByVal idPrefeitura As Integer, ByVal numero As String) As Integer
+        Return banco.Numero("SELECT MAX(IDProcessoJ) FROM TbProcessoJJU WHERE IDPrefeitura = @pref AND " &
+                            "REPLACE(REPLACE(REPLACE(REPLACE(Numero, '.', ''), ',', ''), '/', ''), '-', '') = @num",
+                            "@pref", idPrefeitura, "@num", numero.Replace(".", "").Replace(",", "").Replace("/", "").Replace("-", ""))
+    End Function
+
+    ''' <summary>Processes of the city hall matching the condition, with the administrative process each names.</summary>
+    Private Function RelatorioProcJudic(ByVal idPrefeitura As Integer, ByVal ret As Integer, ByVal condicao As String, ByVal ParamArray parametros() As Object) As DsRelatorioProcJudic
+        Dim ds As New DsRelatorioProcJudic
+        Dim todos As New List(Of Object)(parametros)
+        todos.AddRange(New Object() {"@pref", idPrefeitura, "@como", If(ret = 1, "REQUERENTE", If(ret = 2, "REQUERIDA", ""))})
+        banco.Preencher(ds.TbProcessoJJU, "SELECT j.IDProcessoJ, j.Numero, j.DataDistribuicao, j.Assunto, j.NomeForum, j.PrefeituraComo, " &
+                        "(SELECT MAX(a.IDProcessoA) FROM TbProcessoAJU a WHERE a.IDPrefeitura = j.IDPrefeitura AND a.Numero = j.NumProcAdmin AND YEAR(a.Data) = j.AnoProcAdmin) AS IDProcessoA " &
+                        "FROM TbProcessoJJU j WHERE j.IDPrefeitura = @pref AND (@como = '' OR j.PrefeituraComo = @como) AND " & condicao & " ORDER BY j.Numero",
+                        todos.ToArray())
+        Return ds
+    End Function
+
+    Public Function ListarRelatorioProcJudicSemFiltro(ByVal idPrefeitura As Integer, ByVal ret As Integer) As DsRelatorioProcJudic
+        Return RelatorioProcJudic(idPrefeitura, ret, "1 = 1")
+    End Function
+
+    ''' <summary>Processes distributed on that day.</summary>
+    Public Function ListarRelatorioProcJudicPorData(ByVal idPrefeitura As Integer, ByVal data As String, ByVal ret As Integer) As DsRelatorioProcJudic
+        Dim dia As Date = CDate(BancoDados.Data(data))
+        Return RelatorioProcJudic(idPrefeitura, ret, "j.DataDistribuicao >= @dia AND j.DataDistribuicao < @seguinte", "@dia", dia, "@seguinte", dia.AddDays(1))
+    End Function
+
+    ''' <summary>Processes the user registered.</summary>
+    Public Function ListarRelatorioProcJudicPorUsuario(ByVal idPrefeitura As Integer, ByVal idUsuario As Integer, ByVal ret As Integer) As DsRelatorioProcJudic
+        Return RelatorioProcJudic(idPrefeitura, ret, "j.IDUsuario = @user", "@user", idUsuario)
+    End Function
+
+    Public Function ListarRelatorioProcJudicPorNumero(ByVal idPrefeitura As Integer, ByVal numero As String, ByVal ret As Integer) As DsRelatorioProcJudic
+        Return RelatorioProcJudic(idPrefeitura, ret, "j.Numero LIKE @num", "@num", "%" & numero.Trim() & "%")
+    End Function
+
+    Public Function ListarRelatorioProcJudicPorNumeroOrdem(ByVal idPrefeitura As Integer, ByVal numOrdem As String, ByVal ret As Integer) As DsRelatorioProcJudic
+        Return RelatorioProcJudic(idPrefeitura, ret, "j.NumOrdem = @ordem", "@ordem", numOrdem.Trim())
+    End Function
+
+    Public Function ListarRelatorioProcJudicPorNossoNumero(ByVal idPrefeitura As Integer, ByVal nossoNumero As String, ByVal ret As Integer) As DsRelatorioProcJudic
+        Return RelatorioProcJudic(idPrefeitura, ret, "j.NossoNumero = @nosso", "@nosso", nossoNumero.Trim())
+    End Function
+
+    Public Function ListarRelatorioProcJudicPorAdvogado(ByVal idPrefeitura As Integer, ByVal nome As String, ByVal ret As Integer) As DsRelatorioProcJudic
+        Return RelatorioProcJudic(idPrefeitura, ret, "j.IDProcessoJ IN (SELECT pa.IDProcessoJ FROM TbProcAdvogadoJU pa INNER JOIN TbAdvogadoJU v ON v.IDAdvogado = pa.IDAdvogado WHERE v.Nome LIKE @nome)",
+                                  "@nome", "%" & nome & "%")
+    End Function
+
+    ''' <summary>Processes with a party of that name on the side given (1 requerente, 2 requerido).</summary>
+    Public Function ListarRelatorioProcJudicPorParte(ByVal idPrefeitura As Integer, ByVal nome As String, ByVal tipo As Integer, ByVal ret As Integer) As DsRelatorioProcJudic
+        Return RelatorioProcJudic(idPrefeitura, ret, "j.IDProcessoJ IN (SELECT l.IDProcessoJ FROM " & If(tipo = 1, "TbRequerenteJU", "TbRequeridoJU") &
+                                  " l INNER JOIN TbParteJU t ON t.IDParte = l.IDParte WHERE t.Nome LIKE @nome)", "@nome", "%" & nome & "%")
+    End Function
+
+    Public Function ListarRelatorioProcJudicPorAssunto(ByVal idPrefeitura As Integer, ByVal assunto As String, ByVal ret As Integer) As DsRelatorioProcJudic
+        Return RelatorioProcJudic(idPrefeitura, ret, "j.Assunto LIKE @assunto", "@assunto", "%" & assunto & "%")
+    End Function
+
+    Public Function ListarRelatorioProcJudicPorForum(ByVal idPrefeitura As Integer, ByVal nomeForum As String, ByVal ret As Integer) As DsRelatorioProcJudic
+        Return RelatorioProcJudic(idPrefeitura, ret, "j.NomeForum = @forum", "@forum", nomeForum)
     End Function
 
 End Class

@@ -113,4 +113,42 @@ Public Class ProcessoPrecatorio
         banco.Executar("DELETE FROM TbParcelaPrecatorioJU WHERE IDPrecatorio = @id", "@id", idPrecatorio)
     End Sub
 
+    Private Function RelatorioPrecatorio(ByVal idPrefeitura As Integer, ByVal condicao As String, ByVal ParamArray parametros() As Object) As DsProcessoPrecatorioJU
+        Dim ds As New DsProcessoPrecatorioJU
+        Dim todos As New List(Of Object)(parametros)
+        todos.AddRange(New Object() {"@pref", idPrefeitura})
+        banco.Preencher(ds.TbPrecatorioJU, "SELECT " & Colunas & " FROM TbPrecatorioJU WHERE IDPrefeitura = @pref AND " & condicao & " ORDER BY IDPrecatorio DESC", todos.ToArray())
+        Return ds
+    End Function
+
+    Public Function ListarTodosPrecatorios(ByVal idPrefeitura As Integer) As DsProcessoPrecatorioJU
+        Return RelatorioPrecatorio(idPrefeitura, "1 = 1")
+    End Function
+
+    Public Function ListarPrecatoriosPorNumeroOrdemTribunal(ByVal idPrefeitura As Integer, ByVal numero As String) As DsProcessoPrecatorioJU
+        Return RelatorioPrecatorio(idPrefeitura, "NumOrdemTribunal = @num", "@num", numero.Trim())
+    End Function
+
+    Public Function ListarPrecatoriosPorNumeroExecucao(ByVal idPrefeitura As Integer, ByVal numero As String) As DsProcessoPrecatorioJU
+        Return RelatorioPrecatorio(idPrefeitura, "NumExecucao = @num", "@num", numero.Trim())
+    End Function
+
+    Public Function ListarPrecatorioPorAssunto(ByVal idPrefeitura As Integer, ByVal assunto As String) As DsProcessoPrecatorioJU
+        Return RelatorioPrecatorio(idPrefeitura, "Assunto LIKE @assunto", "@assunto", "%" & assunto & "%")
+    End Function
+
+    Public Function ListarPrecatorioPorNatureza(ByVal idPrefeitura As Integer, ByVal natureza As String) As DsProcessoPrecatorioJU
+        Return RelatorioPrecatorio(idPrefeitura, "Natureza = @natureza", "@natureza", natureza)
+    End Function
+
+    Public Function ListarPrecatorioPorQuitado(ByVal idPrefeitura As Integer, ByVal quitado As String) As DsProcessoPrecatorioJU
+        Return RelatorioPrecatorio(idPrefeitura, "Quitado = @quitado", "@quitado", quitado)
+    End Function
+
+    ''' <summary>Precatórios with a creditor (interested party) of that name.</summary>
+    Public Function ListarPrecatorioPorInteressado(ByVal idPrefeitura As Integer, ByVal nome As String) As DsProcessoPrecatorioJU
+        Return RelatorioPrecatorio(idPrefeitura, "IDPrecatorio IN (SELECT i.IDPrecatorio FROM TbInteressadoPrecatorioJU i INNER JOIN TbParteJU t ON t.IDParte = i.IDParte WHERE t.Nome LIKE @nome)",
+                                   "@nome", "%" & nome & "%")
+    End Function
+
 End Class

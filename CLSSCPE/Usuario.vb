@@ -111,4 +111,21 @@ Public Class Usuario
         Return ds
     End Function
 
+    ''' <summary>"SIM" for a cartório user (TbUsuarioJU.Cartorio).</summary>
+    Public Function PegaPermissaoCartorio(ByVal idUsuario As Integer) As String
+        Return banco.Texto("SELECT Cartorio FROM TbUsuarioJU WHERE IDUsuario = @id", "@id", idUsuario)
+    End Function
+
+    Public Function PegaPermissaoReceberPorOutrosUsuarios(ByVal idUsuario As Integer) As String
+        Return banco.Texto("SELECT ReceberOutros FROM TbUsuarioJU WHERE IDUsuario = @id", "@id", idUsuario)
+    End Function
+
+    ''' <summary>The active users of the city hall, the user himself first (the pages start on his own items).</summary>
+    Public Function ListarTodosUsuariosReceber(ByVal idPrefeitura As Integer, ByVal idUsuario As Integer) As DsUsuarioJU
+        Dim ds As New DsUsuarioJU
+        banco.Preencher(ds.TbUsuarioJU, "SELECT " & Colunas & " FROM TbUsuarioJU WHERE IDPrefeitura = @pref AND Ativar = 'SIM' " &
+                        "ORDER BY CASE WHEN IDUsuario = @id THEN 0 ELSE 1 END, Login", "@pref", idPrefeitura, "@id", idUsuario)
+        Return ds
+    End Function
+
 End Class

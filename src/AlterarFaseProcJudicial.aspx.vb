@@ -66,6 +66,7 @@ Public Class AlterarFaseProcJudicial
 
     Private Sub ImageButton2_Click(ByVal sender As System.Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles ImageButton2.Click
         Dim cFunc As New CLSSCPE.Criptografia
-        Response.Redirect("FaseProcJudicial.aspx?iduser=" & cFunc.CriptografarURL(lblIDUsuario.Text, "XXXXXXXX") & "&idprocesso=" & cFunc.CriptografarURL(lblIDProcesso.Text, "XXXXXXXX"))
+        ' lk added: FaseProcJudicial reads it unguarded and failed without it (back to ProcJudicial).
+        Response.Redirect("FaseProcJudicial.aspx?iduser=" & cFunc.CriptografarURL(lblIDUsuario.Text, "XXXXXXXX") & "&idprocesso=" & cFunc.CriptografarURL(lblIDProcesso.Text, "XXXXXXXX") & "&lk=1")
     End Sub
 End Class

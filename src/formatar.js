@@ -20,3 +20,24 @@ function formataValorMonetario(campo, casas) {
         campo.value = valor.toFixed(parseInt(casas, 10)).replace('.', ',');
     }
 }
+
+// onclick="fechatudo()" on the close buttons of the pop-up windows (reports, phases): closes the window.
+function fechatudo() {
+    window.close();
+}
+
+// Grids with a select-all box: the header box (ckHeader) calls selecionarTodos(this), each row's
+// box (ckItem) calls desselecionarTodos(), which clears the header box.
+function selecionarTodos(chk) {
+    var caixas = chk.form.getElementsByTagName('input');
+    for (var i = 0; i < caixas.length; i++) {
+        if (caixas[i].type == 'checkbox' && /ckItem$/.test(caixas[i].id)) caixas[i].checked = chk.checked;
+    }
+}
+
+function desselecionarTodos() {
+    var caixas = document.getElementsByTagName('input');
+    for (var i = 0; i < caixas.length; i++) {
+        if (caixas[i].type == 'checkbox' && /ckHeader$/.test(caixas[i].id)) caixas[i].checked = false;
+    }
+}

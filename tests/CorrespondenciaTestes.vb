@@ -6,7 +6,7 @@ Public Class CorrespondenciaTestes
     End Function
 
     ''' <summary>Registers a new party to be the sender, then opens the correspondence page from the Processos menu.</summary>
-    Private Shared Function AbrirComRemetente(n As Navegador) As String
+    Public Shared Function AbrirComRemetente(n As Navegador) As String
         Dim remetente = NomeUnico("Remetente")
         n.Abrir("Cadastros/CadParte.aspx?lk=1")
         n.ClicarImagem("ImageButton1", New Dictionary(Of String, String) From {{"txtNome", remetente}})
@@ -19,7 +19,7 @@ Public Class CorrespondenciaTestes
     ''' Creates a correspondence as a user does: picks the species and the origin (each posts back), finds the
     ''' sender (none when remetente is ""), then clicks Incluir. Number and date are typed only when not internal.
     ''' </summary>
-    Private Shared Function Incluir(n As Navegador, remetente As String, especie As String, interno As String,
+    Public Shared Function Incluir(n As Navegador, remetente As String, especie As String, interno As String,
                                     Optional numero As String = "", Optional data As String = "05/03/2025", Optional novaEspecie As String = "",
                                     Optional assunto As String = "Pedido de informações") As String
         n.Enviar(New Dictionary(Of String, String) From {{"ddlEspecie", especie}, {"__EVENTTARGET", "ddlEspecie"}, {"__EVENTARGUMENT", ""}})

@@ -55,7 +55,7 @@ Public Class PrecatorioTestes
     End Function
 
     ''' <summary>A precatório with one creditor and the given instalments; returns its creditor.</summary>
-    Private Shared Function NovoPrecatorio(n As Navegador, numero As String, ParamArray doctos() As String) As String
+    Public Shared Function NovoPrecatorio(n As Navegador, numero As String, ParamArray doctos() As String) As String
         Dim credor = AbrirComParte(n)
         AdicionarCredor(n, credor)
         For i = 0 To doctos.Length - 1

@@ -67,12 +67,12 @@ Public Class ProcessoAdministrativoTestes
     End Function
 
     ''' <summary>Grid row (tr) that shows the text in a cell.</summary>
-    Private Shared Function Linha(pagina As String, texto As String) As String
+    Public Shared Function Linha(pagina As String, texto As String) As String
         Return Regex.Match(pagina, "<tr[^>]*>(?:(?!</tr>).)*<td>" & Regex.Escape(texto) & "</td>(?:(?!</tr>).)*</tr>", RegexOptions.Singleline).Value
     End Function
 
     ''' <summary>Clicks the command link (Despachar, Alterar, Andamento, Auditoria...) of the row that shows the text.</summary>
-    Private Shared Function Comando(n As Navegador, texto As String, link As String) As String
+    Public Shared Function Comando(n As Navegador, texto As String, link As String) As String
         Dim alvo = Regex.Match(Linha(n.Pagina, texto), "__doPostBack\(&#39;([^&]+)&#39;[^>]*>" & link & "<").Groups(1).Value
         Assert.NotEqual("", alvo)
         Return Postar(n, alvo)
@@ -84,7 +84,7 @@ Public Class ProcessoAdministrativoTestes
         Return n.Abrir(New Uri(n.Endereco, url).ToString())
     End Function
 
-    Private Shared Function Pesquisar(n As Navegador, numero As String) As String
+    Public Shared Function Pesquisar(n As Navegador, numero As String) As String
         Return Postar(n, "lkbPesquisar", New Dictionary(Of String, String) From {{"txtPesquisa", numero}})
     End Function
 

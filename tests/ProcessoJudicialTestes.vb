@@ -19,7 +19,7 @@ Public Class ProcessoJudicialTestes
     End Function
 
     ''' <summary>Posts the page as a LinkButton or an AutoPostBack control does, with the fields given in pairs.</summary>
-    Private Shared Function Evento(n As Navegador, alvo As String, ParamArray campos() As String) As String
+    Public Shared Function Evento(n As Navegador, alvo As String, ParamArray campos() As String) As String
         Dim valores As New Dictionary(Of String, String) From {{"__EVENTTARGET", alvo}, {"__EVENTARGUMENT", ""}}
         For i As Integer = 0 To campos.Length - 2 Step 2
             valores(campos(i)) = campos(i + 1)
@@ -28,12 +28,12 @@ Public Class ProcessoJudicialTestes
     End Function
 
     ''' <summary>Grid row (tr) that shows the text.</summary>
-    Private Shared Function Linha(pagina As String, texto As String) As String
+    Public Shared Function Linha(pagina As String, texto As String) As String
         Return Regex.Match(WebUtility.HtmlDecode(pagina), "<tr[^>]*>(?:(?!</tr>).)*>" & Regex.Escape(texto) & "<(?:(?!</tr>).)*</tr>", RegexOptions.Singleline).Value
     End Function
 
     ''' <summary>Clicks the command link of the grid row that shows the text.</summary>
-    Private Shared Function Comando(n As Navegador, textoLinha As String, link As String) As String
+    Public Shared Function Comando(n As Navegador, textoLinha As String, link As String) As String
         Dim alvo = Regex.Match(Linha(n.Pagina, textoLinha), "__doPostBack\('([^']+)'[^>]*>" & link & "<").Groups(1).Value
         Assert.NotEqual("", alvo)
         Return Evento(n, alvo)
@@ -44,11 +44,11 @@ Public Class ProcessoJudicialTestes
         Return WebUtility.HtmlDecode(Regex.Match(pagina, "<select[^>]*name=""" & nome & """[^>]*>(.*?)</select>", RegexOptions.Singleline).Groups(1).Value)
     End Function
 
-    Private Shared Function Mensagem(pagina As String) As String
+    Public Shared Function Mensagem(pagina As String) As String
         Return WebUtility.HtmlDecode(Regex.Match(pagina, "id=""lblMsg""[^>]*>([^<]*)<").Groups(1).Value)
     End Function
 
-    Private Shared Sub AbrirProcJudicial(n As Navegador)
+    Public Shared Sub AbrirProcJudicial(n As Navegador)
         n.Abrir("Processos.aspx")
         n.ClicarImagem("btnJudicial")
     End Sub
@@ -120,7 +120,7 @@ Public Class ProcessoJudicialTestes
     End Function
 
     ''' <summary>The value CLSSCPE.Criptografia puts in URLs (AES with the site's key), for links no page offers.</summary>
-    Private Shared Function Cifrar(valor As String) As String
+    Public Shared Function Cifrar(valor As String) As String
         Dim config = IO.File.ReadAllText(IO.Path.Combine(Environment.GetEnvironmentVariable("SITE_PASTA"), "Web.config"))
         Using aes As Aes = Aes.Create()
             aes.Key = SHA256.HashData(Encoding.UTF8.GetBytes(Regex.Match(config, "key=""ChaveURL"" value=""([^""]*)""").Groups(1).Value))

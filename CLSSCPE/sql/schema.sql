@@ -32,7 +32,8 @@ CREATE TABLE TbUsuarioJU (
     Secretaria VARCHAR(100) NOT NULL DEFAULT '',
     Ativar VARCHAR(3) NOT NULL DEFAULT 'SIM',
     UsuarioAssessor VARCHAR(3) NOT NULL DEFAULT 'NÃO',
-    Cartorio VARCHAR(3) NOT NULL DEFAULT 'NÃO'
+    Cartorio VARCHAR(3) NOT NULL DEFAULT 'NÃO',
+    ReceberOutros VARCHAR(3) NOT NULL DEFAULT 'NÃO'
 );
 
 CREATE TABLE TbAuditoriaJU (
@@ -383,4 +384,119 @@ CREATE TABLE TbParcelaPrecatorioJU (
 CREATE TABLE TbMoedaJU (
     IDMoeda INT IDENTITY(1,1) PRIMARY KEY,
     TipoMoeda VARCHAR(20) NOT NULL DEFAULT ''
+);
+
+-- Phases (andamentos) of a judicial process: the text (Providencia), the deadline in days and its
+-- date, whether an alert was asked for, and the date of the phase (DataHoraEnvio).
+CREATE TABLE TbFasesJU (
+    IDFase INT IDENTITY(1,1) PRIMARY KEY,
+    IDProcessoJ INT NOT NULL,
+    IDUsuario INT NOT NULL,
+    Providencia VARCHAR(2000) NOT NULL DEFAULT '',
+    PrazoDias INT NOT NULL DEFAULT 0,
+    PrazoData DATETIME,
+    ExpAviso VARCHAR(3) NOT NULL DEFAULT 'NÃO',
+    Email VARCHAR(3) NOT NULL DEFAULT 'NÃO',
+    DataHoraEnvio DATETIME
+);
+
+-- Court publications linked to a judicial process (IDProcessoJ; Numero = the process number as
+-- published): the publication date (Data), when it was registered (DataCadastrado), its text (Teor),
+-- and whether it was read (Lida 'NÃO' until read, by IDUsuarioLeitura at DataHoraLeitura).
+CREATE TABLE TbPublicacaoJU (
+    IDPublicacao INT IDENTITY(1,1) PRIMARY KEY,
+    IDPrefeitura INT NOT NULL,
+    IDProcessoJ INT NOT NULL DEFAULT 0,
+    Numero VARCHAR(50) NOT NULL DEFAULT '',
+    Data DATETIME,
+    DataCadastrado DATETIME,
+    Teor VARCHAR(8000) NOT NULL DEFAULT '',
+    Lida VARCHAR(3) NOT NULL DEFAULT 'NÃO',
+    IDUsuarioLeitura INT NOT NULL DEFAULT 0,
+    DataHoraLeitura DATETIME
+);
+
+CREATE TABLE TbMensagemJU (
+    IDMensagem INT IDENTITY(1,1) PRIMARY KEY,
+    IDPrefeitura INT NOT NULL,
+    IDRemetente INT NOT NULL,
+    IDDestinatario INT NOT NULL,
+    Assunto VARCHAR(200) NOT NULL DEFAULT '',
+    Mensagem VARCHAR(4000) NOT NULL DEFAULT '',
+    DataEnvio DATETIME,
+    Status VARCHAR(10) NOT NULL DEFAULT 'NÃO LIDA'
+);
+
+CREATE TABLE TbAgendaJU (
+    IDAgenda INT IDENTITY(1,1) PRIMARY KEY,
+    IDUsuario INT NOT NULL,
+    Assunto VARCHAR(200) NOT NULL DEFAULT '',
+    Referencia VARCHAR(200) NOT NULL DEFAULT '',
+    Providencia VARCHAR(500) NOT NULL DEFAULT '',
+    DataHora DATETIME
+);
+
+-- Dispatches of administrative processes to the cartório (Recebido 'NÃO' until a cartório user
+-- receives them) and the cartório's returns to the user holding the process (Recebido 'NÃO' until
+-- that user receives it).
+CREATE TABLE TbRemessaCartorioJU (
+    IDRemessaCartorio INT IDENTITY(1,1) PRIMARY KEY,
+    IDProcessoA INT NOT NULL,
+    IDUsuario INT NOT NULL,
+    DataHoraEnvio DATETIME NOT NULL,
+    Recebido VARCHAR(3) NOT NULL DEFAULT 'NÃO',
+    IDUsuarioCartorio INT NOT NULL DEFAULT 0,
+    DataHoraRecebimento DATETIME
+);
+
+CREATE TABLE TbCartorioDevolveJU (
+    IDDevolve INT IDENTITY(1,1) PRIMARY KEY,
+    IDProcessoA INT NOT NULL,
+    IDUsuario INT NOT NULL,
+    DataHora DATETIME NOT NULL,
+    Recebido VARCHAR(3) NOT NULL DEFAULT 'NÃO'
+);
+
+-- Deadline-extension requests: the user holding an administrative process asks for more days on
+-- the deadline of the dispatch (IDRemessa) that brought it to him; a supervisor authorizes them
+-- (Status 'AUTORIZADA', possibly with other days, moving that dispatch's deadline) or refuses them
+-- ('RECUSADA'), with a note (Obs).
+CREATE TABLE TbSolicitacaoJU (
+    IDSolicitacao INT IDENTITY(1,1) PRIMARY KEY,
+    IDPrefeitura INT NOT NULL,
+    IDProcessoA INT NOT NULL,
+    IDRemessa INT NOT NULL,
+    IDUsuario INT NOT NULL,
+    DataHora DATETIME NOT NULL,
+    Motivo VARCHAR(1000) NOT NULL DEFAULT '',
+    DiasPrazoAtual INT NOT NULL DEFAULT 0,
+    DataPrazoAtual DATETIME,
+    DiasNovoPrazo INT NOT NULL DEFAULT 0,
+    DataNovoPrazo DATETIME,
+    Status VARCHAR(10) NOT NULL DEFAULT 'PENDENTE',
+    Obs VARCHAR(1000) NOT NULL DEFAULT ''
+);
+
+-- Publications imported from the publications service (Consultas/ArquivoPublicacoes): one row per
+-- publication (CodPublicacao/AnoPublicacao as the service numbers it), its day (DataPublicacao), the
+-- process number as published (NumeroProcesso), the diário, órgão and vara, its text (Teor), the
+-- note users add (Observacao), whether it was read (Lida), and the judicial process it is linked to
+-- (IDProcessoJ, 0 = none) with the TbPublicacaoJU row that link created (IDPublicacao, 0 = none).
+CREATE TABLE TbDetalhesArquivoPublicacaoJU (
+    IDDetalhe INT IDENTITY(1,1) PRIMARY KEY,
+    IDPrefeitura INT NOT NULL,
+    CodPublicacao INT NOT NULL,
+    AnoPublicacao INT NOT NULL,
+    DataPublicacao DATETIME NOT NULL,
+    NumeroProcesso VARCHAR(50) NOT NULL DEFAULT '',
+    Diario VARCHAR(200) NOT NULL DEFAULT '',
+    Orgao VARCHAR(200) NOT NULL DEFAULT '',
+    Vara VARCHAR(200) NOT NULL DEFAULT '',
+    Cidade VARCHAR(100) NOT NULL DEFAULT '',
+    Teor VARCHAR(8000) NOT NULL DEFAULT '',
+    Observacao VARCHAR(2000) NOT NULL DEFAULT '',
+    Lida VARCHAR(3) NOT NULL DEFAULT 'NÃO',
+    IDProcessoJ INT NOT NULL DEFAULT 0,
+    IDPublicacao INT NOT NULL DEFAULT 0,
+    DataImportacao DATETIME NOT NULL
 );

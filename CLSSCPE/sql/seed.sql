@@ -44,3 +44,11 @@ INSERT INTO TbProvidenciaJU (IDPrefeitura, Providencia) VALUES (1, 'PARA ARQUIVA
 INSERT INTO TbMoedaJU (TipoMoeda) VALUES ('R$');
 INSERT INTO TbMoedaJU (TipoMoeda) VALUES ('UFESP');
 INSERT INTO TbMoedaJU (TipoMoeda) VALUES ('UFIR');
+
+-- A cartório user (TbUsuarioJU.Cartorio 'SIM'): only such a user may return processes in a batch
+-- from the cartório search (LocalFisico/CartorioPesquisar).
+INSERT INTO TbUsuarioJU (IDPrefeitura, Perfil, Login, Senha, Nome, Secretaria, Ativar, Cartorio)
+VALUES (1, 'Nível 2', 'cartorio', 'cartorio123', 'USUÁRIO DO CARTÓRIO', 'SECRETARIA DOS NEGÓCIOS JURÍDICOS', 'SIM', 'SIM');
+
+-- The Supervisor may send and receive on behalf of the other users (no screen sets this permission).
+UPDATE TbUsuarioJU SET ReceberOutros = 'SIM' WHERE Login = 'supervisor';

@@ -16,7 +16,8 @@ Public NotInheritable Class TSql
     ' Text columns compare without regard to case, as on SQL Server.
     Private Shared ReadOnly ColunaTexto As New Regex("\b(N?VARCHAR|N?CHAR)\s*\(\s*(\d+|MAX)\s*\)", RegexOptions.IgnoreCase)
 
-    Private Shared ReadOnly Simbolo As New Regex("'(?:[^']|'')*'|\s+|[#@]?\w+|<>|<=|>=|\|\||.", RegexOptions.Singleline)
+    ' A -- comment is one symbol, so an apostrophe in it opens no literal.
+    Private Shared ReadOnly Simbolo As New Regex("--[^\n]*|'(?:[^']|'')*'|\s+|[#@]?\w+|<>|<=|>=|\|\||.", RegexOptions.Singleline)
 
     Private Shared Function Regra(padrao As String, troca As String) As KeyValuePair(Of Regex, String)
         Return New KeyValuePair(Of Regex, String)(New Regex(padrao, RegexOptions.IgnoreCase), troca)
@@ -40,7 +41,7 @@ Public NotInheritable Class TSql
             If Literal(t(i)) Then t(i) = DataComparada(t, i)
         Next
         Dim saida As New StringBuilder
-        For Each parte In Regex.Split(String.Concat(t), "('(?:[^']|'')*')")
+        For Each parte In Regex.Split(String.Concat(t), "(--[^\n]*|'(?:[^']|'')*')")
             If Not Literal(parte) Then
                 For Each r In Regras
                     parte = r.Key.Replace(parte, r.Value)

@@ -1,0 +1,25 @@
+''' <summary>Judicial report rows; IDProcessoA is the administrative process the judicial one names (NULL when none).</summary>
+Public Class DsRelatorioProcJudic
+    Inherits DataSet
+
+    Public ReadOnly TbProcessoJJU As New TbProcessoJJUDataTable
+
+    Public Sub New()
+        Tables.Add(TbProcessoJJU)
+    End Sub
+
+    Public Class TbProcessoJJUDataTable
+        Inherits TabelaTipada(Of TbProcessoJJURow)
+        Public Sub New()
+            MyBase.New("TbProcessoJJU", "IDProcessoJ", GetType(Integer), "Numero", GetType(String), "DataDistribuicao", GetType(Date),
+                       "Assunto", GetType(String), "NomeForum", GetType(String), "PrefeituraComo", GetType(String), "IDProcessoA", GetType(Integer))
+        End Sub
+    End Class
+
+    Public Class TbProcessoJJURow
+        Inherits LinhaTipada
+        Public Sub New(builder As DataRowBuilder)
+            MyBase.New(builder)
+        End Sub
+    End Class
+End Class
