@@ -45,4 +45,13 @@ Public Class Auditoria
         Return ds
     End Function
 
+    ''' <summary>The actions the user did in the period (NovoRelat12). ordem: 2 newest first, otherwise oldest first.</summary>
+    Public Function ListarAcoesEfetuadas(ByVal idPrefeitura As Integer, ByVal idUsuario As Integer, ByVal dataInicio As String, ByVal dataFim As String, ByVal ordem As Integer) As DsAcoes
+        Dim ds As New DsAcoes
+        banco.Preencher(ds.TbAuditoriaJU, "SELECT DataHora, Acao FROM TbAuditoriaJU WHERE IDPrefeitura = @pref AND IDUsuario = @user AND DataHora >= @ini AND DataHora < @fim " &
+                        "ORDER BY DataHora" & If(ordem = 2, " DESC", ""),
+                        "@pref", idPrefeitura, "@user", idUsuario, "@ini", BancoDados.Data(dataInicio), "@fim", CDate(BancoDados.Data(dataFim)).AddDays(1))
+        Return ds
+    End Function
+
 End Class

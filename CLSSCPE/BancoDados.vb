@@ -7,9 +7,13 @@ Imports System.Globalization
 ''' </summary>
 Public Class BancoDados
 
+    Private Function Fabrica() As DbProviderFactory
+        Return DbProviderFactories.GetFactory(ConfigurationManager.ConnectionStrings("SCPE").ProviderName)
+    End Function
+
     Public Function AbrirConexao() As DbConnection
         Dim config As ConnectionStringSettings = ConfigurationManager.ConnectionStrings("SCPE")
-        Dim conexao As DbConnection = DbProviderFactories.GetFactory(config.ProviderName).CreateConnection()
+        Dim conexao As DbConnection = Fabrica().CreateConnection()
         conexao.ConnectionString = config.ConnectionString
         conexao.Open()
         Return conexao
@@ -30,10 +34,10 @@ Public Class BancoDados
     ''' <summary>Fills the table (of a typed DataSet or not) with the rows of the query.</summary>
     Public Sub Preencher(tabela As DataTable, sql As String, ParamArray parametros() As Object)
         Using conexao As DbConnection = AbrirConexao(), comando As DbCommand = CriarComando(conexao, sql, parametros)
-            Using leitor As DbDataReader = comando.ExecuteReader()
-                tabela.BeginLoadData()
-                tabela.Load(leitor, LoadOption.OverwriteChanges)
-                tabela.EndLoadData()
+            ' A data adapter adds no key of its own, so rows that repeat an id (joins, unions) load as they come.
+            Using adaptador As DbDataAdapter = Fabrica().CreateDataAdapter()
+                adaptador.SelectCommand = comando
+                adaptador.Fill(tabela)
             End Using
         End Using
     End Sub

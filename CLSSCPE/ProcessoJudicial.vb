@@ -305,4 +305,9 @@ Public Class ProcessoJudicial
         Return RelatorioProcJudic(idPrefeitura, ret, "j.NomeForum = @forum", "@forum", nomeForum)
     End Function
 
+    ''' <summary>Toggles the process's status (Arquivado SIM / NÃO), from NovoRelat2.</summary>
+    Public Sub AlterarStatusProcessoJudicial(ByVal idProcessoJ As Integer)
+        banco.Executar("UPDATE TbProcessoJJU SET Arquivado = CASE WHEN Arquivado = 'SIM' THEN 'NÃO' ELSE 'SIM' END WHERE IDProcessoJ = @id", "@id", idProcessoJ)
+    End Sub
+
 End Class

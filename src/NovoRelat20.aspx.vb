@@ -85,8 +85,8 @@ Public Class NovoRelat20
             DataGrid1.DataBind()
 
             ' The total is the sum of the Qtdade column across advisors, not the number of grid
-            ' rows.
-            lblTotal.Text = "Total  de processos : " & FormatNumber(ds.TbProcessoJJU.Compute("SUM(Qtdade)", ""), 0)
+            ' rows; with no rows the sum is DBNull, read as 0.
+            lblTotal.Text = "Total  de processos : " & FormatNumber(Val(ds.TbProcessoJJU.Compute("SUM(Qtdade)", "").ToString), 0)
 
             lblDataHora.Text = Date.Now.ToString
 

@@ -4,14 +4,14 @@
 ''' </summary>
 Public Class CartorioTestes
 
-    Private Shared Function ComoCartorio() As Navegador
+    Public Shared Function ComoCartorio() As Navegador
         Dim n As New Navegador
         n.Entrar("cartorio", "cartorio123")
         Return n
     End Function
 
     ''' <summary>A new process of the supervisor, dispatched by him to the cartório; returns its number.</summary>
-    Private Shared Function EnviarAoCartorio() As String
+    Public Shared Function EnviarAoCartorio() As String
         Dim n = Navegador.ComoSupervisor()
         Dim numero = ProcessoAdministrativoTestes.CriarProcesso(n).Numero
         n.Abrir("Remessas.aspx")
@@ -22,13 +22,13 @@ Public Class CartorioTestes
     End Function
 
     ''' <summary>Opens a page of the Local Físico menu.</summary>
-    Private Shared Function Abrir(n As Navegador, botao As String) As String
+    Public Shared Function Abrir(n As Navegador, botao As String) As String
         n.Abrir("LocalFisico.aspx")
         Return n.ClicarImagem(botao)
     End Function
 
     ''' <summary>The checkbox (ckItem) fields of the rows that show these numbers, checked.</summary>
-    Private Shared Function Marcar(pagina As String, ParamArray numeros() As String) As Dictionary(Of String, String)
+    Public Shared Function Marcar(pagina As String, ParamArray numeros() As String) As Dictionary(Of String, String)
         Dim campos As New Dictionary(Of String, String)
         For Each numero In numeros
             Dim caixa = Regex.Match(ProcessoAdministrativoTestes.Linha(pagina, numero), "name=""([^""]*ckItem)""").Groups(1).Value
@@ -39,12 +39,12 @@ Public Class CartorioTestes
     End Function
 
     ''' <summary>The cartório user receives the processes (CartorioReceber).</summary>
-    Private Shared Function Receber(n As Navegador, ParamArray numeros() As String) As String
+    Public Shared Function Receber(n As Navegador, ParamArray numeros() As String) As String
         Abrir(n, "btnReceber")
         Return n.ClicarImagem("imgBtReceber", Marcar(n.Pagina, numeros))
     End Function
 
-    Private Shared Function PesquisarNumero(n As Navegador, numero As String) As String
+    Public Shared Function PesquisarNumero(n As Navegador, numero As String) As String
         Return n.ClicarImagem("Imagebutton3", New Dictionary(Of String, String) From {{"txtNumProcesso", numero}})
     End Function
 

@@ -12,7 +12,7 @@ Public Class FaseProcessoJudicialTestes
     End Function
 
     ''' <summary>From Processos.aspx to the phases page of the process (the shared one if no number), by its "Andamentos" link on ProcJudicial.</summary>
-    Private Shared Function AbrirFases(n As Navegador, Optional numero As String = Nothing) As String
+    Public Shared Function AbrirFases(n As Navegador, Optional numero As String = Nothing) As String
         numero = If(numero, Processo.Value("Numero"))
         ProcessoJudicialTestes.AbrirProcJudicial(n)
         ProcessoJudicialTestes.Evento(n, "lkbPesquisar", "txtPesquisa", numero)
@@ -30,14 +30,14 @@ Public Class FaseProcessoJudicialTestes
     End Function
 
     ''' <summary>Opens the pop-up whose window.open script the last answer wrote; n moves to it.</summary>
-    Private Shared Function Janela(n As Navegador, caminho As String) As String
+    Public Shared Function Janela(n As Navegador, caminho As String) As String
         n.Abrir(New Uri(n.Endereco, Regex.Match(n.Pagina, "window\.open\('([^']+)'").Groups(1).Value).AbsoluteUri)
         Assert.EndsWith(caminho, n.Endereco.AbsolutePath)
         Return n.Pagina
     End Function
 
     ''' <summary>Fills the new phase form and clicks Incluir; e-mail "SIM" first picks the e-mail option, which shows the user's address.</summary>
-    Private Shared Function Incluir(n As Navegador, andamento As String, Optional sms As String = "NÃO", Optional email As String = "NÃO",
+    Public Shared Function Incluir(n As Navegador, andamento As String, Optional sms As String = "NÃO", Optional email As String = "NÃO",
                                     Optional data As String = "10/03/2025", Optional prazo As String = "5") As String
         If email = "SIM" Then ProcessoJudicialTestes.Evento(n, "ddlEmail", "ddlEmail", "SIM")
         Return ProcessoJudicialTestes.Mensagem(n.ClicarImagem("ImageButton1", New Dictionary(Of String, String) From {

@@ -138,7 +138,7 @@ Public Class ParteAdvogadoTestes
     Public Sub AdvogadosListaPesquisaEImprime()
         Dim n = Navegador.ComoSupervisor()
         AbrirAdvogados(n)
-        Dim nome = NomeUnico("Lista Advogado")
+        Dim nome = NomeUnico("0 Lista Advogado")
         IncluirAdvogado(n, nome)
         Dim total = Regex.Match(n.Abrir("Cadastros/CadAdvogado.aspx?lk=1"), "id=""lblTotal"">([\d.]+)<").Groups(1).Value
         Assert.True(CInt(total.Replace(".", "")) >= 1)

@@ -93,7 +93,7 @@ Public Class ProcessoAdministrativoTestes
         Return AbrirJanela(n)
     End Function
 
-    Private Shared Function Despachar(n As Navegador, numero As String, sms As String, email As String) As String
+    Public Shared Function Despachar(n As Navegador, numero As String, sms As String, email As String) As String
         Comando(n, numero, "Despachar")
         Assert.EndsWith("/Processos/RemessaProcAdmin.aspx", n.Endereco.AbsolutePath)
         Postar(n, "ddlEmail", New Dictionary(Of String, String) From {{"ddlUsuarios", "USUÁRIO NÍVEL 2"}, {"ddlEmail", email}})

@@ -10,7 +10,7 @@ Public Class UsuarioTestes
     End Function
 
     ''' <summary>Fills the add form and clicks Incluir.</summary>
-    Private Shared Function Incluir(n As Navegador, login As String, Optional senha As String = "senha1234") As String
+    Public Shared Function Incluir(n As Navegador, login As String, Optional senha As String = "senha1234") As String
         Return n.ClicarImagem("ImageButton1", New Dictionary(Of String, String) From {
             {"txtNome", "USUARIO " & login}, {"txtCargo", "ANALISTA"}, {"txtRG", "1234567"}, {"txtEndereco", "RUA A"},
             {"txtNum", "10"}, {"txtCEP", "01000-000"}, {"txtBairro", "CENTRO"}, {"txtCidade", "SAO PAULO"}, {"ddlEstado", "RJ"},

@@ -1,0 +1,44 @@
+<%@ Page Language="vb" AutoEventWireup="false" CodeBehind="../NovoRelat17.aspx.vb" Inherits="TELBEVIA.NovoRelat17" %>
+<!DOCTYPE html>
+<html>
+<head runat="server">
+    <title>Controle de Processos - Processos sem Movimentação há mais de 30 Dias</title>
+    <script src="../formatar.js"></script>
+</head>
+<body>
+    <form id="form1" runat="server">
+        <asp:Image ID="imgPrefeitura" runat="server" AlternateText="Prefeitura" />
+        <asp:Image ID="Image1" runat="server" Visible="False" />
+        <h3>Processos Administrativos sem Movimentação há mais de 30 Dias</h3>
+        <p>Usuário: <asp:Label ID="lblLogin" runat="server" /> <asp:Label ID="lblPrefeitura" runat="server" /></p>
+        <table>
+            <tr><td>Com o usuário:</td><td><asp:DropDownList ID="ddlUsuario" runat="server" /></td></tr>
+            <tr><td>Ordenar por:</td>
+                <td><asp:DropDownList ID="ddlOrdenarPor" runat="server"><asp:ListItem Value="1">Número</asp:ListItem><asp:ListItem Value="2">Última movimentação</asp:ListItem><asp:ListItem Value="3">Assunto</asp:ListItem></asp:DropDownList></td></tr>
+            <tr><td></td>
+                <td><asp:ImageButton ID="btnPesquisar" runat="server" ImageUrl="~/Imagens/imagem.png" AlternateText="Pesquisar" /> Pesquisar
+                    <asp:ImageButton ID="btnImprimir" runat="server" ImageUrl="~/Imagens/imagem.png" AlternateText="Imprimir" /> Imprimir
+                    <asp:ImageButton ID="btnFechar" runat="server" ImageUrl="~/Imagens/imagem.png" AlternateText="Fechar" /> Fechar</td></tr>
+        </table>
+        <p><asp:Label ID="lblMsg" runat="server" ForeColor="Red" /></p>
+        <div id="Resumo" runat="server"><asp:Label ID="lblTotal" runat="server" /> - Gerado em <asp:Label ID="lblDataHora" runat="server" /></div>
+        <asp:DataGrid ID="DataGrid1" runat="server" AutoGenerateColumns="False">
+            <Columns>
+                <asp:BoundColumn DataField="IDProcessoA" HeaderText="Código" />
+                <asp:BoundColumn DataField="Numero" HeaderText="Número" />
+                <asp:BoundColumn DataField="Assunto" HeaderText="Assunto" />
+                <asp:BoundColumn DataField="UsuarioAtual" HeaderText="Com o usuário" />
+                <asp:BoundColumn DataField="DataHoraEnvio" HeaderText="Último despacho" DataFormatString="{0:dd/MM/yyyy}" />
+                <asp:BoundColumn DataField="Remetente" HeaderText="Despachado por" />
+                <asp:BoundColumn DataField="Providencia" HeaderText="Providência" />
+                <asp:BoundColumn DataField="Prazo" HeaderText="Prazo (dias)" />
+                <asp:BoundColumn DataField="Recebido" HeaderText="Recebido" />
+                <asp:BoundColumn DataField="DataHoraRecebimento" HeaderText="Recebido em" DataFormatString="{0:dd/MM/yyyy}" />
+                <asp:ButtonColumn CommandName="Edit" Text="Andamento" />
+            </Columns>
+        </asp:DataGrid>
+        <asp:Label ID="lblIDUser" runat="server" Visible="False" />
+        <asp:Label ID="lblIDPrefeitura" runat="server" Visible="False" />
+    </form>
+</body>
+</html>
