@@ -2,7 +2,7 @@
 # Installs the Debian packages the site needs (when missing) and builds it.
 set -e
 raiz=$(cd "$(dirname "$0")/.." && pwd)
-pacotes="mono-fastcgi-server4 nginx-light libmono-sqlite4.0-cil libmono-system-web4.0-cil libgdiplus python3-aiosmtpd"
+pacotes="mono-fastcgi-server4 nginx-light libmono-sqlite4.0-cil libmono-system-web4.0-cil libgdiplus python3-aiosmtpd curl"
 faltam=""
 for p in $pacotes; do
     dpkg-query -W -f='${Status}' "$p" 2>/dev/null | grep -q "install ok installed" || faltam="$faltam $p"
