@@ -50,7 +50,7 @@ Public Class Auditoria
         Dim ds As New DsAcoes
         banco.Preencher(ds.TbAuditoriaJU, "SELECT DataHora, Acao FROM TbAuditoriaJU WHERE IDPrefeitura = @pref AND IDUsuario = @user AND DataHora >= @ini AND DataHora < @fim " &
                         "ORDER BY DataHora" & If(ordem = 2, " DESC", ""),
-                        "@pref", idPrefeitura, "@user", idUsuario, "@ini", BancoDados.Data(dataInicio), "@fim", CDate(BancoDados.Data(dataFim)).AddDays(1))
+                        "@pref", idPrefeitura, "@user", idUsuario, "@ini", BancoDados.Data(dataInicio), "@fim", BancoDados.DiaSeguinte(dataFim))
         Return ds
     End Function
 

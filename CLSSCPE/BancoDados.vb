@@ -77,4 +77,9 @@ Public Class BancoDados
         Return Date.Parse(CStr(valor), New CultureInfo("pt-BR"))
     End Function
 
+    ''' <summary>The day after the date the page passes as text: a period "up to" that date includes the whole day.</summary>
+    Public Shared Function DiaSeguinte(ByVal valor As Object) As Date
+        Return CDate(Data(valor)).AddDays(1)
+    End Function
+
 End Class

@@ -45,7 +45,7 @@ Public Class ImportaPublicacao
     Private Function ListarPorPeriodo(ByVal idPrefeitura As Integer, ByVal dataInicio As String, ByVal dataFim As String, ByVal ordem As String) As DsDetalheArquivo
         Dim ds As New DsDetalheArquivo
         banco.Preencher(ds.TbDetalhesArquivoPublicacaoJU, Consulta & "WHERE IDPrefeitura = @pref AND DataPublicacao >= @ini AND DataPublicacao < @fim ORDER BY " & ordem,
-                        "@pref", idPrefeitura, "@ini", BancoDados.Data(dataInicio), "@fim", CDate(BancoDados.Data(dataFim)).AddDays(1))
+                        "@pref", idPrefeitura, "@ini", BancoDados.Data(dataInicio), "@fim", BancoDados.DiaSeguinte(dataFim))
         Return ds
     End Function
 

@@ -154,11 +154,6 @@ Public Class ProcessoAdministrativo
         Return ds
     End Function
 
-    ''' <summary>The day after the date the page passes as text: periods include their last day.</summary>
-    Private Shared Function FimPeriodoRelatorio(ByVal data As String) As Date
-        Return CDate(BancoDados.Data(data)).AddDays(1)
-    End Function
-
     Public Function ListarDadosRelatorioProcAdmin(ByVal idPrefeitura As Integer, ByVal ordem As Integer) As DsRelatorioProcAdmin
         Return RelatorioProcAdmin("p.IDPrefeitura = @pref", ordem, "@pref", idPrefeitura)
     End Function
@@ -166,13 +161,13 @@ Public Class ProcessoAdministrativo
     ''' <summary>Processes registered in the system within the period.</summary>
     Public Function ListarDadosRelatorioProcAdminPorPeriodo(ByVal idPrefeitura As Integer, ByVal dataInicio As String, ByVal dataFim As String, ByVal ordem As Integer) As DsRelatorioProcAdmin
         Return RelatorioProcAdmin("p.IDPrefeitura = @pref AND p.DataHora >= @ini AND p.DataHora < @fim", ordem,
-                                  "@pref", idPrefeitura, "@ini", BancoDados.Data(dataInicio), "@fim", FimPeriodoRelatorio(dataFim))
+                                  "@pref", idPrefeitura, "@ini", BancoDados.Data(dataInicio), "@fim", BancoDados.DiaSeguinte(dataFim))
     End Function
 
     ''' <summary>Processes whose date (autuação) is within the period.</summary>
     Public Function ListarDadosRelatorioProcAdminPorPeriodoAutuado(ByVal idPrefeitura As Integer, ByVal dataInicio As String, ByVal dataFim As String, ByVal ordem As Integer) As DsRelatorioProcAdmin
         Return RelatorioProcAdmin("p.IDPrefeitura = @pref AND p.Data >= @ini AND p.Data < @fim", ordem,
-                                  "@pref", idPrefeitura, "@ini", BancoDados.Data(dataInicio), "@fim", FimPeriodoRelatorio(dataFim))
+                                  "@pref", idPrefeitura, "@ini", BancoDados.Data(dataInicio), "@fim", BancoDados.DiaSeguinte(dataFim))
     End Function
 
     Public Function ListarDadosRelatorioProcAdminPorNumero(ByVal idPrefeitura As Integer, ByVal numero As String) As DsRelatorioProcAdmin
@@ -212,7 +207,7 @@ Public Class ProcessoAdministrativo
                                                                 ByVal idUsuario As Integer, ByVal ordem As Integer, ByVal obs As String) As DsRelatorioProcAdmin
         Return RelatorioProcAdmin("p.IDPrefeitura = (SELECT IDPrefeitura FROM TbUsuarioJU WHERE IDUsuario = @user) AND p.IDAtual = @user AND p.DataHora >= @ini AND p.DataHora < @fim " &
                                   "AND p.Classificacao = @classif AND p.Assunto LIKE @assunto AND p.Obs LIKE @obs", ordem,
-                                  "@user", idUsuario, "@ini", BancoDados.Data(dataInicio), "@fim", FimPeriodoRelatorio(dataFim), "@classif", classificacao,
+                                  "@user", idUsuario, "@ini", BancoDados.Data(dataInicio), "@fim", BancoDados.DiaSeguinte(dataFim), "@classif", classificacao,
                                   "@assunto", "%" & assunto & "%", "@obs", "%" & obs & "%")
     End Function
 

@@ -14,7 +14,7 @@ Public Class Publicacao
     Public Function ListarPublicacaoPorData(ByVal data As String) As DsPublicacaoJU
         Dim ds As New DsPublicacaoJU
         banco.Preencher(ds.TbPublicacaoJU, ConsultaPublicacaoProcesso & "WHERE Data >= @ini AND Data < @fim ORDER BY IDPublicacao DESC",
-                        "@ini", BancoDados.Data(data), "@fim", CDate(BancoDados.Data(data)).AddDays(1))
+                        "@ini", BancoDados.Data(data), "@fim", BancoDados.DiaSeguinte(data))
         Return ds
     End Function
 

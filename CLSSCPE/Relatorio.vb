@@ -8,7 +8,7 @@ Public Class Relatorio
         banco.Preencher(ds.TbAuditoriaJU, "SELECT a.DataHora, u.Login, a.Acao, ISNULL(s.Tipo, '') AS Tipo, ISNULL(s.IDProcesso, 0) AS IDProcesso, ISNULL(s.Numero, '') AS Numero " &
                         "FROM TbAuditoriaJU a INNER JOIN TbUsuarioJU u ON u.IDUsuario = a.IDUsuario LEFT JOIN TbEnvioSMSJU s ON s.IDAuditoria = a.IDAuditoria " &
                         "WHERE a.IDPrefeitura = @pref AND a.Acao LIKE @acao AND a.DataHora >= @ini AND a.DataHora < @fim ORDER BY a.DataHora",
-                        "@pref", idPrefeitura, "@acao", "SISTEMA ENVIOU SMS%", "@ini", BancoDados.Data(dataInicio), "@fim", CDate(BancoDados.Data(dataFim)).AddDays(1))
+                        "@pref", idPrefeitura, "@acao", "SISTEMA ENVIOU SMS%", "@ini", BancoDados.Data(dataInicio), "@fim", BancoDados.DiaSeguinte(dataFim))
         Return ds
     End Function
 
@@ -52,7 +52,7 @@ Public Class Relatorio
                         "c.Destinatario, u.Login AS Usuario FROM TbCorrespondenciaJU c LEFT JOIN TbParteJU t ON t.IDParte = c.IDRemetente " &
                         "INNER JOIN TbUsuarioJU u ON u.IDUsuario = c.IDUsuario WHERE c.IDPrefeitura = @pref AND (@user = 0 OR c.IDUsuario = @user) " &
                         "AND c.Data >= @ini AND c.Data < @fim ORDER BY " & ordenacao,
-                        "@pref", idPrefeitura, "@user", idUsuario, "@ini", BancoDados.Data(dataInicio), "@fim", CDate(BancoDados.Data(dataFim)).AddDays(1))
+                        "@pref", idPrefeitura, "@user", idUsuario, "@ini", BancoDados.Data(dataInicio), "@fim", BancoDados.DiaSeguinte(dataFim))
         Return ds
     End Function
 
@@ -84,7 +84,7 @@ Public Class Relatorio
         banco.Preencher(ds.TbProcessoJJU, "SELECT j.IDProcessoJ, j.Numero, f.PrazoData, f.PrazoDias, f.Providencia, u.Login, j.Assunto, j.Classificacao " &
                         "FROM TbFasesJU f INNER JOIN TbProcessoJJU j ON j.IDProcessoJ = f.IDProcessoJ INNER JOIN TbUsuarioJU u ON u.IDUsuario = f.IDUsuario " &
                         "WHERE j.IDPrefeitura = @pref AND f.PrazoData >= @ini AND f.PrazoData < @fim ORDER BY " & ordenacao,
-                        "@pref", idPrefeitura, "@ini", BancoDados.Data(dataInicio), "@fim", CDate(BancoDados.Data(dataFim)).AddDays(1))
+                        "@pref", idPrefeitura, "@ini", BancoDados.Data(dataInicio), "@fim", BancoDados.DiaSeguinte(dataFim))
         Return ds
     End Function
 
@@ -178,7 +178,7 @@ Public Class Relatorio
         Dim ordenacao As String = "CAST(p.Numero AS INT)"
         If ordem = "2" Then ordenacao = "r.DataHoraEnvio"
         If ordem = "3" Then ordenacao = "d.Login, r.DataHoraEnvio"
-        banco.Preencher(ds.TbProcessoAJU, "SELECT p.IDProcessoA, r.IDRemessa, p.Numero, p.Data, p.Assunto, o.Login AS Remetente, d.Login AS Destinatario, r.DataHoraEnvio, " &
+        banco.Preencher(ds.TbProcessoAJU, "SELECT p.IDProcessoA, p.Numero, p.Data, p.Assunto, o.Login AS Remetente, d.Login AS Destinatario, r.DataHoraEnvio, " &
                         "r.Providencia, r.Prazo FROM TbRemessaAJU r INNER JOIN TbProcessoAJU p ON p.IDProcessoA = r.IDProcessoA " &
                         "INNER JOIN TbUsuarioJU o ON o.IDUsuario = r.IDOrigem INNER JOIN TbUsuarioJU d ON d.IDUsuario = r.IDDestino " &
                         "WHERE p.IDPrefeitura = @pref AND r.Recebido = 'NÃO' AND (@login = 'TODOS' OR d.Login = @login) ORDER BY " & ordenacao,
@@ -189,7 +189,6 @@ Public Class Relatorio
     ''' <summary>
     ''' Administrative processes (by interested party; arquivoInterno "TODOS"/"SIM"/"NÃO") and judicial ones (by plaintiff or
     ''' defendant; arquivado "TODOS"/"SIM"/"NÃO") whose party name contains the text. ordem: 1 number, 2 party, 3 type.
-    ''' The ids of both kinds may repeat, so they are read as values (CAST), not as a key of the table.
     ''' </summary>
     Public Function ListarRelatorioProcessoAdmineJudicialPorParte(ByVal idPrefeitura As String, ByVal nomeParte As String, ByVal arquivado As String,
                                                                   ByVal arquivoInterno As String, ByVal ordem As String) As DsRelatorio1
@@ -197,10 +196,10 @@ Public Class Relatorio
         Dim ordenacao As String = "Numero"
         If ordem = "2" Then ordenacao = "Interessado, Numero"
         If ordem = "3" Then ordenacao = "Tipo, Numero"
-        banco.Preencher(ds.TbProcessoAJU, "SELECT DISTINCT CAST(p.IDProcessoA AS INT) AS IDProcessoA, 'ADMINISTRATIVO' AS Tipo, p.Numero AS Numero, CONVERT(varchar, p.Data, 3) AS Data, t.Nome AS Interessado, p.Assunto " &
+        banco.Preencher(ds.TbProcessoAJU, "SELECT DISTINCT p.IDProcessoA, 'ADMINISTRATIVO' AS Tipo, p.Numero AS Numero, CONVERT(varchar, p.Data, 3) AS Data, t.Nome AS Interessado, p.Assunto " &
                         "FROM TbProcessoAJU p INNER JOIN TbInteressadoJU i ON i.IDProcessoA = p.IDProcessoA INNER JOIN TbParteJU t ON t.IDParte = i.IDParte " &
                         "WHERE p.IDPrefeitura = @pref AND t.Nome LIKE @nome AND (@interno = 'TODOS' OR p.ArqInterno = @interno) UNION ALL " &
-                        "SELECT DISTINCT CAST(j.IDProcessoJ AS INT), 'JUDICIAL', j.Numero, CONVERT(varchar, j.DataDistribuicao, 3), t.Nome, j.Assunto FROM TbProcessoJJU j " &
+                        "SELECT DISTINCT j.IDProcessoJ, 'JUDICIAL', j.Numero, CONVERT(varchar, j.DataDistribuicao, 3), t.Nome, j.Assunto FROM TbProcessoJJU j " &
                         "INNER JOIN (SELECT IDProcessoJ, IDParte FROM TbRequerenteJU UNION SELECT IDProcessoJ, IDParte FROM TbRequeridoJU) pt ON pt.IDProcessoJ = j.IDProcessoJ " &
                         "INNER JOIN TbParteJU t ON t.IDParte = pt.IDParte WHERE j.IDPrefeitura = @pref AND t.Nome LIKE @nome AND (@arquivado = 'TODOS' OR j.Arquivado = @arquivado) " &
                         "ORDER BY " & ordenacao,
@@ -210,16 +209,16 @@ Public Class Relatorio
 
     ''' <summary>
     ''' Administrative processes held by, and judicial ones registered by, a user whose name or login contains the text.
-    ''' ordem: 1 number, 2 user, 3 type. The ids are read as values, as in the list by party.
+    ''' ordem: 1 number, 2 user, 3 type.
     ''' </summary>
     Public Function ListarRelatorioProcessoAdmineJudicialPorUsuario(ByVal idPrefeitura As Integer, ByVal texto As String, ByVal ordem As Integer) As DsRelatorio1
         Dim ds As New DsRelatorio1
         Dim ordenacao As String = "Numero"
         If ordem = 2 Then ordenacao = "UsuarioAtual, Numero"
         If ordem = 3 Then ordenacao = "Tipo, Numero"
-        banco.Preencher(ds.TbProcessoAJU, "SELECT CAST(p.IDProcessoA AS INT) AS IDProcessoA, 'ADMINISTRATIVO' AS Tipo, p.Numero AS Numero, CONVERT(varchar, p.Data, 3) AS Data, p.Assunto, u.Login AS UsuarioAtual " &
+        banco.Preencher(ds.TbProcessoAJU, "SELECT p.IDProcessoA, 'ADMINISTRATIVO' AS Tipo, p.Numero AS Numero, CONVERT(varchar, p.Data, 3) AS Data, p.Assunto, u.Login AS UsuarioAtual " &
                         "FROM TbProcessoAJU p INNER JOIN TbUsuarioJU u ON u.IDUsuario = p.IDAtual WHERE p.IDPrefeitura = @pref AND (u.Nome LIKE @texto OR u.Login LIKE @texto) " &
-                        "UNION ALL SELECT CAST(j.IDProcessoJ AS INT), 'JUDICIAL', j.Numero, CONVERT(varchar, j.DataDistribuicao, 3), j.Assunto, u.Login FROM TbProcessoJJU j " &
+                        "UNION ALL SELECT j.IDProcessoJ, 'JUDICIAL', j.Numero, CONVERT(varchar, j.DataDistribuicao, 3), j.Assunto, u.Login FROM TbProcessoJJU j " &
                         "INNER JOIN TbUsuarioJU u ON u.IDUsuario = j.IDUsuario WHERE j.IDPrefeitura = @pref AND (u.Nome LIKE @texto OR u.Login LIKE @texto) " &
                         "ORDER BY " & ordenacao, "@pref", idPrefeitura, "@texto", "%" & texto & "%")
         Return ds
