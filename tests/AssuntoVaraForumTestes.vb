@@ -28,7 +28,7 @@ Public Class AssuntoVaraForumTestes
     End Function
 
     Private Shared Function Pesquisar(n As Navegador, texto As String) As String
-        Return n.Enviar(New Dictionary(Of String, String) From {{"txtPesquisa", texto}, {"__EVENTTARGET", "lkbPesquisar"}, {"__EVENTARGUMENT", ""}})
+        Return n.Postar("lkbPesquisar", New Dictionary(Of String, String) From {{"txtPesquisa", texto}})
     End Function
 
     ''' <summary>The grid row showing the name (HTML decoded), or "" when the grid has none.</summary>
@@ -40,7 +40,7 @@ Public Class AssuntoVaraForumTestes
     Private Shared Function Comando(n As Navegador, nome As String, link As String) As String
         Dim alvo = Regex.Match(Linha(n.Pagina, nome), "__doPostBack\('([^']+)'[^>]*>" & link & "<").Groups(1).Value
         Assert.NotEqual("", alvo)
-        Return n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", alvo}, {"__EVENTARGUMENT", ""}})
+        Return n.Postar(alvo)
     End Function
 
     <Theory>

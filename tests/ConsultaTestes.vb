@@ -49,7 +49,7 @@ Public Class ConsultaTestes
     Private Shared Function AbrirPopup(n As Navegador, texto As String, link As String) As String
         Dim alvo = Regex.Match(Linha(n.Pagina, texto), "__doPostBack\('([^']+)'[^>]*>" & link & "<").Groups(1).Value
         Assert.NotEqual("", alvo)
-        n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", alvo}, {"__EVENTARGUMENT", ""}})
+        n.Postar(alvo)
         Dim url = Regex.Match(n.Pagina, "window\.open\('([^']+)'").Groups(1).Value
         Assert.NotEqual("", url)
         Return n.Abrir(New Uri(n.Endereco, url).AbsoluteUri)
@@ -182,7 +182,7 @@ Public Class ConsultaTestes
         AbrirRelatorio(n, "btnRelatorioAdmin", "Relatorios.aspx")
         ' ddlOrdenar value → grid column it sorts (number 1, date 2, subject 5); "1" is selected at first.
         For Each ordem In {("2", 2), ("3", 5), ("1", 1)}
-            n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", "ddlOrdenar"}, {"__EVENTARGUMENT", ""}, {"ddlOrdenar", ordem.Item1}})
+            n.Postar("ddlOrdenar", New Dictionary(Of String, String) From {{"ddlOrdenar", ordem.Item1}})
             Dim valores = Regex.Matches(WebUtility.HtmlDecode(n.Pagina), "<tr[^>]*>\s*((?:<td>[^<]*</td>\s*){9})<td><a").
                 Select(Function(m) Regex.Matches(m.Groups(1).Value, "<td>([^<]*)</td>")(ordem.Item2).Groups(1).Value).
                 Select(Function(v) If(ordem.Item2 = 2, Date.ParseExact(v, "dd/MM/yyyy", CultureInfo.InvariantCulture).ToString("yyyyMMdd"), v)).ToList()

@@ -22,13 +22,13 @@ Public Class CorrespondenciaTestes
     Public Shared Function Incluir(n As Navegador, remetente As String, especie As String, interno As String,
                                     Optional numero As String = "", Optional data As String = "05/03/2025", Optional novaEspecie As String = "",
                                     Optional assunto As String = "Pedido de informações") As String
-        n.Enviar(New Dictionary(Of String, String) From {{"ddlEspecie", especie}, {"__EVENTTARGET", "ddlEspecie"}, {"__EVENTARGUMENT", ""}})
-        n.Enviar(New Dictionary(Of String, String) From {{"ddlNovo", interno}, {"__EVENTTARGET", "ddlNovo"}, {"__EVENTARGUMENT", ""}})
+        n.Postar("ddlEspecie", New Dictionary(Of String, String) From {{"ddlEspecie", especie}})
+        n.Postar("ddlNovo", New Dictionary(Of String, String) From {{"ddlNovo", interno}})
         Dim campos As New Dictionary(Of String, String) From {{"txtDataR", "10/03/2025"}, {"txtAssunto", assunto},
             {"txtAutor", "Fulano"}, {"txtDestinatario", "Secretaria"}}
         If novaEspecie <> "" Then campos("txtNovoDocto") = novaEspecie
         If remetente <> "" Then
-            n.Enviar(New Dictionary(Of String, String) From {{"txtPartePesquisada", remetente}, {"__EVENTTARGET", "Linkbutton10"}, {"__EVENTARGUMENT", ""}})
+            n.Postar("Linkbutton10", New Dictionary(Of String, String) From {{"txtPartePesquisada", remetente}})
             campos("lstPesquisados") = remetente
         End If
         If interno <> "SIM" Then
@@ -40,7 +40,7 @@ Public Class CorrespondenciaTestes
 
     ''' <summary>Searches the grid; the answer comes back HTML-decoded (the grid encodes accented letters).</summary>
     Private Shared Function Pesquisar(n As Navegador, tipo As String, texto As String) As String
-        Return System.Net.WebUtility.HtmlDecode(n.Enviar(New Dictionary(Of String, String) From {{"ddlPesquisa", tipo}, {"txtPesq", texto}, {"__EVENTTARGET", "Linkbutton2"}, {"__EVENTARGUMENT", ""}}))
+        Return System.Net.WebUtility.HtmlDecode(n.Postar("Linkbutton2", New Dictionary(Of String, String) From {{"ddlPesquisa", tipo}, {"txtPesq", texto}}))
     End Function
 
     ''' <summary>Grid row (tr) that shows the text.</summary>
@@ -50,9 +50,7 @@ Public Class CorrespondenciaTestes
 
     ''' <summary>Clicks the command link (Despachar, Alterar, Andamento) of the grid row that shows the text.</summary>
     Private Shared Function Comando(n As Navegador, texto As String, acao As String) As String
-        Dim alvo = Regex.Match(Linha(n.Pagina, texto), "__doPostBack\(&#39;([^&]+)&#39;[^>]*>" & acao & "<").Groups(1).Value
-        Assert.NotEqual("", alvo)
-        Return n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", alvo}, {"__EVENTARGUMENT", ""}})
+        Return n.Comando(Linha(n.Pagina, texto), acao)
     End Function
 
     ''' <summary>Dispatches the sender's correspondence to the Nível 2 user with the first providência and 5 days.</summary>
@@ -130,7 +128,7 @@ Public Class CorrespondenciaTestes
         Assert.Contains("id=""lblEspecie"">OFICIO<", n.Pagina)
         Assert.Contains("id=""lblNum"">881<", n.Pagina)
         Assert.Contains("id=""lblAssunto"">PEDIDO DE INFORMAÇÕES<", n.Pagina)
-        n.Enviar(New Dictionary(Of String, String) From {{"txtPrazo", "5"}, {"__EVENTTARGET", "LinkButton1"}, {"__EVENTARGUMENT", ""}})
+        n.Postar("LinkButton1", New Dictionary(Of String, String) From {{"txtPrazo", "5"}})
         Assert.Contains("id=""lblPrazoData"">" & Date.Today.AddDays(5).ToString("dd/MM/yyyy"), n.Pagina)
         n.Abrir("Processos.aspx")
         n.ClicarImagem("btnCorrespondencia")
@@ -181,8 +179,8 @@ Public Class CorrespondenciaTestes
     Public Sub PedeNomeDoRemetenteENumeroEAnoDoProcessoAdmin()
         Dim n = Navegador.ComoSupervisor()
         n.Abrir("Processos/Correspondenc.aspx")
-        Assert.Contains("Favor digite parte do nome do remetente.", n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", "Linkbutton10"}, {"__EVENTARGUMENT", ""}}))
-        n.Enviar(New Dictionary(Of String, String) From {{"ddlProcAdmin", "SIM"}, {"__EVENTTARGET", "ddlProcAdmin"}, {"__EVENTARGUMENT", ""}})
+        Assert.Contains("Favor digite parte do nome do remetente.", n.Postar("Linkbutton10"))
+        n.Postar("ddlProcAdmin", New Dictionary(Of String, String) From {{"ddlProcAdmin", "SIM"}})
         Assert.Matches("name=""txtAnoProcesso""[^>]*onkeypress=""return ValidaCampoNumerico\(event\);""", n.Pagina)
         Assert.Contains("Favor digite o número e ano do processo administrativo.", n.Enviar(New Dictionary(Of String, String) From {
             {"txtNumProcOrigem", "123"}, {"__EVENTTARGET", "LinkButton3"}, {"__EVENTARGUMENT", ""}}))
@@ -205,7 +203,7 @@ Public Class CorrespondenciaTestes
         Incluir(n, remetente, "MEMORANDO", "NÃO", "MEMO-A")
         Pesquisar(n, "4", remetente)
         Comando(n, remetente, "Alterar")
-        n.Enviar(New Dictionary(Of String, String) From {{"ddlNovo", "SIM"}, {"__EVENTTARGET", "ddlNovo"}, {"__EVENTARGUMENT", ""}})
+        n.Postar("ddlNovo", New Dictionary(Of String, String) From {{"ddlNovo", "SIM"}})
         Dim pagina = n.ClicarImagem("ImageButton1")
         Assert.Contains("Favor informe o número do documento corretamente (Só Números).", pagina)
         Assert.DoesNotContain("alterada com sucesso", pagina)

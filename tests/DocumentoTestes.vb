@@ -45,7 +45,7 @@ Public Class DocumentoTestes
     Private Shared Function Alterar(n As Navegador, assunto As String) As String
         Dim alvo = Regex.Match(Linha(n.Pagina, assunto), "__doPostBack\('([^']+)'[^>]*>Alterar<").Groups(1).Value
         Assert.NotEqual("", alvo)
-        Return n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", alvo}, {"__EVENTARGUMENT", ""}})
+        Return n.Postar(alvo)
     End Function
 
     <Theory>

@@ -12,21 +12,21 @@ Public Class MensagemAgendaTestes
     Private Shared Function EnviarMensagem(n As Navegador, assunto As String, ParamArray destinatarios() As String) As String
         n.Abrir("Remessas/Mensagens.aspx")
         For Each nome In destinatarios
-            n.Enviar(New Dictionary(Of String, String) From {{"ddlUsuarios", nome}, {"__EVENTTARGET", "lkbAdicionarRequerente"}, {"__EVENTARGUMENT", ""}})
+            n.Postar("lkbAdicionarRequerente", New Dictionary(Of String, String) From {{"ddlUsuarios", nome}})
         Next
         Return n.ClicarImagem("ImageButton1", New Dictionary(Of String, String) From {{"txtAssunto", assunto}, {"txtMensagem", "Texto de " & assunto}})
     End Function
 
     Private Shared Function Enviadas(n As Navegador) As String
         n.Abrir("Remessas/Mensagens.aspx")
-        Return n.Enviar(New Dictionary(Of String, String) From {{"tipo", "rbtEnviadas"}, {"__EVENTTARGET", "rbtEnviadas"}, {"__EVENTARGUMENT", ""}})
+        Return n.Postar("rbtEnviadas", New Dictionary(Of String, String) From {{"tipo", "rbtEnviadas"}})
     End Function
 
     ''' <summary>Posts the grid link (0 = Ler/Alterar, 1 = Excluir) of the row that shows the text.</summary>
     Private Shared Function Comando(n As Navegador, texto As String, indice As Integer) As String
         Dim linha = Regex.Match(n.Pagina, "<tr[^>]*>(?:(?!</tr>).)*?<td>" & texto & "</td>.*?</tr>", RegexOptions.Singleline).Value
         Dim alvo = Regex.Matches(linha, "__doPostBack\((?:'|&#39;)([^'&]+)")(indice).Groups(1).Value
-        Return n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", alvo}, {"__EVENTARGUMENT", ""}})
+        Return n.Postar(alvo)
     End Function
 
     Private Shared Function Agendar(n As Navegador, assunto As String, data As String) As String
@@ -127,7 +127,7 @@ Public Class MensagemAgendaTestes
         Agendar(n, a, "02/01/2001")
         Assert.Contains("Total de compromissos: <span id=""lblTotal"">" & (total + 2), n.Pagina)
         Assert.Matches("(?s)<td>01/01/2001 09:30</td><td>" & b & "</td>.*?<td>" & a & "</td>", n.Pagina)
-        n.Enviar(New Dictionary(Of String, String) From {{"ddlOrdenar", "2"}, {"__EVENTTARGET", "ddlOrdenar"}, {"__EVENTARGUMENT", ""}})
+        n.Postar("ddlOrdenar", New Dictionary(Of String, String) From {{"ddlOrdenar", "2"}})
         Assert.Matches("(?s)<td>" & a & "</td>.*?<td>" & b & "</td>", n.Pagina)
     End Sub
 

@@ -75,6 +75,24 @@ Public Class Navegador
         Return Receber(cliente.PostAsync(New Uri(Endereco, acao), corpo).Result)
     End Function
 
+    ''' <summary>Posts a LinkButton, a grid command or an AutoPostBack list (__EVENTTARGET), with the given fields changed.</summary>
+    Public Function Postar(alvo As String, Optional alterados As IDictionary(Of String, String) = Nothing) As String
+        Dim campos As New Dictionary(Of String, String) From {{"__EVENTTARGET", alvo}, {"__EVENTARGUMENT", ""}}
+        If alterados IsNot Nothing Then
+            For Each par In alterados
+                campos(par.Key) = par.Value
+            Next
+        End If
+        Return Enviar(campos)
+    End Function
+
+    ''' <summary>Posts the command link with this text in the grid row whose HTML is given.</summary>
+    Public Function Comando(linha As String, link As String) As String
+        Dim alvo = Regex.Match(linha, "__doPostBack\(&#39;([^&]+)&#39;[^>]*>" & link & "<").Groups(1).Value
+        Assert.NotEqual("", alvo)
+        Return Postar(alvo)
+    End Function
+
     Public Function ClicarImagem(botao As String, Optional alterados As IDictionary(Of String, String) = Nothing) As String
         Dim campos As New Dictionary(Of String, String) From {{botao & ".x", "5"}, {botao & ".y", "5"}}
         If alterados IsNot Nothing Then

@@ -26,7 +26,7 @@ Public Class ParteAdvogadoTestes
     End Function
 
     Private Shared Function Pesquisar(n As Navegador, texto As String) As String
-        Return n.Enviar(New Dictionary(Of String, String) From {{"txtPesquisa", texto}, {"__EVENTTARGET", "lkbPesquisar"}, {"__EVENTARGUMENT", ""}})
+        Return n.Postar("lkbPesquisar", New Dictionary(Of String, String) From {{"txtPesquisa", texto}})
     End Function
 
     ''' <summary>Grid row (tr) that shows the name.</summary>
@@ -36,9 +36,7 @@ Public Class ParteAdvogadoTestes
 
     ''' <summary>Clicks the command link (Alterar, Inativar) of the grid row that shows the name.</summary>
     Private Shared Function Comando(n As Navegador, nome As String, texto As String) As String
-        Dim alvo = Regex.Match(Linha(n.Pagina, nome), "__doPostBack\(&#39;([^&]+)&#39;[^>]*>" & texto & "<").Groups(1).Value
-        Assert.NotEqual("", alvo)
-        Return n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", alvo}, {"__EVENTARGUMENT", ""}})
+        Return n.Comando(Linha(n.Pagina, nome), texto)
     End Function
 
     <Fact>
@@ -47,7 +45,7 @@ Public Class ParteAdvogadoTestes
         AbrirPartes(n)
         Assert.EndsWith("/Cadastros/CadParte.aspx", n.Endereco.AbsolutePath)
         ' Choosing Jurídica posts back, unchecks Física and switches the document mask to CNPJ.
-        n.Enviar(New Dictionary(Of String, String) From {{"rbtJuridica", "rbtJuridica"}, {"__EVENTTARGET", "rbtJuridica"}, {"__EVENTARGUMENT", ""}})
+        n.Postar("rbtJuridica", New Dictionary(Of String, String) From {{"rbtJuridica", "rbtJuridica"}})
         Assert.Contains("formatar(this, &#39;##.###.###/####-##&#39;)", n.Pagina)
         Assert.DoesNotMatch("id=""rbtFisica""[^>]*checked", n.Pagina)
         Dim nome = NomeUnico("Empresa")
@@ -87,7 +85,7 @@ Public Class ParteAdvogadoTestes
         Assert.Contains("value=""123.456.789-00""", n.Pagina)
         Assert.Contains("value=""MARIA""", n.Pagina)
         Assert.Contains("<option selected=""selected"" value=""SP"">", n.Pagina)
-        n.Enviar(New Dictionary(Of String, String) From {{"rbtJuridica", "rbtJuridica"}, {"__EVENTTARGET", "rbtJuridica"}, {"__EVENTARGUMENT", ""}})
+        n.Postar("rbtJuridica", New Dictionary(Of String, String) From {{"rbtJuridica", "rbtJuridica"}})
         Dim novo = nome & " LTDA"
         Assert.Contains("Os dados da Parte foram alterados com sucesso.", n.ClicarImagem("ImageButton1", New Dictionary(Of String, String) From {{"txtNome", novo}, {"txtCPF", "98.765.432/0001-10"}}))
         n.ClicarImagem("ImageButton2")

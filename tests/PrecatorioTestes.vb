@@ -9,13 +9,6 @@ Public Class PrecatorioTestes
         End SyncLock
     End Function
 
-    Private Shared Function Evento(alvo As String, Optional campos As Dictionary(Of String, String) = Nothing) As Dictionary(Of String, String)
-        Dim d = If(campos, New Dictionary(Of String, String))
-        d("__EVENTTARGET") = alvo
-        d("__EVENTARGUMENT") = ""
-        Return d
-    End Function
-
     ''' <summary>Registers a party in Cadastros and opens the precatórios from the Processos menu.</summary>
     Private Shared Function AbrirComParte(n As Navegador) As String
         n.Abrir("Cadastros.aspx")
@@ -29,13 +22,13 @@ Public Class PrecatorioTestes
     End Function
 
     Private Shared Sub AdicionarCredor(n As Navegador, nome As String)
-        n.Enviar(Evento("Linkbutton10", New Dictionary(Of String, String) From {{"txtPartePesquisada", nome.Substring(7)}}))
-        n.Enviar(Evento("lstPesquisados", New Dictionary(Of String, String) From {{"lstPesquisados", nome}}))
+        n.Postar("Linkbutton10", New Dictionary(Of String, String) From {{"txtPartePesquisada", nome.Substring(7)}})
+        n.Postar("lstPesquisados", New Dictionary(Of String, String) From {{"lstPesquisados", nome}})
     End Sub
 
     Private Shared Function Parcela(n As Navegador, item As String, docto As String, Optional pago As String = "1000,00", Optional data As String = "15/03/2023") As String
-        Return n.Enviar(Evento("lkbIncluir", New Dictionary(Of String, String) From {
-            {"txtNumParc", item}, {"txtAnoPag", "2023"}, {"txtValorPago", pago}, {"txtDataPgto", data}, {"txtValorDep", "1000,00"}, {"txtNumDocto", docto}}))
+        Return n.Postar("lkbIncluir", New Dictionary(Of String, String) From {
+            {"txtNumParc", item}, {"txtAnoPag", "2023"}, {"txtValorPago", pago}, {"txtDataPgto", data}, {"txtValorDep", "1000,00"}, {"txtNumDocto", docto}})
     End Function
 
     Private Shared Function Dados(numero As String) As Dictionary(Of String, String)
@@ -66,7 +59,7 @@ Public Class PrecatorioTestes
     End Function
 
     Private Shared Function Pesquisar(n As Navegador, texto As String) As String
-        Return n.Enviar(Evento("lkbPesquisar", New Dictionary(Of String, String) From {{"txtPesquisa", texto}}))
+        Return n.Postar("lkbPesquisar", New Dictionary(Of String, String) From {{"txtPesquisa", texto}})
     End Function
 
     Private Shared Function Linha(pagina As String, texto As String) As String
@@ -75,9 +68,7 @@ Public Class PrecatorioTestes
 
     ''' <summary>Clicks the command link (Alterar, Extrato, Excluir) of the grid row that shows the text.</summary>
     Private Shared Function Comando(n As Navegador, texto As String, link As String) As String
-        Dim alvo = Regex.Match(Linha(n.Pagina, texto), "__doPostBack\(&#39;([^&]+)&#39;[^>]*>" & link & "<").Groups(1).Value
-        Assert.NotEqual("", alvo)
-        Return n.Enviar(Evento(alvo))
+        Return n.Comando(Linha(n.Pagina, texto), link)
     End Function
 
     Private Shared Function AbrirExtrato(n As Navegador, numero As String) As String
@@ -162,7 +153,7 @@ Public Class PrecatorioTestes
         n.Abrir("Processos/Precatorio.aspx")
         Pesquisar(n, numero)
         Comando(n, numero, "Alterar")
-        n.Enviar(Evento("lkbExcluirTodos"))
+        n.Postar("lkbExcluirTodos")
         Assert.Equal("", Linha(n.Pagina, "DOC-2"))
         n.Abrir("Processos/Precatorio.aspx")
         Assert.Contains("id=""lblQtdade"">0<", AbrirExtrato(n, numero))
@@ -195,7 +186,7 @@ Public Class PrecatorioTestes
         Dim d = Dados("")
         Assert.Contains("Favor adicione ao menos um Credor/Parte/Interessado.", n.ClicarImagem("ImageButton1", d))
         Assert.Contains("Informe o Nº de ordem.", n.Pagina)
-        Assert.Contains("Favor digite parte do nome do interessado.", n.Enviar(Evento("Linkbutton10", New Dictionary(Of String, String) From {{"txtPartePesquisada", ""}})))
+        Assert.Contains("Favor digite parte do nome do interessado.", n.Postar("Linkbutton10", New Dictionary(Of String, String) From {{"txtPartePesquisada", ""}}))
         AdicionarCredor(n, credor)
         For Each caso In {({"ddlNatureza", "", "Favor selecione a Natureza."}),
                           ({"txtData", "31/02/2023", "Favor preencha o campo Data corretamente."}),

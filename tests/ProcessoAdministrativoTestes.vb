@@ -13,13 +13,6 @@ Public Class ProcessoAdministrativoTestes
         Return prefixo & " " & Guid.NewGuid().ToString("N").Substring(0, 8).ToUpper()
     End Function
 
-    Private Shared Function Postar(n As Navegador, alvo As String, Optional campos As Dictionary(Of String, String) = Nothing) As String
-        Dim dados = If(campos, New Dictionary(Of String, String))
-        dados("__EVENTTARGET") = alvo
-        dados("__EVENTARGUMENT") = ""
-        Return n.Enviar(dados)
-    End Function
-
     Private Shared Function NovaParte(n As Navegador) As String
         Dim nome = Unico("PARTE ADM")
         n.Abrir("Cadastros.aspx")
@@ -36,8 +29,8 @@ Public Class ProcessoAdministrativoTestes
 
     ''' <summary>Picks the party (searched by name) into the interested parties of the form shown.</summary>
     Private Shared Sub AdicionarInteressado(n As Navegador, nome As String)
-        Postar(n, "Linkbutton10", New Dictionary(Of String, String) From {{"txtPartePesquisada", nome}})
-        Postar(n, "lstPesquisados", New Dictionary(Of String, String) From {{"lstPesquisados", nome}})
+        n.Postar("Linkbutton10", New Dictionary(Of String, String) From {{"txtPartePesquisada", nome}})
+        n.Postar("lstPesquisados", New Dictionary(Of String, String) From {{"lstPesquisados", nome}})
     End Sub
 
     ''' <summary>
@@ -54,9 +47,9 @@ Public Class ProcessoAdministrativoTestes
         n.ClicarImagem("ImageButton1", New Dictionary(Of String, String) From {{"txtAssunto", assunto}})
         AbrirProcessos(n)
         AdicionarInteressado(n, parte)
-        Postar(n, "Linkbutton12", New Dictionary(Of String, String) From {{"txtAssuntoPesquisado", assunto}})
-        Postar(n, "lstAssuntos", New Dictionary(Of String, String) From {{"lstAssuntos", assunto}})
-        If principal <> "" Then Postar(n, "rbtApenso", New Dictionary(Of String, String) From {{"Tipo", "rbtApenso"}})
+        n.Postar("Linkbutton12", New Dictionary(Of String, String) From {{"txtAssuntoPesquisado", assunto}})
+        n.Postar("lstAssuntos", New Dictionary(Of String, String) From {{"lstAssuntos", assunto}})
+        If principal <> "" Then n.Postar("rbtApenso", New Dictionary(Of String, String) From {{"Tipo", "rbtApenso"}})
         n.EnviarArquivo("txtImagem", "anexo" & numero & ".txt", Text.Encoding.UTF8.GetBytes("ANEXO " & numero),
                         New Dictionary(Of String, String) From {{"__EVENTTARGET", "Linkbutton3"}, {"__EVENTARGUMENT", ""}})
         Dim campos As New Dictionary(Of String, String) From {{"txtNumProcesso", numero}, {"txtData", data}, {"txtQtdeVol", "1"},
@@ -73,9 +66,7 @@ Public Class ProcessoAdministrativoTestes
 
     ''' <summary>Clicks the command link (Despachar, Alterar, Andamento, Auditoria...) of the row that shows the text.</summary>
     Public Shared Function Comando(n As Navegador, texto As String, link As String) As String
-        Dim alvo = Regex.Match(Linha(n.Pagina, texto), "__doPostBack\(&#39;([^&]+)&#39;[^>]*>" & link & "<").Groups(1).Value
-        Assert.NotEqual("", alvo)
-        Return Postar(n, alvo)
+        Return n.Comando(Linha(n.Pagina, texto), link)
     End Function
 
     ''' <summary>Opens the pop-up whose window.open script the last answer wrote.</summary>
@@ -85,7 +76,7 @@ Public Class ProcessoAdministrativoTestes
     End Function
 
     Public Shared Function Pesquisar(n As Navegador, numero As String) As String
-        Return Postar(n, "lkbPesquisar", New Dictionary(Of String, String) From {{"txtPesquisa", numero}})
+        Return n.Postar("lkbPesquisar", New Dictionary(Of String, String) From {{"txtPesquisa", numero}})
     End Function
 
     Private Shared Function Extrato(n As Navegador, numero As String) As String
@@ -96,7 +87,7 @@ Public Class ProcessoAdministrativoTestes
     Public Shared Function Despachar(n As Navegador, numero As String, sms As String, email As String) As String
         Comando(n, numero, "Despachar")
         Assert.EndsWith("/Processos/RemessaProcAdmin.aspx", n.Endereco.AbsolutePath)
-        Postar(n, "ddlEmail", New Dictionary(Of String, String) From {{"ddlUsuarios", "USUÁRIO NÍVEL 2"}, {"ddlEmail", email}})
+        n.Postar("ddlEmail", New Dictionary(Of String, String) From {{"ddlUsuarios", "USUÁRIO NÍVEL 2"}, {"ddlEmail", email}})
         Return n.ClicarImagem("btnEnviar", New Dictionary(Of String, String) From {
             {"ddlUsuarios", "USUÁRIO NÍVEL 2"}, {"ddlProvidencia", "PARA PARECER"}, {"txtPrazo", "5"}, {"ddlExpAviso", sms}})
     End Function
@@ -129,7 +120,7 @@ Public Class ProcessoAdministrativoTestes
         For Each criterio In {("txtPesquisa", "lkbPesquisar", p.Numero), ("txtAnoPesquisa", "Linkbutton6", "1999"),
                               ("txtInteressadoPesquisa", "Linkbutton7", p.Parte.ToLower()), ("txtAssuntoPesquisa", "Linkbutton8", p.Assunto),
                               ("txtObservacaoPesquisa", "Linkbutton9", obs.ToLower()), ("ddlPesquisaClassif", "LinkButton11", "AMBIENTAL")}
-            Dim pagina = Postar(n, criterio.Item2, New Dictionary(Of String, String) From {{criterio.Item1, criterio.Item3}})
+            Dim pagina = n.Postar(criterio.Item2, New Dictionary(Of String, String) From {{criterio.Item1, criterio.Item3}})
             Assert.Equal(1, Regex.Matches(pagina, ">Despachar<").Count)
             Assert.Contains("<td>" & p.Numero & "</td>", pagina)
         Next
@@ -242,16 +233,16 @@ Public Class ProcessoAdministrativoTestes
         Assert.Contains("Favor adicione o(s) Interessado(s)", n.ClicarImagem("ImageButton1", campos))
         AdicionarInteressado(n, parte)
         Assert.Contains("Favor informe o Assunto corretamente.", n.ClicarImagem("ImageButton1", campos))
-        Postar(n, "Linkbutton12", New Dictionary(Of String, String) From {{"txtAssuntoPesquisado", p.Assunto}})
-        Postar(n, "lstAssuntos", New Dictionary(Of String, String) From {{"lstAssuntos", p.Assunto}})
+        n.Postar("Linkbutton12", New Dictionary(Of String, String) From {{"txtAssuntoPesquisado", p.Assunto}})
+        n.Postar("lstAssuntos", New Dictionary(Of String, String) From {{"lstAssuntos", p.Assunto}})
         Assert.Contains("Favor informe a Data corretamente.", n.ClicarImagem("ImageButton1", New Dictionary(Of String, String) From {{"txtNumProcesso", p.Numero}, {"txtData", "31/02/2025"}}))
         Assert.Contains("Favor informe só números no campo Número Processo.", n.ClicarImagem("ImageButton1", New Dictionary(Of String, String) From {{"txtNumProcesso", "12A"}, {"txtData", "11/04/2025"}}))
-        Postar(n, "rbtApenso", New Dictionary(Of String, String) From {{"Tipo", "rbtApenso"}})
+        n.Postar("rbtApenso", New Dictionary(Of String, String) From {{"Tipo", "rbtApenso"}})
         Assert.Contains("Favor informe os dados do Processo Principal (Número e Ano).", n.ClicarImagem("ImageButton1", campos))
-        Postar(n, "rbtPrincipal", New Dictionary(Of String, String) From {{"Tipo", "rbtPrincipal"}})
+        n.Postar("rbtPrincipal", New Dictionary(Of String, String) From {{"Tipo", "rbtPrincipal"}})
         Assert.Contains("ERRO: O Processo já está incluso", n.ClicarImagem("ImageButton1", campos))
         Assert.Contains("Favor preencha o campo Número.", Pesquisar(n, ""))
-        Assert.Contains("Favor digite a classificação.", Postar(n, "LinkButton11", New Dictionary(Of String, String) From {{"ddlPesquisaClassif", ""}}))
+        Assert.Contains("Favor digite a classificação.", n.Postar("LinkButton11", New Dictionary(Of String, String) From {{"ddlPesquisaClassif", ""}}))
     End Sub
 
     <Fact>

@@ -20,11 +20,11 @@ Public Class ProcessoJudicialTestes
 
     ''' <summary>Posts the page as a LinkButton or an AutoPostBack control does, with the fields given in pairs.</summary>
     Public Shared Function Evento(n As Navegador, alvo As String, ParamArray campos() As String) As String
-        Dim valores As New Dictionary(Of String, String) From {{"__EVENTTARGET", alvo}, {"__EVENTARGUMENT", ""}}
+        Dim valores As New Dictionary(Of String, String)
         For i As Integer = 0 To campos.Length - 2 Step 2
             valores(campos(i)) = campos(i + 1)
         Next
-        Return n.Enviar(valores)
+        Return n.Postar(alvo, valores)
     End Function
 
     ''' <summary>Grid row (tr) that shows the text.</summary>

@@ -4,13 +4,6 @@
 ''' </summary>
 Public Class RemessaTestes
 
-    Private Shared Function Postar(n As Navegador, alvo As String, Optional campos As Dictionary(Of String, String) = Nothing) As String
-        Dim dados = If(campos, New Dictionary(Of String, String))
-        dados("__EVENTTARGET") = alvo
-        dados("__EVENTARGUMENT") = ""
-        Return n.Enviar(dados)
-    End Function
-
     ''' <summary>Grid row (tr) that shows the text in a cell; "" when there is none.</summary>
     Private Shared Function Linha(pagina As String, texto As String) As String
         Return Regex.Match(pagina, "<tr[^>]*>(?:(?!</tr>).)*<td>" & Regex.Escape(texto) & "</td>(?:(?!</tr>).)*</tr>", RegexOptions.Singleline).Value
@@ -18,9 +11,7 @@ Public Class RemessaTestes
 
     ''' <summary>Clicks the command link (Despachar, Solicitar prazo, Abrir...) of the row that shows the text.</summary>
     Private Shared Function Comando(n As Navegador, texto As String, link As String) As String
-        Dim alvo = Regex.Match(Linha(n.Pagina, texto), "__doPostBack\(&#39;([^&]+)&#39;[^>]*>" & link & "<").Groups(1).Value
-        Assert.NotEqual("", alvo)
-        Return Postar(n, alvo)
+        Return n.Comando(Linha(n.Pagina, texto), link)
     End Function
 
     ''' <summary>The checked boxes of the rows that show the numbers.</summary>
@@ -50,7 +41,7 @@ Public Class RemessaTestes
     Private Shared Function Receber(n As Navegador, numero As String, Optional modo As String = "PROCESSO ADMINISTRATIVO") As String
         n.Abrir("Remessas.aspx")
         n.ClicarImagem("btnReceber")
-        If modo <> "PROCESSO ADMINISTRATIVO" Then Postar(n, "ddlProcessos", New Dictionary(Of String, String) From {{"ddlProcessos", modo}})
+        If modo <> "PROCESSO ADMINISTRATIVO" Then n.Postar("ddlProcessos", New Dictionary(Of String, String) From {{"ddlProcessos", modo}})
         Return n.ClicarImagem("Imagebutton1", Marcar(n, numero))
     End Function
 
@@ -75,7 +66,7 @@ Public Class RemessaTestes
         Dim numero = New Random().Next(100000, 999999).ToString()
         CorrespondenciaTestes.Incluir(n, CorrespondenciaTestes.AbrirComRemetente(n), "OFICIO", "NÃO", numero)
         n.Abrir("Remessas/EnviarProc.aspx?lk=2")
-        Postar(n, "ddlProcessos", New Dictionary(Of String, String) From {{"ddlProcessos", "CORRESPONDÊNCIAS"}})
+        n.Postar("ddlProcessos", New Dictionary(Of String, String) From {{"ddlProcessos", "CORRESPONDÊNCIAS"}})
         Comando(n, numero, "Despachar")
         Assert.EndsWith("/Processos/RemessaCorresp.aspx", n.Endereco.AbsolutePath)
         Assert.Contains("Despacho efetuada com sucesso.", n.ClicarImagem("ImageButton1", New Dictionary(Of String, String) From {
@@ -83,7 +74,7 @@ Public Class RemessaTestes
         Dim u = Navegador.ComoNivel2()
         Assert.Contains("Correspondência(s) recebida(s) com sucesso.", Receber(u, numero, "CORRESPONDÊNCIAS"))
         u.Abrir("Remessas/EnviarProc.aspx?lk=2")
-        Postar(u, "ddlProcessos", New Dictionary(Of String, String) From {{"ddlProcessos", "CORRESPONDÊNCIAS"}})
+        u.Postar("ddlProcessos", New Dictionary(Of String, String) From {{"ddlProcessos", "CORRESPONDÊNCIAS"}})
         Assert.Contains("<td>OFICIO</td>", Linha(u.Pagina, numero))
     End Sub
 
@@ -144,10 +135,10 @@ Public Class RemessaTestes
         Despachar(n, p.Numero)
         n.Abrir("Remessas/ReceberProc.aspx?lk=2")
         Assert.Equal("", Linha(n.Pagina, p.Numero))
-        Postar(n, "ddlUsuarios", New Dictionary(Of String, String) From {{"ddlUsuarios", "usuario"}})
+        n.Postar("ddlUsuarios", New Dictionary(Of String, String) From {{"ddlUsuarios", "usuario"}})
         Assert.Contains("Processo(s) recebido(s) com sucesso.", n.ClicarImagem("Imagebutton1", Marcar(n, p.Numero)))
         n.Abrir("Remessas/EnviarProc.aspx?lk=2")
-        Postar(n, "ddlUsuarios", New Dictionary(Of String, String) From {{"ddlUsuarios", "usuario"}})
+        n.Postar("ddlUsuarios", New Dictionary(Of String, String) From {{"ddlUsuarios", "usuario"}})
         Assert.Contains("<td>usuario</td>", Linha(n.Pagina, p.Numero))
         Dim u = Navegador.ComoNivel2()
         Assert.DoesNotContain("ddlUsuarios", u.Abrir("Remessas/ReceberProc.aspx?lk=2"))
@@ -200,7 +191,7 @@ Public Class RemessaTestes
         Assert.Contains("id=""lblNumProc"">" & numero & "<", n.Pagina)
         Assert.Contains("Solicitação Autorizada.", n.ClicarImagem("btnAutorizar", New Dictionary(Of String, String) From {{"txtDias", "7"}, {"txtObs", "SÓ 7 DIAS"}}))
         n.ClicarImagem("ImageButton2")
-        Postar(n, "ddlTipo", New Dictionary(Of String, String) From {{"ddlTipo", "AUTORIZADA"}})
+        n.Postar("ddlTipo", New Dictionary(Of String, String) From {{"ddlTipo", "AUTORIZADA"}})
         Assert.Matches("<td>7</td>\s*<td>" & Dia(12) & "</td>", Linha(n.Pagina, numero))
         u.Abrir("Remessas/EnviarProc.aspx?lk=2")
         Comando(u, numero, "Andamento")
@@ -228,7 +219,7 @@ Public Class RemessaTestes
         Assert.Contains("Solicitação Recusada.", n.ClicarImagem("btnRecusar", New Dictionary(Of String, String) From {{"txtObs", "PRAZO SUFICIENTE"}}))
         n.ClicarImagem("ImageButton2")
         Assert.Equal("", Linha(n.Pagina, numero))
-        Postar(n, "ddlTipo", New Dictionary(Of String, String) From {{"ddlTipo", "RECUSADA"}})
+        n.Postar("ddlTipo", New Dictionary(Of String, String) From {{"ddlTipo", "RECUSADA"}})
         Assert.Contains("<td>PRAZO SUFICIENTE</td>", Linha(n.Pagina, numero))
     End Sub
 

@@ -14,7 +14,7 @@ Public Class RitoEventoPrognosticoTestes
         Dim linha = Regex.Match(n.Pagina, "<td>" & Regex.Escape(nome) & "</td>.*?</tr>", RegexOptions.Singleline).Value
         Dim alvo = Regex.Match(linha, "__doPostBack\(&#39;([^&]+)&#39;,&#39;&#39;\)"">" & link & "</a>").Groups(1).Value
         Assert.NotEqual("", alvo)
-        Return n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", alvo}, {"__EVENTARGUMENT", ""}})
+        Return n.Postar(alvo)
     End Function
 
     <Theory>

@@ -19,14 +19,14 @@ Public Class UsuarioTestes
     End Function
 
     Private Shared Function Pesquisar(n As Navegador, texto As String) As String
-        Return n.Enviar(New Dictionary(Of String, String) From {{"txtPesquisa", texto}, {"__EVENTTARGET", "lkbPesquisar"}, {"__EVENTARGUMENT", ""}})
+        Return n.Postar("lkbPesquisar", New Dictionary(Of String, String) From {{"txtPesquisa", texto}})
     End Function
 
     ''' <summary>Posts the grid command (0 = Alterar, 1 = Inativar) of the row that shows the login.</summary>
     Private Shared Function Comando(n As Navegador, login As String, indice As Integer) As String
         Dim linha = Regex.Match(n.Pagina, "<tr[^>]*>(?:(?!</tr>).)*?<td>" & login & "</td>.*?</tr>", RegexOptions.Singleline).Value
         Dim alvo = Regex.Matches(linha, "__doPostBack\((?:'|&#39;)([^'&]+)")(indice).Groups(1).Value
-        Return n.Enviar(New Dictionary(Of String, String) From {{"__EVENTTARGET", alvo}, {"__EVENTARGUMENT", ""}})
+        Return n.Postar(alvo)
     End Function
 
     <Fact>
