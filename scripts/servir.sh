@@ -26,6 +26,7 @@ pid $trabalho/nginx/nginx.pid;
 events { worker_connections 64; }
 http {
     access_log off;
+    charset utf-8;
     client_max_body_size 20m;
     client_body_buffer_size 32m;
     client_body_temp_path $trabalho/nginx;

@@ -31,13 +31,13 @@ function fechatudo() {
 function selecionarTodos(chk) {
     var caixas = chk.form.getElementsByTagName('input');
     for (var i = 0; i < caixas.length; i++) {
-        if (caixas[i].type == 'checkbox' && /ckItem$/.test(caixas[i].id)) caixas[i].checked = chk.checked;
+        if (caixas[i].type == 'checkbox' && /ckItem/.test(caixas[i].id)) caixas[i].checked = chk.checked;
     }
 }
 
 function desselecionarTodos() {
     var caixas = document.getElementsByTagName('input');
     for (var i = 0; i < caixas.length; i++) {
-        if (caixas[i].type == 'checkbox' && /ckHeader$/.test(caixas[i].id)) caixas[i].checked = false;
+        if (caixas[i].type == 'checkbox' && /ckHeader/.test(caixas[i].id)) caixas[i].checked = false;
     }
 }

@@ -73,4 +73,10 @@ Public Class AcessoTestes
         Assert.EndsWith(destino, s.Endereco.AbsolutePath)
     End Sub
 
+    <Fact>
+    Public Sub PaginasDeclaramUtf8()
+        Dim resposta = New HttpClient().GetAsync(New Uri(Navegador.Base, "Acesso.aspx")).Result
+        Assert.Equal("utf-8", resposta.Content.Headers.ContentType.CharSet)
+    End Sub
+
 End Class

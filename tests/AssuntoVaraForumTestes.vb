@@ -145,4 +145,19 @@ Public Class AssuntoVaraForumTestes
         Assert.DoesNotContain("Inativar", achada)
     End Sub
 
+    ''' <summary>From the grid's second page, a search with one page of rows shows its first page.</summary>
+    <Fact>
+    Public Sub PesquisaMenorVoltaAPrimeiraPagina()
+        Dim n = Navegador.ComoSupervisor()
+        AbrirTela(n, "Vara")
+        Dim prefixo = Novo("PAGINA")
+        For i = 0 To 10
+            Incluir(n, "Vara", prefixo & " " & i)
+        Next
+        Pesquisar(n, prefixo)
+        n.Comando(n.Pagina, "2")
+        Pesquisar(n, prefixo & " 0")
+        Assert.NotEqual("", Linha(n.Pagina, prefixo & " 0"))
+    End Sub
+
 End Class

@@ -11,8 +11,15 @@ Public Class Navegador
 
     Private ReadOnly cliente As New HttpClient(New HttpClientHandler With {.CookieContainer = New CookieContainer}) With {.BaseAddress = Base}
 
+    ''' <summary>A browser's User-Agent: Mono renders the pages with their client script for it.</summary>
+    Public Const Chromium As String = "Mozilla/5.0 (X11; Linux x86_64) AppleWebKit/537.36 (KHTML, like Gecko) Chrome/120.0 Safari/537.36"
+
     Public Property Pagina As String = ""
     Public Property Endereco As Uri
+
+    Public Sub New(Optional agente As String = Nothing)
+        If agente IsNot Nothing Then cliente.DefaultRequestHeaders.TryAddWithoutValidation("User-Agent", agente)
+    End Sub
 
     Public Function Abrir(url As String) As String
         Return Receber(cliente.GetAsync(url).Result)

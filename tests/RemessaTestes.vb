@@ -223,4 +223,17 @@ Public Class RemessaTestes
         Assert.Contains("<td>PRAZO SUFICIENTE</td>", Linha(n.Pagina, numero))
     End Sub
 
+    <Fact>
+    Public Sub AndamentoDoProcessoAReceberAbreSuaJanela()
+        Dim n = Navegador.ComoSupervisor()
+        Dim p = ProcessoAdministrativoTestes.CriarProcesso(n)
+        Despachar(n, p.Numero)
+        Dim u = Navegador.ComoNivel2()
+        u.Abrir("Remessas/ReceberProc.aspx?lk=2")
+        Comando(u, p.Numero, "Andamento")
+        Dim janela = Regex.Match(u.Pagina, "window\.open\('([^']+)'").Groups(1).Value
+        Assert.StartsWith("../Consultas/AndamentoAdmin.aspx", janela)
+        Assert.Contains("<td>PARA PARECER</td>", u.Abrir(New Uri(u.Endereco, janela).ToString()))
+    End Sub
+
 End Class

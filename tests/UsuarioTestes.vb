@@ -105,4 +105,17 @@ Public Class UsuarioTestes
         Assert.Contains("<td>usuario</td>", n.Pagina)
     End Sub
 
+    ''' <summary>In a browser (client script): the grid's links post without validating the empty add form,
+    ''' and Incluir only validates in its script, leaving the submit to the browser, which a failed validation stops.</summary>
+    <Fact>
+    Public Sub NoNavegadorAGradeNaoValidaEIncluirNaoSeSubmeteSozinho()
+        Dim n As New Navegador(Navegador.Chromium)
+        n.Entrar("supervisor", "supervisor123")
+        n.Abrir("Cadastros/CadUsuario.aspx")
+        Assert.Contains("onclick=""javascript:WebForm_DoPostback(&quot;ImageButton1&quot;,&quot;&quot;,null,false,true,false,false,&quot;&quot;)""", n.Pagina)
+        Pesquisar(n, "")
+        Comando(n, "usuario", 0)
+        Assert.EndsWith("/Cadastros/AlterarUsuario.aspx", n.Endereco.AbsolutePath)
+    End Sub
+
 End Class

@@ -12,18 +12,18 @@
         <table>
             <tr><td>Processo:</td>
                 <td><asp:DropDownList ID="ddlProcessos" runat="server"><asp:ListItem></asp:ListItem><asp:ListItem>PROCESSO ADMINISTRATIVO</asp:ListItem><asp:ListItem>PROCESSO JUDICIAL</asp:ListItem></asp:DropDownList></td></tr>
-            <tr><td>Número:</td><td><asp:TextBox ID="txtNumero" runat="server" MaxLength="50" /> <asp:LinkButton ID="lkbPesquisar" runat="server" Text="Pesquisar" /></td></tr>
-            <tr><td>Ano:</td><td><asp:TextBox ID="txtAno" runat="server" MaxLength="4" /> <asp:LinkButton ID="Linkbutton1" runat="server" Text="Pesquisar" /></td></tr>
+            <tr><td>Número:</td><td><asp:Panel runat="server" DefaultButton="lkbPesquisar"><asp:TextBox ID="txtNumero" runat="server" MaxLength="50" /> <asp:LinkButton ID="lkbPesquisar" runat="server" Text="Pesquisar" /></asp:Panel></td></tr>
+            <tr><td>Ano:</td><td><asp:Panel runat="server" DefaultButton="Linkbutton1"><asp:TextBox ID="txtAno" runat="server" MaxLength="4" /> <asp:LinkButton ID="Linkbutton1" runat="server" Text="Pesquisar" /></asp:Panel></td></tr>
             <tr><td>Tipo:</td>
                 <td><asp:DropDownList ID="ddlTipo" runat="server"><asp:ListItem></asp:ListItem><asp:ListItem>PRINCIPAL</asp:ListItem><asp:ListItem>APENSO</asp:ListItem></asp:DropDownList>
                     <asp:LinkButton ID="Linkbutton2" runat="server" Text="Pesquisar" /></td></tr>
-            <tr><td>Assunto:</td><td><asp:TextBox ID="txtAssuntoPesquisa" runat="server" MaxLength="200" /> <asp:LinkButton ID="Linkbutton3" runat="server" Text="Pesquisar" /></td></tr>
+            <tr><td>Assunto:</td><td><asp:Panel runat="server" DefaultButton="Linkbutton3"><asp:TextBox ID="txtAssuntoPesquisa" runat="server" MaxLength="200" /> <asp:LinkButton ID="Linkbutton3" runat="server" Text="Pesquisar" /></asp:Panel></td></tr>
             <tr><td colspan="2"><b>Somente processos judiciais</b></td></tr>
-            <tr><td>Data de distribuição:</td><td><asp:TextBox ID="txtData" runat="server" MaxLength="10" /> <asp:LinkButton ID="lkbPesquisar1" runat="server" Text="Pesquisar" /></td></tr>
-            <tr><td>Nº de ordem:</td><td><asp:TextBox ID="txtNumOrdem" runat="server" MaxLength="50" /> <asp:LinkButton ID="lkbPesquisar2" runat="server" Text="Pesquisar" /></td></tr>
-            <tr><td>Advogado:</td><td><asp:TextBox ID="txtAdvogado" runat="server" MaxLength="150" /> <asp:LinkButton ID="lkbPesquisar3" runat="server" Text="Pesquisar" /></td></tr>
-            <tr><td>Requerido:</td><td><asp:TextBox ID="txtRequerido" runat="server" MaxLength="150" /> <asp:LinkButton ID="lkbPesquisar4" runat="server" Text="Pesquisar" /></td></tr>
-            <tr><td>Requerente:</td><td><asp:TextBox ID="txtRequerente" runat="server" MaxLength="150" /> <asp:LinkButton ID="lkbPesquisar5" runat="server" Text="Pesquisar" /></td></tr>
+            <tr><td>Data de distribuição:</td><td><asp:Panel runat="server" DefaultButton="lkbPesquisar1"><asp:TextBox ID="txtData" runat="server" MaxLength="10" /> <asp:LinkButton ID="lkbPesquisar1" runat="server" Text="Pesquisar" /></asp:Panel></td></tr>
+            <tr><td>Nº de ordem:</td><td><asp:Panel runat="server" DefaultButton="lkbPesquisar2"><asp:TextBox ID="txtNumOrdem" runat="server" MaxLength="50" /> <asp:LinkButton ID="lkbPesquisar2" runat="server" Text="Pesquisar" /></asp:Panel></td></tr>
+            <tr><td>Advogado:</td><td><asp:Panel runat="server" DefaultButton="lkbPesquisar3"><asp:TextBox ID="txtAdvogado" runat="server" MaxLength="150" /> <asp:LinkButton ID="lkbPesquisar3" runat="server" Text="Pesquisar" /></asp:Panel></td></tr>
+            <tr><td>Requerido:</td><td><asp:Panel runat="server" DefaultButton="lkbPesquisar4"><asp:TextBox ID="txtRequerido" runat="server" MaxLength="150" /> <asp:LinkButton ID="lkbPesquisar4" runat="server" Text="Pesquisar" /></asp:Panel></td></tr>
+            <tr><td>Requerente:</td><td><asp:Panel runat="server" DefaultButton="lkbPesquisar5"><asp:TextBox ID="txtRequerente" runat="server" MaxLength="150" /> <asp:LinkButton ID="lkbPesquisar5" runat="server" Text="Pesquisar" /></asp:Panel></td></tr>
             <tr><td>Órgão:</td><td><asp:DropDownList ID="ddlForum" runat="server" /> <asp:LinkButton ID="lkbPesquisar6" runat="server" Text="Pesquisar" /></td></tr>
             <tr><td><asp:Label ID="Label1" runat="server" Text="Classificação:" Visible="False" /></td>
                 <td><asp:DropDownList ID="ddlClassificacaoTalrefen" runat="server" Visible="False" /> <asp:LinkButton ID="lkbPesquisar7" runat="server" Text="Pesquisar" Visible="False" /></td></tr>

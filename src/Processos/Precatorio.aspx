@@ -45,11 +45,11 @@
             <tr><td>Quitado:</td><td><asp:DropDownList ID="ddlQuitado" runat="server"><asp:ListItem>NÃO</asp:ListItem><asp:ListItem>SIM</asp:ListItem></asp:DropDownList></td></tr>
             <tr><td>Observação:</td><td><asp:TextBox ID="txtObs" runat="server" TextMode="MultiLine" Rows="3" Width="400px" />
                 <asp:RequiredFieldValidator ID="Requiredfieldvalidator12" runat="server" ControlToValidate="txtObs" ErrorMessage="Informe a observação." Text="*" /></td></tr>
-            <tr><td>Pesquisar credor:</td><td><asp:TextBox ID="txtPartePesquisada" runat="server" MaxLength="150" />
+            <tr><td>Pesquisar credor:</td><td><asp:Panel runat="server" DefaultButton="Linkbutton10"><asp:TextBox ID="txtPartePesquisada" runat="server" MaxLength="150" />
                 <asp:LinkButton ID="Linkbutton10" runat="server" Text="Pesquisar" CausesValidation="False" />
                 <asp:LinkButton ID="LinkButton1" runat="server" Text="Nova parte" CausesValidation="False" />
                 <asp:Label ID="Label1" runat="server" ForeColor="Red" /><br />
-                <asp:ListBox ID="lstPesquisados" runat="server" Rows="4" Width="400px" AutoPostBack="True" /></td></tr>
+                <asp:ListBox ID="lstPesquisados" runat="server" Rows="4" Width="400px" AutoPostBack="True" /></asp:Panel></td></tr>
             <tr><td>Credores / interessados:</td><td><asp:ListBox ID="lstinteressado" runat="server" Rows="4" Width="400px" />
                 <asp:LinkButton ID="lkbRetirarRequerente" runat="server" Text="Retirar" CausesValidation="False" /></td></tr>
         </table>
@@ -79,8 +79,8 @@
         <asp:ValidationSummary ID="ValidationSummary1" runat="server" />
         <asp:Label ID="lblMsg" runat="server" ForeColor="Red" />
         <p>Total de precatórios: <asp:Label ID="lblTotal" runat="server" /></p>
-        <p>Pesquisar Nº de ordem: <asp:TextBox ID="txtPesquisa" runat="server" MaxLength="20" />
-            <asp:LinkButton ID="lkbPesquisar" runat="server" Text="Pesquisar" CausesValidation="False" /></p>
+        <asp:Panel runat="server" DefaultButton="lkbPesquisar">Pesquisar Nº de ordem: <asp:TextBox ID="txtPesquisa" runat="server" MaxLength="20" />
+            <asp:LinkButton ID="lkbPesquisar" runat="server" Text="Pesquisar" CausesValidation="False" /></asp:Panel>
         <asp:DataGrid ID="GridProcessos" runat="server" AutoGenerateColumns="False" AllowPaging="True" PageSize="10" OnPageIndexChanged="AlteraPagina">
             <PagerStyle Mode="NumericPages" />
             <Columns>

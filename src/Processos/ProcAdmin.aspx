@@ -25,21 +25,21 @@
                     <asp:Label ID="lblAnoPP" runat="server" Text="Ano:" Visible="False" />
                     <asp:TextBox ID="txtAnoPP" runat="server" MaxLength="4" Width="50px" Visible="False" /></td></tr>
             <tr><td>Interessados:</td>
-                <td><asp:TextBox ID="txtPartePesquisada" runat="server" MaxLength="150" Width="200px" />
+                <td><asp:Panel runat="server" DefaultButton="Linkbutton10"><asp:TextBox ID="txtPartePesquisada" runat="server" MaxLength="150" Width="200px" />
                     <asp:LinkButton ID="Linkbutton10" runat="server" Text="Pesquisar" CausesValidation="False" />
                     <asp:LinkButton ID="LinkButton1" runat="server" Text="Nova parte" CausesValidation="False" />
                     <asp:LinkButton ID="Linkbutton4" runat="server" Text="Atualizar lista" CausesValidation="False" /><br />
                     <asp:ListBox ID="lstPesquisados" runat="server" Rows="4" Width="300px" AutoPostBack="True" CausesValidation="False" />
                     <asp:ListBox ID="lstinteressado" runat="server" Rows="4" Width="300px" />
-                    <asp:LinkButton ID="lkbRetirarRequerente" runat="server" Text="Retirar" CausesValidation="False" /></td></tr>
+                    <asp:LinkButton ID="lkbRetirarRequerente" runat="server" Text="Retirar" CausesValidation="False" /></asp:Panel></td></tr>
             <tr><td>Assunto:</td>
-                <td><asp:TextBox ID="txtAssuntoPesquisado" runat="server" MaxLength="200" Width="200px" />
+                <td><asp:Panel runat="server" DefaultButton="Linkbutton12"><asp:TextBox ID="txtAssuntoPesquisado" runat="server" MaxLength="200" Width="200px" />
                     <asp:LinkButton ID="Linkbutton12" runat="server" Text="Pesquisar" CausesValidation="False" />
                     <asp:LinkButton ID="Linkbutton2" runat="server" Text="Novo assunto" CausesValidation="False" />
                     <asp:LinkButton ID="Linkbutton5" runat="server" Text="Atualizar lista" CausesValidation="False" /><br />
                     <asp:ListBox ID="lstAssuntos" runat="server" Rows="4" Width="400px" AutoPostBack="True" CausesValidation="False" /><br />
                     Selecionado: <b><asp:Label ID="lblAssuntoSelecionado" runat="server" /></b>
-                    <asp:LinkButton ID="lkbRetirarAssunto" runat="server" Text="Retirar" CausesValidation="False" /></td></tr>
+                    <asp:LinkButton ID="lkbRetirarAssunto" runat="server" Text="Retirar" CausesValidation="False" /></asp:Panel></td></tr>
             <tr><td>Classificação:</td>
                 <td><asp:DropDownList ID="ddlClassific" runat="server"><asp:ListItem></asp:ListItem><asp:ListItem>ADMINISTRATIVO</asp:ListItem><asp:ListItem>CÍVEL</asp:ListItem><asp:ListItem>TRABALHISTA</asp:ListItem><asp:ListItem>TRIBUTÁRIO</asp:ListItem><asp:ListItem>PREVIDENCIÁRIO</asp:ListItem><asp:ListItem>AMBIENTAL</asp:ListItem></asp:DropDownList></td></tr>
             <tr><td>Tem processo judicial:</td>
@@ -68,11 +68,11 @@
         <h3>Pesquisar processos</h3>
         <p>Total de processos administrativos: <asp:Label ID="lblTotal" runat="server" /></p>
         <table>
-            <tr><td>Número:</td><td><asp:TextBox ID="txtPesquisa" runat="server" MaxLength="20" /> <asp:LinkButton ID="lkbPesquisar" runat="server" Text="Pesquisar" CausesValidation="False" /></td></tr>
-            <tr><td>Ano:</td><td><asp:TextBox ID="txtAnoPesquisa" runat="server" MaxLength="4" /> <asp:LinkButton ID="Linkbutton6" runat="server" Text="Pesquisar" CausesValidation="False" /></td></tr>
-            <tr><td>Interessado:</td><td><asp:TextBox ID="txtInteressadoPesquisa" runat="server" MaxLength="150" /> <asp:LinkButton ID="Linkbutton7" runat="server" Text="Pesquisar" CausesValidation="False" /></td></tr>
-            <tr><td>Assunto:</td><td><asp:TextBox ID="txtAssuntoPesquisa" runat="server" MaxLength="200" /> <asp:LinkButton ID="Linkbutton8" runat="server" Text="Pesquisar" CausesValidation="False" /></td></tr>
-            <tr><td>Observação:</td><td><asp:TextBox ID="txtObservacaoPesquisa" runat="server" MaxLength="200" /> <asp:LinkButton ID="Linkbutton9" runat="server" Text="Pesquisar" CausesValidation="False" /></td></tr>
+            <tr><td>Número:</td><td><asp:Panel runat="server" DefaultButton="lkbPesquisar"><asp:TextBox ID="txtPesquisa" runat="server" MaxLength="20" /> <asp:LinkButton ID="lkbPesquisar" runat="server" Text="Pesquisar" CausesValidation="False" /></asp:Panel></td></tr>
+            <tr><td>Ano:</td><td><asp:Panel runat="server" DefaultButton="Linkbutton6"><asp:TextBox ID="txtAnoPesquisa" runat="server" MaxLength="4" /> <asp:LinkButton ID="Linkbutton6" runat="server" Text="Pesquisar" CausesValidation="False" /></asp:Panel></td></tr>
+            <tr><td>Interessado:</td><td><asp:Panel runat="server" DefaultButton="Linkbutton7"><asp:TextBox ID="txtInteressadoPesquisa" runat="server" MaxLength="150" /> <asp:LinkButton ID="Linkbutton7" runat="server" Text="Pesquisar" CausesValidation="False" /></asp:Panel></td></tr>
+            <tr><td>Assunto:</td><td><asp:Panel runat="server" DefaultButton="Linkbutton8"><asp:TextBox ID="txtAssuntoPesquisa" runat="server" MaxLength="200" /> <asp:LinkButton ID="Linkbutton8" runat="server" Text="Pesquisar" CausesValidation="False" /></asp:Panel></td></tr>
+            <tr><td>Observação:</td><td><asp:Panel runat="server" DefaultButton="Linkbutton9"><asp:TextBox ID="txtObservacaoPesquisa" runat="server" MaxLength="200" /> <asp:LinkButton ID="Linkbutton9" runat="server" Text="Pesquisar" CausesValidation="False" /></asp:Panel></td></tr>
             <tr><td>Classificação:</td>
                 <td><asp:DropDownList ID="ddlPesquisaClassif" runat="server"><asp:ListItem></asp:ListItem><asp:ListItem>ADMINISTRATIVO</asp:ListItem><asp:ListItem>CÍVEL</asp:ListItem><asp:ListItem>TRABALHISTA</asp:ListItem><asp:ListItem>TRIBUTÁRIO</asp:ListItem><asp:ListItem>PREVIDENCIÁRIO</asp:ListItem><asp:ListItem>AMBIENTAL</asp:ListItem></asp:DropDownList>
                     <asp:LinkButton ID="LinkButton11" runat="server" Text="Pesquisar" CausesValidation="False" /></td></tr>

@@ -45,23 +45,23 @@
                     <asp:LinkButton ID="Linkbutton4" runat="server" Text="Nova vara" CausesValidation="False" />
                     <asp:LinkButton ID="Linkbutton19" runat="server" Text="Atualizar lista" CausesValidation="False" /></td></tr>
             <tr><td>Ação (assunto):</td>
-                <td><asp:TextBox ID="txtAssuntoPesquisado" runat="server" MaxLength="200" Width="200px" />
+                <td><asp:Panel runat="server" DefaultButton="Linkbutton33"><asp:TextBox ID="txtAssuntoPesquisado" runat="server" MaxLength="200" Width="200px" />
                     <asp:LinkButton ID="Linkbutton33" runat="server" Text="Pesquisar" CausesValidation="False" />
                     <asp:LinkButton ID="LinkButton3" runat="server" Text="Novo assunto" CausesValidation="False" />
                     <asp:LinkButton ID="Linkbutton17" runat="server" Text="Atualizar lista" CausesValidation="False" /><br />
                     <asp:ListBox ID="lstAssunto" runat="server" Rows="4" Width="400px" AutoPostBack="True" CausesValidation="False" /><br />
                     Selecionado: <b><asp:Label ID="lblAssuntoSelecionado" runat="server" /></b>
-                    <asp:LinkButton ID="lkbRetirarAssunto" runat="server" Text="Retirar" CausesValidation="False" /></td></tr>
+                    <asp:LinkButton ID="lkbRetirarAssunto" runat="server" Text="Retirar" CausesValidation="False" /></asp:Panel></td></tr>
             <tr><td>Rito:</td>
                 <td><asp:DropDownList ID="ddlRito" runat="server"><asp:ListItem>NÃO INFORMADO</asp:ListItem><asp:ListItem>ORDINÁRIO</asp:ListItem><asp:ListItem>SUMÁRIO</asp:ListItem><asp:ListItem>SUMARÍSSIMO</asp:ListItem><asp:ListItem>ESPECIAL</asp:ListItem><asp:ListItem>EXECUÇÃO FISCAL</asp:ListItem></asp:DropDownList></td></tr>
             <tr><td>Requerentes:</td>
-                <td><asp:TextBox ID="txtPartePesquisada" runat="server" MaxLength="150" Width="200px" />
+                <td><asp:Panel runat="server" DefaultButton="Linkbutton26"><asp:TextBox ID="txtPartePesquisada" runat="server" MaxLength="150" Width="200px" />
                     <asp:LinkButton ID="Linkbutton26" runat="server" Text="Pesquisar" CausesValidation="False" />
                     <asp:LinkButton ID="LinkButton1" runat="server" Text="Nova parte" CausesValidation="False" />
                     <asp:LinkButton ID="Linkbutton15" runat="server" Text="Atualizar lista" CausesValidation="False" /><br />
                     <asp:ListBox ID="lstPesquisados" runat="server" Rows="4" Width="300px" AutoPostBack="True" CausesValidation="False" />
                     <asp:ListBox ID="lstRequerente" runat="server" Rows="4" Width="300px" />
-                    <asp:LinkButton ID="lkbRetirarRequerente" runat="server" Text="Retirar" CausesValidation="False" /></td></tr>
+                    <asp:LinkButton ID="lkbRetirarRequerente" runat="server" Text="Retirar" CausesValidation="False" /></asp:Panel></td></tr>
             <tr><td>Advogados do requerente:</td>
                 <td><asp:DropDownList ID="ddlAdvogados" runat="server" />
                     <asp:LinkButton ID="Linkbutton8" runat="server" Text="Adicionar" CausesValidation="False" />
@@ -70,12 +70,12 @@
                     <asp:ListBox ID="lstAdvogRequerente" runat="server" Rows="3" Width="300px" />
                     <asp:LinkButton ID="Linkbutton6" runat="server" Text="Retirar" CausesValidation="False" /></td></tr>
             <tr><td>Requeridos:</td>
-                <td><asp:TextBox ID="txtPartePesquisada1" runat="server" MaxLength="150" Width="200px" />
+                <td><asp:Panel runat="server" DefaultButton="Linkbutton27"><asp:TextBox ID="txtPartePesquisada1" runat="server" MaxLength="150" Width="200px" />
                     <asp:LinkButton ID="Linkbutton27" runat="server" Text="Pesquisar" CausesValidation="False" />
                     <asp:LinkButton ID="LinkButton2" runat="server" Text="Nova parte" CausesValidation="False" /><br />
                     <asp:ListBox ID="lstPesquisados1" runat="server" Rows="4" Width="300px" AutoPostBack="True" CausesValidation="False" />
                     <asp:ListBox ID="lstRequerido" runat="server" Rows="4" Width="300px" />
-                    <asp:LinkButton ID="lkbRetirarRequerido" runat="server" Text="Retirar" CausesValidation="False" /></td></tr>
+                    <asp:LinkButton ID="lkbRetirarRequerido" runat="server" Text="Retirar" CausesValidation="False" /></asp:Panel></td></tr>
             <tr><td>Advogados do requerido:</td>
                 <td><asp:DropDownList ID="ddlAdvogados1" runat="server" />
                     <asp:LinkButton ID="Linkbutton11" runat="server" Text="Adicionar" CausesValidation="False" />
@@ -113,16 +113,16 @@
         <h3>Pesquisar processos</h3>
         <p>Total de processos judiciais: <asp:Label ID="lblTotal" runat="server" /></p>
         <table>
-            <tr><td>Número:</td><td><asp:TextBox ID="txtPesquisa" runat="server" MaxLength="50" /> <asp:LinkButton ID="lkbPesquisar" runat="server" Text="Pesquisar" CausesValidation="False" /></td></tr>
-            <tr><td>Ano de distribuição:</td><td><asp:TextBox ID="txtAnoPesquisa" runat="server" MaxLength="4" /> <asp:LinkButton ID="Linkbutton20" runat="server" Text="Pesquisar" CausesValidation="False" /></td></tr>
-            <tr><td>Requerente:</td><td><asp:TextBox ID="txtRequerentePesquisa" runat="server" MaxLength="150" /> <asp:LinkButton ID="Linkbutton21" runat="server" Text="Pesquisar" CausesValidation="False" /></td></tr>
-            <tr><td>Requerido:</td><td><asp:TextBox ID="txtRequeridoPesquisa" runat="server" MaxLength="150" /> <asp:LinkButton ID="Linkbutton22" runat="server" Text="Pesquisar" CausesValidation="False" /></td></tr>
-            <tr><td>Ação:</td><td><asp:TextBox ID="txtAssuntoPesquisa" runat="server" MaxLength="200" /> <asp:LinkButton ID="Linkbutton23" runat="server" Text="Pesquisar" CausesValidation="False" /></td></tr>
-            <tr><td>Nº de ordem:</td><td><asp:TextBox ID="txtNumeroOrdemPesquisa" runat="server" MaxLength="50" /> <asp:LinkButton ID="Linkbutton24" runat="server" Text="Pesquisar" CausesValidation="False" /></td></tr>
-            <tr><td>Órgão:</td><td><asp:TextBox ID="txtForumPesquisa" runat="server" MaxLength="100" /> <asp:LinkButton ID="Linkbutton25" runat="server" Text="Pesquisar" CausesValidation="False" /></td></tr>
-            <tr><td>Nosso número:</td><td><asp:TextBox ID="txtPesqNossoNumero" runat="server" MaxLength="50" /> <asp:LinkButton ID="Linkbutton28" runat="server" Text="Pesquisar" CausesValidation="False" /></td></tr>
-            <tr><td>Rito:</td><td><asp:TextBox ID="txtRitoPesquisa" runat="server" MaxLength="100" /> <asp:LinkButton ID="Linkbutton29" runat="server" Text="Pesquisar" CausesValidation="False" /></td></tr>
-            <tr><td>Vara:</td><td><asp:TextBox ID="txtConsVara" runat="server" MaxLength="150" /> <asp:LinkButton ID="Linkbutton31" runat="server" Text="Pesquisar" CausesValidation="False" /></td></tr>
+            <tr><td>Número:</td><td><asp:Panel runat="server" DefaultButton="lkbPesquisar"><asp:TextBox ID="txtPesquisa" runat="server" MaxLength="50" /> <asp:LinkButton ID="lkbPesquisar" runat="server" Text="Pesquisar" CausesValidation="False" /></asp:Panel></td></tr>
+            <tr><td>Ano de distribuição:</td><td><asp:Panel runat="server" DefaultButton="Linkbutton20"><asp:TextBox ID="txtAnoPesquisa" runat="server" MaxLength="4" /> <asp:LinkButton ID="Linkbutton20" runat="server" Text="Pesquisar" CausesValidation="False" /></asp:Panel></td></tr>
+            <tr><td>Requerente:</td><td><asp:Panel runat="server" DefaultButton="Linkbutton21"><asp:TextBox ID="txtRequerentePesquisa" runat="server" MaxLength="150" /> <asp:LinkButton ID="Linkbutton21" runat="server" Text="Pesquisar" CausesValidation="False" /></asp:Panel></td></tr>
+            <tr><td>Requerido:</td><td><asp:Panel runat="server" DefaultButton="Linkbutton22"><asp:TextBox ID="txtRequeridoPesquisa" runat="server" MaxLength="150" /> <asp:LinkButton ID="Linkbutton22" runat="server" Text="Pesquisar" CausesValidation="False" /></asp:Panel></td></tr>
+            <tr><td>Ação:</td><td><asp:Panel runat="server" DefaultButton="Linkbutton23"><asp:TextBox ID="txtAssuntoPesquisa" runat="server" MaxLength="200" /> <asp:LinkButton ID="Linkbutton23" runat="server" Text="Pesquisar" CausesValidation="False" /></asp:Panel></td></tr>
+            <tr><td>Nº de ordem:</td><td><asp:Panel runat="server" DefaultButton="Linkbutton24"><asp:TextBox ID="txtNumeroOrdemPesquisa" runat="server" MaxLength="50" /> <asp:LinkButton ID="Linkbutton24" runat="server" Text="Pesquisar" CausesValidation="False" /></asp:Panel></td></tr>
+            <tr><td>Órgão:</td><td><asp:Panel runat="server" DefaultButton="Linkbutton25"><asp:TextBox ID="txtForumPesquisa" runat="server" MaxLength="100" /> <asp:LinkButton ID="Linkbutton25" runat="server" Text="Pesquisar" CausesValidation="False" /></asp:Panel></td></tr>
+            <tr><td>Nosso número:</td><td><asp:Panel runat="server" DefaultButton="Linkbutton28"><asp:TextBox ID="txtPesqNossoNumero" runat="server" MaxLength="50" /> <asp:LinkButton ID="Linkbutton28" runat="server" Text="Pesquisar" CausesValidation="False" /></asp:Panel></td></tr>
+            <tr><td>Rito:</td><td><asp:Panel runat="server" DefaultButton="Linkbutton29"><asp:TextBox ID="txtRitoPesquisa" runat="server" MaxLength="100" /> <asp:LinkButton ID="Linkbutton29" runat="server" Text="Pesquisar" CausesValidation="False" /></asp:Panel></td></tr>
+            <tr><td>Vara:</td><td><asp:Panel runat="server" DefaultButton="Linkbutton31"><asp:TextBox ID="txtConsVara" runat="server" MaxLength="150" /> <asp:LinkButton ID="Linkbutton31" runat="server" Text="Pesquisar" CausesValidation="False" /></asp:Panel></td></tr>
             <tr><td>Classificação:</td>
                 <td><asp:DropDownList ID="ddlpesqclassificacao" runat="server"><asp:ListItem>CÍVEL</asp:ListItem><asp:ListItem>TRABALHISTA</asp:ListItem><asp:ListItem>TRIBUTÁRIO</asp:ListItem><asp:ListItem>PREVIDENCIÁRIO</asp:ListItem><asp:ListItem>AMBIENTAL</asp:ListItem><asp:ListItem>CRIMINAL</asp:ListItem></asp:DropDownList>
                     <asp:LinkButton ID="Linkbutton32" runat="server" Text="Pesquisar" CausesValidation="False" /></td></tr>

@@ -15,8 +15,8 @@
                         <asp:ListItem>CORRESPONDÊNCIAS</asp:ListItem>
                     </asp:DropDownList></td></tr>
             <tr><td>Número:</td>
-                <td><asp:TextBox ID="txtNumero" runat="server" MaxLength="20" Width="100px" />
-                    <asp:LinkButton ID="lkbPesquisar" runat="server" Text="Pesquisar" /></td></tr>
+                <td><asp:Panel runat="server" DefaultButton="lkbPesquisar"><asp:TextBox ID="txtNumero" runat="server" MaxLength="20" Width="100px" />
+                    <asp:LinkButton ID="lkbPesquisar" runat="server" Text="Pesquisar" /></asp:Panel></td></tr>
         </table>
         <p><asp:Label ID="lblMsg" runat="server" ForeColor="Red" /></p>
         <asp:DataGrid ID="GridAdmin" runat="server" AutoGenerateColumns="False" AllowPaging="True" OnPageIndexChanged="AlteraPagina">

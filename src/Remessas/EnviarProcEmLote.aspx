@@ -62,7 +62,7 @@
                 <asp:BoundColumn DataField="Data" HeaderText="Data" DataFormatString="{0:dd/MM/yyyy}" />
                 <asp:BoundColumn DataField="Assunto" HeaderText="Assunto" />
                 <asp:BoundColumn DataField="Tipo" HeaderText="Tipo" />
-                <asp:ButtonColumn CommandName="Update" Text="Andamento" CausesValidation="False" />
+                <asp:TemplateColumn><ItemTemplate><asp:LinkButton ID="lkbAndamento" runat="server" CommandName="Update" Text="Andamento" CausesValidation="False" /></ItemTemplate></asp:TemplateColumn>
             </Columns>
         </asp:DataGrid>
         <p><asp:ImageButton ID="btnEnviar" runat="server" ImageUrl="~/Imagens/imagem.png" AlternateText="Enviar marcados" /> Enviar marcados

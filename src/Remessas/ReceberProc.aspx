@@ -44,7 +44,7 @@
                 <asp:BoundColumn DataField="Codigo" Visible="False" />
                 <asp:BoundColumn DataField="Numero" HeaderText="Número" />
                 <asp:BoundColumn DataField="Assunto" HeaderText="Assunto" />
-                <asp:ButtonColumn CommandName="Edit" Text="Andamento" />
+                <asp:TemplateColumn><ItemTemplate><asp:LinkButton ID="lkbAndamento" runat="server" CommandName="Edit" Text="Andamento" CausesValidation="False" /></ItemTemplate></asp:TemplateColumn>
                 <asp:BoundColumn DataField="Tipo" HeaderText="Tipo" />
                 <asp:BoundColumn DataField="Origem" HeaderText="Enviado por" />
                 <asp:BoundColumn DataField="Providencia" HeaderText="Providência" />
