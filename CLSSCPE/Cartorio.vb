@@ -56,7 +56,7 @@ Public Class Cartorio
     End Function
 
     Public Function ListarProcessosRemetidosAoCartorioPorNumero(ByVal idPrefeitura As Integer, ByVal numero As String) As DsProcessoAJU
-        Return Listar("NÃO", " AND p.Numero = @num", 1, idPrefeitura, "@num", numero)
+        Return Listar("NÃO", " AND CAST(p.Numero AS INT) = @num", 1, idPrefeitura, "@num", CLng(Val(numero)))
     End Function
 
     ''' <summary>The cartório user receives the process.</summary>
@@ -71,7 +71,7 @@ Public Class Cartorio
     End Function
 
     Public Function ListarProcessosRecebidosCartorioPorNumero(ByVal idPrefeitura As Integer, ByVal numero As String) As DsProcessoAJU
-        Return Listar("SIM", " AND p.Numero = @num", 1, idPrefeitura, "@num", numero)
+        Return Listar("SIM", " AND CAST(p.Numero AS INT) = @num", 1, idPrefeitura, "@num", CLng(Val(numero)))
     End Function
 
     ''' <summary>Searches of the processes the cartório keeps.</summary>

@@ -109,8 +109,8 @@ Public Class Correspondencia
 
     ''' <summary>The judicial-process number recorded on the city hall's administrative process of that number and year.</summary>
     Public Function PegaNumeroProcJudicial(ByVal idPrefeitura As Integer, ByVal numProcAdmin As String, ByVal anoProcAdmin As Integer) As String
-        Return banco.Texto("SELECT NumProcJudicial FROM TbProcessoAJU WHERE IDPrefeitura = @pref AND Numero = @numero AND YEAR(Data) = @ano",
-                           "@pref", idPrefeitura, "@numero", numProcAdmin, "@ano", anoProcAdmin)
+        Return banco.Texto("SELECT NumProcJudicial FROM TbProcessoAJU WHERE IDPrefeitura = @pref AND CAST(Numero AS INT) = @numero AND YEAR(Data) = @ano",
+                           "@pref", idPrefeitura, "@numero", CLng(Val(numProcAdmin)), "@ano", anoProcAdmin)
     End Function
 
     ''' <summary>Dispatches the correspondence from one user to another, with the instruction and its deadline.</summary>

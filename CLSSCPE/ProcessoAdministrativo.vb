@@ -138,8 +138,8 @@ Public Class ProcessoAdministrativo
 
     ''' <summary>ID of the city hall's administrative process with this number, of that year; 0 when there is none.</summary>
     Public Function PegaIDProcessoAdmin(ByVal idPrefeitura As Integer, ByVal numero As String, ByVal ano As Integer) As Integer
-        Return banco.Numero("SELECT MAX(IDProcessoA) FROM TbProcessoAJU WHERE IDPrefeitura = @pref AND Numero = @num AND YEAR(Data) = @ano",
-                            "@pref", idPrefeitura, "@num", numero, "@ano", ano)
+        Return banco.Numero("SELECT MAX(IDProcessoA) FROM TbProcessoAJU WHERE IDPrefeitura = @pref AND CAST(Numero AS INT) = @num AND YEAR(Data) = @ano",
+                            "@pref", idPrefeitura, "@num", CLng(Val(numero)), "@ano", ano)
     End Function
 
     ''' <summary>Processes of the city hall matching the condition, with the login of the user holding each one.</summary>
@@ -171,7 +171,7 @@ Public Class ProcessoAdministrativo
     End Function
 
     Public Function ListarDadosRelatorioProcAdminPorNumero(ByVal idPrefeitura As Integer, ByVal numero As String) As DsRelatorioProcAdmin
-        Return RelatorioProcAdmin("p.IDPrefeitura = @pref AND p.Numero = @num", 1, "@pref", idPrefeitura, "@num", numero.Trim())
+        Return RelatorioProcAdmin("p.IDPrefeitura = @pref AND CAST(p.Numero AS INT) = @num", 1, "@pref", idPrefeitura, "@num", CLng(Val(numero)))
     End Function
 
     ''' <summary>Processes whose number lies between the two numbers.</summary>
@@ -213,7 +213,7 @@ Public Class ProcessoAdministrativo
 
     ' The send pages' grid also shows correspondences: Codigo is the id in both lists.
     Private Const ConsultaEnviar As String = "SELECT p.IDProcessoA AS Codigo, p.IDProcessoA, p.Numero, p.Data, p.Assunto, p.Obs, p.Tipo, p.AssessorResp, " &
-        "u.Login AS UsuarioAtual FROM TbProcessoAJU p INNER JOIN TbUsuarioJU u ON u.IDUsuario = p.IDAtual WHERE p.IDAtual = @user"
+        "u.Login AS UsuarioAtual FROM TbProcessoAJU p INNER JOIN TbUsuarioJU u ON u.IDUsuario = p.IDAtual WHERE p.IDAtual = @user AND p.Cartorio <> 'SIM'"
 
     Private Function ListarEnviar(ByVal filtro As String, ByVal ParamArray parametros() As Object) As DsProcessoAJU
         Dim ds As New DsProcessoAJU
@@ -231,7 +231,7 @@ Public Class ProcessoAdministrativo
     End Function
 
     Public Function ListarProcessoAdminPorUsuarioEnviarPorNumero(ByVal idUsuario As Integer, ByVal numero As String) As DsProcessoAJU
-        Return ListarEnviar(" AND p.Numero = @num", "@user", idUsuario, "@num", numero)
+        Return ListarEnviar(" AND CAST(p.Numero AS INT) = @num", "@user", idUsuario, "@num", CLng(Val(numero)))
     End Function
 
     Public Function ListarProcessoAdminPorUsuarioEnviarPorNumero1(ByVal idUsuario As Integer, ByVal numero As String) As DsProcessoAJU

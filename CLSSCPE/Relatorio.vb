@@ -90,13 +90,13 @@ Public Class Relatorio
 
     Private Const SNIJ As String = "SECRETARIA DOS NEGÓCIOS JURÍDICOS"
 
-    Private Const AdminVinculado As String = "LEFT JOIN TbProcessoAJU a ON a.IDPrefeitura = j.IDPrefeitura AND a.Numero = j.NumProcAdmin AND YEAR(a.Data) = j.AnoProcAdmin "
+    Private Const AdminVinculado As String = "LEFT JOIN TbProcessoAJU a ON a.IDPrefeitura = j.IDPrefeitura AND CAST(a.Numero AS INT) = CAST(j.NumProcAdmin AS INT) AND YEAR(a.Data) = j.AnoProcAdmin "
 
     Private Const AdvogadoPrefeitura As String = "EXISTS (SELECT 1 FROM TbProcAdvogadoJU pa INNER JOIN TbAdvogadoJU v ON v.IDAdvogado = pa.IDAdvogado " &
         "WHERE pa.IDProcessoJ = j.IDProcessoJ AND v.AdvogadoPrefeitura = 'SIM' AND (@advogado = '' OR v.Nome = @advogado))"
 
     Private Const AssessorJudicial As String = "ISNULL((SELECT MAX(a.AssessorResp) FROM TbProcessoAJU a WHERE a.IDPrefeitura = j.IDPrefeitura " &
-        "AND a.Numero = j.NumProcAdmin AND YEAR(a.Data) = j.AnoProcAdmin), '')"
+        "AND CAST(a.Numero AS INT) = CAST(j.NumProcAdmin AS INT) AND YEAR(a.Data) = j.AnoProcAdmin), '')"
 
     ''' <summary>The judicial lists' orders, as NovoRelat3's: 1 number, 2 distribution date, 3 requerente, 4 subject.</summary>
     Private Shared Function OrdemJudiciais(ByVal ordem As Integer) As String
@@ -321,7 +321,7 @@ Public Class Relatorio
         Dim ds As New DsInconsistenciaA
         banco.Preencher(ds.TbProcessoAJU, "SELECT * FROM (SELECT p.IDProcessoA, p.Numero, p.Data, p.Tipo, p.Assunto, u.Login AS UsuarioAtual, " &
                         "CASE WHEN p.Tipo = 'APENSO' AND NOT EXISTS (SELECT 1 FROM TbProcessoAJU pp WHERE pp.IDPrefeitura = p.IDPrefeitura " &
-                        "AND pp.Numero = p.NumProcPrincipal AND YEAR(pp.Data) = p.AnoProcPrincipal) THEN 'PROCESSO PRINCIPAL NÃO CADASTRADO' " &
+                        "AND CAST(pp.Numero AS INT) = CAST(p.NumProcPrincipal AS INT) AND YEAR(pp.Data) = p.AnoProcPrincipal) THEN 'PROCESSO PRINCIPAL NÃO CADASTRADO' " &
                         "WHEN p.TemProcJudicial = 'SIM' AND NOT EXISTS (SELECT 1 FROM TbProcessoJJU j WHERE j.IDPrefeitura = p.IDPrefeitura " &
                         "AND j.Numero = p.NumProcJudicial AND (p.AnoProcJudicial = 0 OR YEAR(j.DataDistribuicao) = p.AnoProcJudicial)) THEN 'PROCESSO JUDICIAL NÃO CADASTRADO' " &
                         "ELSE '' END AS Inconsistencia FROM TbProcessoAJU p LEFT JOIN TbUsuarioJU u ON u.IDUsuario = p.IDAtual WHERE p.IDPrefeitura = @pref) t " &
@@ -341,7 +341,7 @@ Public Class Relatorio
         banco.Preencher(ds.TbProcessoJJU, "SELECT * FROM (SELECT j.IDProcessoJ, j.Numero, j.DataDistribuicao, j.Assunto, j.NomeForum, u.Login, " &
                         "CASE WHEN NOT EXISTS (SELECT 1 FROM TbFasesJU f WHERE f.IDProcessoJ = j.IDProcessoJ) THEN 'SEM ANDAMENTO' " &
                         "WHEN j.TemProcAdmin = 'SIM' AND NOT EXISTS (SELECT 1 FROM TbProcessoAJU a WHERE a.IDPrefeitura = j.IDPrefeitura " &
-                        "AND a.Numero = j.NumProcAdmin AND (j.AnoProcAdmin = 0 OR YEAR(a.Data) = j.AnoProcAdmin)) THEN 'PROCESSO ADMINISTRATIVO NÃO CADASTRADO' " &
+                        "AND CAST(a.Numero AS INT) = CAST(j.NumProcAdmin AS INT) AND (j.AnoProcAdmin = 0 OR YEAR(a.Data) = j.AnoProcAdmin)) THEN 'PROCESSO ADMINISTRATIVO NÃO CADASTRADO' " &
                         "ELSE '' END AS Inconsistencia FROM TbProcessoJJU j LEFT JOIN TbUsuarioJU u ON u.IDUsuario = j.IDUsuario WHERE j.IDPrefeitura = @pref) t " &
                         "WHERE Inconsistencia <> '' ORDER BY " & ordenacao, "@pref", idPrefeitura)
         Return ds

@@ -22,18 +22,18 @@
         <div><asp:ImageButton ID="btnRelatorioSMS" runat="server" ImageUrl="~/Imagens/imagem.png" AlternateText="Envio de SMS" /> Envio de SMS</div>
         <div><asp:ImageButton ID="btnRelatorio" runat="server" ImageUrl="~/Imagens/imagem.png" AlternateText="Relatórios" /> Relatórios</div>
         <div><asp:ImageButton ID="btnRelatorioCartorio" runat="server" ImageUrl="~/Imagens/imagem.png" AlternateText="Cartório" /> Cartório</div>
-        <span id="t3" runat="server">Relatórios do supervisor</span>
-        <span id="t4" runat="server">Prazos e precatórios</span>
-        <span id="t66" runat="server">Precatórios</span>
-        <div><asp:ImageButton ID="btnPrecat" runat="server" ImageUrl="~/Imagens/imagem.png" AlternateText="Precatórios" /> Precatórios</div>
-        <div><asp:ImageButton ID="btnPrazoProcJud" runat="server" ImageUrl="~/Imagens/imagem.png" AlternateText="Prazos judiciais" /> Prazos judiciais</div>
-        <div><asp:ImageButton ID="btnRelatCorresp" runat="server" ImageUrl="~/Imagens/imagem.png" AlternateText="Correspondências" /> Correspondências</div>
-        <span id="t13" runat="server">Processos parados</span>
-        <span id="t14" runat="server"></span>
-        <span id="t15" runat="server"></span>
-        <span id="t16" runat="server"></span>
-        <span id="t55" runat="server">Sem movimento há 30 dias</span>
-        <div><asp:ImageButton ID="btnRelatProcSemMovto30" runat="server" ImageUrl="~/Imagens/imagem.png" AlternateText="Sem movimento há 30 dias" /> Sem movimento há 30 dias</div>
+        <div id="t3" runat="server">Relatórios do supervisor
+            <span id="t4" runat="server">Prazos e precatórios</span>
+            <span id="t66" runat="server">Precatórios</span>
+            <div><asp:ImageButton ID="btnPrecat" runat="server" ImageUrl="~/Imagens/imagem.png" AlternateText="Precatórios" /> Precatórios</div>
+            <div><asp:ImageButton ID="btnPrazoProcJud" runat="server" ImageUrl="~/Imagens/imagem.png" AlternateText="Prazos judiciais" /> Prazos judiciais</div>
+            <div><asp:ImageButton ID="btnRelatCorresp" runat="server" ImageUrl="~/Imagens/imagem.png" AlternateText="Correspondências" /> Correspondências</div></div>
+        <div id="t13" runat="server">Processos parados
+            <span id="t14" runat="server"></span>
+            <span id="t15" runat="server"></span>
+            <span id="t16" runat="server"></span>
+            <span id="t55" runat="server">Sem movimento há 30 dias</span>
+            <div><asp:ImageButton ID="btnRelatProcSemMovto30" runat="server" ImageUrl="~/Imagens/imagem.png" AlternateText="Sem movimento há 30 dias" /> Sem movimento há 30 dias</div></div>
         <asp:Label ID="lblIDUsuario" runat="server" Visible="False" />
         <span id="t2" runat="server">Assessoria</span>
         <span id="t123" runat="server"></span>

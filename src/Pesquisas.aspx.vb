@@ -243,6 +243,15 @@ Public Class Pesquisas
         Response.Write(sScript)
     End Sub
 
+    Private Sub btnRelatProcSemMovto30_Click(ByVal sender As System.Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles btnRelatProcSemMovto30.Click
+        Dim sScript As String
+
+        sScript = "<script> window.open('Relatorio/NovoRelat17.aspx"
+        sScript += "', '', 'height=810, width=1080, top=10, left=2, scrollbars=yes, resizable=yes')</script>"
+
+        Response.Write(sScript)
+    End Sub
+
     Private Sub btnAssessor_Click(ByVal sender As System.Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles btnAssessor.Click
         Dim sScript As String
 

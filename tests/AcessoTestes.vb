@@ -79,4 +79,15 @@ Public Class AcessoTestes
         Assert.Equal("utf-8", resposta.Content.Headers.ContentType.CharSet)
     End Sub
 
+    <Fact>
+    Public Sub PesquisasMostraOsRelatoriosDoSupervisorSoAoSupervisor()
+        Dim supervisor = Navegador.ComoSupervisor().Abrir("Pesquisas.aspx")
+        Dim nivel2 = Navegador.ComoNivel2().Abrir("Pesquisas.aspx")
+        For Each botao In {"btnPrecat", "btnPrazoProcJud", "btnRelatCorresp", "btnRelatProcSemMovto30"}
+            Assert.Contains("name=""" & botao & """", supervisor)
+            Assert.DoesNotContain("name=""" & botao & """", nivel2)
+        Next
+        Assert.Contains("name=""btnExtrato""", nivel2)
+    End Sub
+
 End Class

@@ -161,4 +161,18 @@ Public Class CartorioTestes
         Assert.Contains("A SESSÃO EXPIROU FAVOR EFETUAR O LOGIN NOVAMENTE", New Navegador().Abrir(pagina))
     End Sub
 
+    ''' <summary>A process sent to the cartório leaves the sender's Enviar list; returned by the cartório, it is back.</summary>
+    <Fact>
+    Public Sub ProcessoNoCartorioSaiDaListaDeEnviarEVoltaNaDevolucao()
+        Dim numero = EnviarAoCartorio()
+        Dim s = Navegador.ComoSupervisor()
+        s.Abrir("Remessas/EnviarProc.aspx?lk=2")
+        Assert.Equal("", ProcessoAdministrativoTestes.Linha(s.Postar("lkbPesquisar", New Dictionary(Of String, String) From {{"txtNumero", numero}}), numero))
+        Dim n = ComoCartorio()
+        Receber(n, numero)
+        Abrir(n, "btnPesquisar")
+        Assert.Contains("Processo(s) devolvido(s) ao(s) usuário(s).", n.ClicarImagem("Imagebutton6", Marcar(PesquisarNumero(n, numero), numero)))
+        Assert.NotEqual("", ProcessoAdministrativoTestes.Linha(s.Postar("lkbPesquisar", New Dictionary(Of String, String) From {{"txtNumero", numero}}), numero))
+    End Sub
+
 End Class

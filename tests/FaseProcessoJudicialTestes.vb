@@ -188,4 +188,16 @@ Public Class FaseProcessoJudicialTestes
         Next
     End Sub
 
+    ''' <summary>The process names its administrative process as typed, unpadded; ProcAdmin stores that one zero-padded. The extract's link opens it.</summary>
+    <Fact>
+    Public Sub ExtratoAbreOProcessoAdministrativoDeNumeroSemZeros()
+        Dim n = Navegador.ComoSupervisor()
+        Dim numero = New Random().Next(1000, 10000).ToString()
+        ProcessoAdministrativoTestes.CriarProcesso(n, numero:=numero)
+        Dim d = ProcessoJudicialTestes.CriarProcesso(n, numero)
+        AbrirExtrato(n, d("Numero"))
+        n.Postar("Label1")
+        Assert.Contains("0" & numero, Janela(n, "/Consultas/AndamentoAdmin.aspx"))
+    End Sub
+
 End Class

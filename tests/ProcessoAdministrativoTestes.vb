@@ -38,8 +38,9 @@ Public Class ProcessoAdministrativoTestes
     ''' file; an apenso when the principal's number is given) and leaves ProcAdmin showing it.
     ''' </summary>
     Public Shared Function CriarProcesso(n As Navegador, Optional obs As String = "PROCESSO DE TESTE", Optional data As String = "10/03/2025",
-                                         Optional classificacao As String = "ADMINISTRATIVO", Optional principal As String = "") As (Numero As String, Parte As String, Assunto As String)
-        Dim numero = Interlocked.Increment(ultimoNumero).ToString()
+                                         Optional classificacao As String = "ADMINISTRATIVO", Optional principal As String = "",
+                                         Optional numero As String = Nothing) As (Numero As String, Parte As String, Assunto As String)
+        numero = If(numero, Interlocked.Increment(ultimoNumero).ToString())
         Dim parte = NovaParte(n)
         Dim assunto = Unico("ASSUNTO")
         n.Abrir("Cadastros.aspx")

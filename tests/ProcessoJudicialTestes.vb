@@ -69,7 +69,7 @@ Public Class ProcessoJudicialTestes
     ''' added through the quick-add pop-ups and picked on ProcJudicial, a file is attached, then Incluir. Returns the values
     ''' used (and "ID", "Pagina"); n stays on ProcJudicial with the new process in the grid.
     ''' </summary>
-    Public Shared Function CriarProcesso(n As Navegador) As Dictionary(Of String, String)
+    Public Shared Function CriarProcesso(n As Navegador, Optional procAdmin As String = "") As Dictionary(Of String, String)
         Dim d As New Dictionary(Of String, String) From {
             {"Numero", Digitos(12)}, {"Requerente", Unico("REQUERENTE")}, {"Requerido", Unico("REQUERIDO")},
             {"AdvRequerente", Unico("ADVOGADO A")}, {"AdvRequerido", Unico("ADVOGADO B")}, {"Orgao", Unico("FORUM")},
@@ -97,12 +97,17 @@ Public Class ProcessoJudicialTestes
         Evento(n, "lstAssunto", "lstAssunto", d("Assunto"))
         n.EnviarArquivo("txtImagem", d("Anexo"), Encoding.UTF8.GetBytes("conteudo " & d("Anexo")),
                         New Dictionary(Of String, String) From {{"__EVENTTARGET", "Linkbutton12"}, {"__EVENTARGUMENT", ""}})
-        d("Pagina") = n.ClicarImagem("ImageButton1", New Dictionary(Of String, String) From {
+        Dim campos As New Dictionary(Of String, String) From {
             {"txtNumProcesso", d("Numero")}, {"txtDataDistrib", "15/03/" & d("Ano")}, {"txtQtdadeVolume", "2"},
             {"txtNumOrdemControle", d("NumOrdem")}, {"txtData", d("Ano")}, {"txtNossoNumero", d("NossoNumero")},
             {"ddlForumComarca", d("Orgao")}, {"txtNumeroCartorio", "2ª"}, {"ddlCartorioVara", d("Vara")}, {"ddlRito", d("Rito")},
             {"ddlClassific", d("Classificacao")}, {"txtValor", "1500,50"}, {"ddlTemAnexo", "SIM"}, {"chkRequerido", "on"},
-            {"txtObs", "PROCESSO DE TESTE"}})
+            {"txtObs", "PROCESSO DE TESTE"}}
+        If procAdmin <> "" Then
+            Evento(n, "ddlProc", "ddlProc", "SIM")
+            campos("txtNumProcAdmin") = procAdmin : campos("txtAnoProcAdmin") = "2025"
+        End If
+        d("Pagina") = n.ClicarImagem("ImageButton1", campos)
         d("ID") = Regex.Match(Linha(n.Pagina, d("Numero")), "<td>(\d+)</td>").Groups(1).Value
         Return d
     End Function

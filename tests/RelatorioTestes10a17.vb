@@ -155,7 +155,7 @@ Public Class RelatorioTestes10a17
         Dim n = Navegador.ComoSupervisor()
         Dim parado = ProcessoAdministrativoTestes.CriarProcesso(n, data:="10/03/2010").Numero
         Dim novo = ProcessoAdministrativoTestes.CriarProcesso(n, data:=Date.Today.ToString("dd/MM/yyyy")).Numero
-        n.Abrir("Relatorio/NovoRelat17.aspx")
+        Abrir(n, "btnRelatProcSemMovto30", "NovoRelat17.aspx")
         n.ClicarImagem("btnPesquisar", New Dictionary(Of String, String) From {{"ddlUsuario", "supervisor"}, {"ddlOrdenarPor", "2"}})
         Dim linha = ProcessoJudicialTestes.Linha(n.Pagina, parado)
         Assert.Contains(">supervisor<", linha)

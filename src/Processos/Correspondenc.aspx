@@ -33,8 +33,8 @@
                 <asp:TextBox ID="txtNumProcOrigem" runat="server" MaxLength="50" Visible="False" />
                 <asp:Label ID="lblAnoProcesso" runat="server" Text="Ano:" Visible="False" />
                 <asp:TextBox ID="txtAnoProcesso" runat="server" MaxLength="4" Width="50px" Visible="False" /></td></tr>
-            <tr><td>Processo judicial:</td><td><asp:Panel runat="server" DefaultButton="LinkButton3"><asp:TextBox ID="txtNumProcJud" runat="server" MaxLength="50" />
-                <asp:LinkButton ID="LinkButton3" runat="server" Text="Buscar pelo processo administrativo" CausesValidation="False" /></asp:Panel></td></tr>
+            <tr><td>Processo judicial:</td><td><asp:TextBox ID="txtNumProcJud" runat="server" MaxLength="50" />
+                <asp:LinkButton ID="LinkButton3" runat="server" Text="Buscar pelo processo administrativo" CausesValidation="False" /></td></tr>
             <tr><td>Tem anexo:</td><td><asp:DropDownList ID="ddlTemAnexo" runat="server">
                 <asp:ListItem>NÃO</asp:ListItem><asp:ListItem>SIM</asp:ListItem></asp:DropDownList>
                 <input id="txtImagem" type="file" runat="server" /></td></tr>
