@@ -213,7 +213,7 @@ Public Class ProcessoAdministrativo
 
     ' The send pages' grid also shows correspondences: Codigo is the id in both lists.
     Private Const ConsultaEnviar As String = "SELECT p.IDProcessoA AS Codigo, p.IDProcessoA, p.Numero, p.Data, p.Assunto, p.Obs, p.Tipo, p.AssessorResp, " &
-        "u.Login AS UsuarioAtual FROM TbProcessoAJU p INNER JOIN TbUsuarioJU u ON u.IDUsuario = p.IDAtual WHERE p.IDAtual = @user AND p.Cartorio <> 'SIM'"
+        "u.Login AS UsuarioAtual FROM TbProcessoAJU p INNER JOIN TbUsuarioJU u ON u.IDUsuario = p.IDAtual WHERE p.IDAtual = @user AND p.Cartorio = 'NÃO'"
 
     Private Function ListarEnviar(ByVal filtro As String, ByVal ParamArray parametros() As Object) As DsProcessoAJU
         Dim ds As New DsProcessoAJU

@@ -2,6 +2,12 @@ Public Class ProcessoJudicial
 
     Private ReadOnly banco As New BancoDados
 
+    ''' <summary>
+    ''' The administrative process a (of the city hall) that the judicial process j names: ProcAdmin stores its number
+    ''' zero-padded and the judicial process keeps it as typed, so the two are compared as numbers.
+    ''' </summary>
+    Friend Const AdminDoJudicial As String = "a.IDPrefeitura = j.IDPrefeitura AND CAST(a.Numero AS INT) = CAST(j.NumProcAdmin AS INT)"
+
 #Region "Ritos"
 
     ''' <summary>Rites of the city hall; idRito 0 = all.</summary>
@@ -253,7 +259,7 @@ Public Class ProcessoJudicial
         Dim todos As New List(Of Object)(parametros)
         todos.AddRange(New Object() {"@pref", idPrefeitura, "@como", If(ret = 1, "REQUERENTE", If(ret = 2, "REQUERIDA", ""))})
         banco.Preencher(ds.TbProcessoJJU, "SELECT j.IDProcessoJ, j.Numero, j.DataDistribuicao, j.Assunto, j.NomeForum, j.PrefeituraComo, " &
-                        "(SELECT MAX(a.IDProcessoA) FROM TbProcessoAJU a WHERE a.IDPrefeitura = j.IDPrefeitura AND CAST(a.Numero AS INT) = CAST(j.NumProcAdmin AS INT) AND YEAR(a.Data) = j.AnoProcAdmin) AS IDProcessoA " &
+                        "(SELECT MAX(a.IDProcessoA) FROM TbProcessoAJU a WHERE " & AdminDoJudicial & " AND YEAR(a.Data) = j.AnoProcAdmin) AS IDProcessoA " &
                         "FROM TbProcessoJJU j WHERE j.IDPrefeitura = @pref AND (@como = '' OR j.PrefeituraComo = @como) AND " & condicao & " ORDER BY j.Numero",
                         todos.ToArray())
         Return ds

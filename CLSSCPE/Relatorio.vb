@@ -90,13 +90,12 @@ Public Class Relatorio
 
     Private Const SNIJ As String = "SECRETARIA DOS NEGÓCIOS JURÍDICOS"
 
-    Private Const AdminVinculado As String = "LEFT JOIN TbProcessoAJU a ON a.IDPrefeitura = j.IDPrefeitura AND CAST(a.Numero AS INT) = CAST(j.NumProcAdmin AS INT) AND YEAR(a.Data) = j.AnoProcAdmin "
+    Private Const AdminVinculado As String = "LEFT JOIN TbProcessoAJU a ON " & ProcessoJudicial.AdminDoJudicial & " AND YEAR(a.Data) = j.AnoProcAdmin "
 
     Private Const AdvogadoPrefeitura As String = "EXISTS (SELECT 1 FROM TbProcAdvogadoJU pa INNER JOIN TbAdvogadoJU v ON v.IDAdvogado = pa.IDAdvogado " &
         "WHERE pa.IDProcessoJ = j.IDProcessoJ AND v.AdvogadoPrefeitura = 'SIM' AND (@advogado = '' OR v.Nome = @advogado))"
 
-    Private Const AssessorJudicial As String = "ISNULL((SELECT MAX(a.AssessorResp) FROM TbProcessoAJU a WHERE a.IDPrefeitura = j.IDPrefeitura " &
-        "AND CAST(a.Numero AS INT) = CAST(j.NumProcAdmin AS INT) AND YEAR(a.Data) = j.AnoProcAdmin), '')"
+    Private Const AssessorJudicial As String = "ISNULL((SELECT MAX(a.AssessorResp) FROM TbProcessoAJU a WHERE " & ProcessoJudicial.AdminDoJudicial & " AND YEAR(a.Data) = j.AnoProcAdmin), '')"
 
     ''' <summary>The judicial lists' orders, as NovoRelat3's: 1 number, 2 distribution date, 3 requerente, 4 subject.</summary>
     Private Shared Function OrdemJudiciais(ByVal ordem As Integer) As String
@@ -340,8 +339,8 @@ Public Class Relatorio
         If ordem = 3 Then ordenacao = "Assunto, Numero"
         banco.Preencher(ds.TbProcessoJJU, "SELECT * FROM (SELECT j.IDProcessoJ, j.Numero, j.DataDistribuicao, j.Assunto, j.NomeForum, u.Login, " &
                         "CASE WHEN NOT EXISTS (SELECT 1 FROM TbFasesJU f WHERE f.IDProcessoJ = j.IDProcessoJ) THEN 'SEM ANDAMENTO' " &
-                        "WHEN j.TemProcAdmin = 'SIM' AND NOT EXISTS (SELECT 1 FROM TbProcessoAJU a WHERE a.IDPrefeitura = j.IDPrefeitura " &
-                        "AND CAST(a.Numero AS INT) = CAST(j.NumProcAdmin AS INT) AND (j.AnoProcAdmin = 0 OR YEAR(a.Data) = j.AnoProcAdmin)) THEN 'PROCESSO ADMINISTRATIVO NÃO CADASTRADO' " &
+                        "WHEN j.TemProcAdmin = 'SIM' AND NOT EXISTS (SELECT 1 FROM TbProcessoAJU a WHERE " & ProcessoJudicial.AdminDoJudicial & " " &
+                        "AND (j.AnoProcAdmin = 0 OR YEAR(a.Data) = j.AnoProcAdmin)) THEN 'PROCESSO ADMINISTRATIVO NÃO CADASTRADO' " &
                         "ELSE '' END AS Inconsistencia FROM TbProcessoJJU j LEFT JOIN TbUsuarioJU u ON u.IDUsuario = j.IDUsuario WHERE j.IDPrefeitura = @pref) t " &
                         "WHERE Inconsistencia <> '' ORDER BY " & ordenacao, "@pref", idPrefeitura)
         Return ds

@@ -231,9 +231,7 @@ Public Class RemessaTestes
         Dim u = Navegador.ComoNivel2()
         u.Abrir("Remessas/ReceberProc.aspx?lk=2")
         Comando(u, p.Numero, "Andamento")
-        Dim janela = Regex.Match(u.Pagina, "window\.open\('([^']+)'").Groups(1).Value
-        Assert.StartsWith("../Consultas/AndamentoAdmin.aspx", janela)
-        Assert.Contains("<td>PARA PARECER</td>", u.Abrir(New Uri(u.Endereco, janela).ToString()))
+        Assert.Contains("<td>PARA PARECER</td>", FaseProcessoJudicialTestes.Janela(u, "/Consultas/AndamentoAdmin.aspx"))
     End Sub
 
 End Class
