@@ -100,7 +100,7 @@ Public Class ProcessoAdministrativo
         Dim apenso As DsProcessoAJU = ListarProcessoAdmin(idPrefeitura, idProcesso)
         If apenso.TbProcessoAJU.Count = 0 OrElse apenso.TbProcessoAJU(0).Tipo <> "APENSO" Then Return 0
         Return banco.Numero("SELECT MAX(IDProcessoA) FROM TbProcessoAJU WHERE IDPrefeitura = @pref AND CAST(Numero AS INT) = @num AND YEAR(Data) = @ano",
-                            "@pref", idPrefeitura, "@num", CInt(Val(apenso.TbProcessoAJU(0).NumProcPrincipal)), "@ano", apenso.TbProcessoAJU(0).AnoProcPrincipal)
+                            "@pref", idPrefeitura, "@num", CLng(Val(apenso.TbProcessoAJU(0).NumProcPrincipal)), "@ano", apenso.TbProcessoAJU(0).AnoProcPrincipal)
     End Function
 
     ''' <summary>The apensos whose principal is this process.</summary>
@@ -110,7 +110,7 @@ Public Class ProcessoAdministrativo
         If principal.TbProcessoAJU.Count = 0 OrElse principal.TbProcessoAJU(0).IsDataNull() Then Return ds
         banco.Preencher(ds.TbProcessoAJU, "SELECT " & Colunas & " FROM TbProcessoAJU WHERE IDPrefeitura = @pref AND Tipo = 'APENSO' " &
                         "AND CAST(NumProcPrincipal AS INT) = @num AND AnoProcPrincipal = @ano ORDER BY Numero",
-                        "@pref", idPrefeitura, "@num", CInt(Val(principal.TbProcessoAJU(0).Numero)), "@ano", principal.TbProcessoAJU(0).Data.Year)
+                        "@pref", idPrefeitura, "@num", CLng(Val(principal.TbProcessoAJU(0).Numero)), "@ano", principal.TbProcessoAJU(0).Data.Year)
         Return ds
     End Function
 

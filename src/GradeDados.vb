@@ -1,8 +1,8 @@
 ''' <summary>
-''' The DataGrid of every page (Web.config's tagMapping puts it in place of asp:DataGrid), doing on
-''' Mono what the pages rely on .NET's grid to do: a ButtonColumn's links validate only as the
-''' column's CausesValidation says, and a bind whose CurrentPageIndex lies past the last page throws
-''' the HttpException that the pages catch to go back to the first page.
+''' The DataGrid of every page (Web.config's tagMapping puts it in place of asp:DataGrid). On Mono a
+''' ButtonColumn's links validate only as the column's CausesValidation says, as on .NET; and a bind
+''' whose CurrentPageIndex lies past the last page shows the first page, which the pages mean where
+''' they set the index back to zero.
 ''' </summary>
 Public Class GradeDados
     Inherits DataGrid
@@ -20,10 +20,11 @@ Public Class GradeDados
         Next
     End Sub
 
-    Protected Overrides Sub CreateControlHierarchy(ByVal useDataSource As Boolean)
-        MyBase.CreateControlHierarchy(useDataSource)
-        If useDataSource AndAlso AllowPaging AndAlso Not AllowCustomPaging AndAlso CurrentPageIndex >= Math.Max(PageCount, 1) Then
-            Throw New HttpException("Invalid CurrentPageIndex value. It must be >= 0 and < the PageCount.")
+    Public Overrides Sub DataBind()
+        MyBase.DataBind()
+        If AllowPaging AndAlso Not AllowCustomPaging AndAlso CurrentPageIndex >= Math.Max(PageCount, 1) Then
+            CurrentPageIndex = 0
+            MyBase.DataBind()
         End If
     End Sub
 

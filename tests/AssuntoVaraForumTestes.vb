@@ -145,14 +145,16 @@ Public Class AssuntoVaraForumTestes
         Assert.DoesNotContain("Inativar", achada)
     End Sub
 
-    ''' <summary>From the grid's second page, a search with one page of rows shows its first page.</summary>
-    <Fact>
-    Public Sub PesquisaMenorVoltaAPrimeiraPagina()
+    ''' <summary>From the grid's second page, a search with one page of rows shows its first page (CadVara's code catches the page index error, CadForum's doesn't).</summary>
+    <Theory>
+    <InlineData("Vara")>
+    <InlineData("Forum")>
+    Public Sub PesquisaMenorVoltaAPrimeiraPagina(tela As String)
         Dim n = Navegador.ComoSupervisor()
-        AbrirTela(n, "Vara")
+        AbrirTela(n, tela)
         Dim prefixo = Novo("PAGINA")
         For i = 0 To 10
-            Incluir(n, "Vara", prefixo & " " & i)
+            Incluir(n, tela, prefixo & " " & i)
         Next
         Pesquisar(n, prefixo)
         n.Comando(n.Pagina, "2")

@@ -271,4 +271,17 @@ Public Class ProcessoAdministrativoTestes
         Assert.Contains("<td>" & apenso.Numero & "</td>", Extrato(n, principal.Numero))
     End Sub
 
+    ''' <summary>ProcAdmin takes numbers of up to 20 digits; the extract of one past Integer's range lists its apenso, and the apenso's names it.</summary>
+    <Fact>
+    Public Sub ExtratoDeNumeroLongoMostraApensoEPrincipal()
+        Dim n = Navegador.ComoSupervisor()
+        Dim principal = CriarProcesso(n, numero:="30000" & Interlocked.Increment(ultimoNumero))
+        Dim apenso = CriarProcesso(n, principal:=principal.Numero)
+        Pesquisar(n, principal.Numero)
+        Assert.Contains("<td>" & apenso.Numero & "</td>", Extrato(n, principal.Numero))
+        AbrirProcessos(n)
+        Pesquisar(n, apenso.Numero)
+        Assert.Contains("id=""lblNumeroP"">" & principal.Numero & "<", Extrato(n, apenso.Numero))
+    End Sub
+
 End Class

@@ -25,17 +25,17 @@
             <tr><td><asp:Label ID="lblReceberPor" runat="server" Text="Usuário:" /></td>
                 <td><asp:DropDownList ID="ddlUsuarios" runat="server" AutoPostBack="True" CausesValidation="False" /></td></tr>
             <tr><td>Número:</td>
-                <td><asp:TextBox ID="txtNumero" runat="server" MaxLength="20" Width="100px" />
-                    <asp:LinkButton ID="lkbPesquisar" runat="server" Text="Pesquisar" CausesValidation="False" /></td></tr>
+                <td><asp:Panel runat="server" DefaultButton="lkbPesquisar"><asp:TextBox ID="txtNumero" runat="server" MaxLength="20" Width="100px" />
+                    <asp:LinkButton ID="lkbPesquisar" runat="server" Text="Pesquisar" CausesValidation="False" /></asp:Panel></td></tr>
             <tr><td>Assunto:</td>
-                <td><asp:TextBox ID="txtAssunto" runat="server" MaxLength="200" Width="250px" />
-                    <asp:LinkButton ID="LinkButton1" runat="server" Text="Pesquisar" CausesValidation="False" /></td></tr>
+                <td><asp:Panel runat="server" DefaultButton="LinkButton1"><asp:TextBox ID="txtAssunto" runat="server" MaxLength="200" Width="250px" />
+                    <asp:LinkButton ID="LinkButton1" runat="server" Text="Pesquisar" CausesValidation="False" /></asp:Panel></td></tr>
             <tr><td>Observação:</td>
-                <td><asp:TextBox ID="txtObs" runat="server" MaxLength="200" Width="250px" />
-                    <asp:LinkButton ID="LinkButton2" runat="server" Text="Pesquisar" CausesValidation="False" /></td></tr>
+                <td><asp:Panel runat="server" DefaultButton="LinkButton2"><asp:TextBox ID="txtObs" runat="server" MaxLength="200" Width="250px" />
+                    <asp:LinkButton ID="LinkButton2" runat="server" Text="Pesquisar" CausesValidation="False" /></asp:Panel></td></tr>
             <tr><td>Interessado:</td>
-                <td><asp:TextBox ID="txtInteressado" runat="server" MaxLength="150" Width="250px" />
-                    <asp:LinkButton ID="Linkbutton3" runat="server" Text="Pesquisar" CausesValidation="False" /></td></tr>
+                <td><asp:Panel runat="server" DefaultButton="Linkbutton3"><asp:TextBox ID="txtInteressado" runat="server" MaxLength="150" Width="250px" />
+                    <asp:LinkButton ID="Linkbutton3" runat="server" Text="Pesquisar" CausesValidation="False" /></asp:Panel></td></tr>
             <tr><td>Enviar para:</td>
                 <td><asp:DropDownList ID="ddlUsuario1" runat="server" /></td></tr>
             <tr><td>Providência:</td>
