@@ -15,6 +15,14 @@ Public Class ArquivoAnexo
         Return ds
     End Function
 
+    ''' <summary>True for a file name whose extension the web server runs as a page or handler; the attachment folders
+    ''' (Processos/ImagensA, ImagensJ, ImagensC) lie inside the site, so such a file is not stored there.</summary>
+    Public Shared Function ExtensaoBloqueada(ByVal nome As String) As Boolean
+        Dim bloqueadas() As String = {".aspx", ".asp", ".asa", ".ashx", ".asmx", ".asax", ".ascx", ".axd", ".master", ".svc", ".config",
+                                      ".cshtml", ".vbhtml", ".soap", ".rem", ".cer", ".cdx", ".idc", ".shtml", ".shtm", ".stm", ".php"}
+        Return Array.IndexOf(bloqueadas, System.IO.Path.GetExtension(nome.TrimEnd("."c, " "c)).ToLowerInvariant()) >= 0
+    End Function
+
     Public Sub RemoverArquivoAnexo(ByVal tipo As Integer, ByVal idRegistro As Integer)
         banco.Executar("DELETE FROM TbArquivoAnexo WHERE Tipo = @tipo AND IDRegistro = @id", "@tipo", tipo, "@id", idRegistro)
     End Sub
