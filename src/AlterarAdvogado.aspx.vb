@@ -53,6 +53,10 @@ Public Class AlterarAdvogado
             If Not Session("User") Is Nothing Then
                 Dim Criptografia As New CLSSCPE.Criptografia
                 lblIDUsuario.Text = Session("User")
+                If Request.QueryString("idadvogado") Is Nothing Then
+                    lblMsg.Text = "Advogado não informado."
+                    Exit Sub
+                End If
                 lblIDAdvogado.Text = Criptografia.DescriptografarURL(Request.QueryString("idadvogado").ToString, "#!$a36?@")
                 CarregaDados()
             Else
