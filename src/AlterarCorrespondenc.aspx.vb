@@ -197,7 +197,7 @@ Partial Public Class AlterarCorrespondenc
                 objCorres.AlterarCorrespondencia(IDCorresp, IDPartes, Tipo, num_proc, data, dataR, assunto, temprocadmin, numadmin, procadmin, anoadmin, autor, Remetente, novodoc, andamento, txtNumProcJud.Text)
 
                 Dim objAuditoria As New CLSSCPE.Auditoria
-                objAuditoria.RegistrarAcaoEfetuada(IDPref, "USUÁRIO ALTEROU CORRESPONDÊNCIA " & Tipo.ToUpper & " N° " & numadmin.ToString, Convert.ToInt32(lblIDUsuario.Text))
+                objAuditoria.RegistrarAcaoEfetuada(IDPref, "USUÁRIO ALTEROU CORRESPONDÊNCIA " & Tipo.ToUpper & " N° " & num_proc, Convert.ToInt32(lblIDUsuario.Text))
 
                 'LIMPAR TELA
                 txtNumProcesso.Text = ""
