@@ -30,6 +30,12 @@ Public Class AlterarProcAdmin
 
         'Put user code to initialize the page here
 
+        If IsPostBack AndAlso Session("User") Is Nothing Then
+            Me.Controls.Clear()
+            Response.Write("A SESSÃO EXPIROU FAVOR EFETUAR O LOGIN NOVAMENTE")
+            Response.End()
+        End If
+
         If Not IsPostBack Then
             If Session("User") IsNot Nothing Then
 
@@ -266,7 +272,11 @@ Public Class AlterarProcAdmin
                     AnoPP = 0
                 Else
                     NumProcPrinc = txtNumProcPrincipal.Text
-                    AnoPP = Convert.ToInt16(txtAnoPP.Text)
+                    If txtAnoPP.Text = "" Then
+                        AnoPP = 0
+                    Else
+                        AnoPP = Convert.ToInt16(txtAnoPP.Text)
+                    End If
                 End If
 
                 Assunto = lblAssuntoSelecionado.Text
@@ -363,7 +373,16 @@ Public Class AlterarProcAdmin
     End Sub
 
     Private Sub Linkbutton3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Linkbutton3.Click
+        If txtImagem.PostedFile Is Nothing OrElse txtImagem.PostedFile.FileName = "" Then
+            lblMsg.Text = "Favor selecione um arquivo para anexar."
+            Exit Sub
+        End If
         PegaArquivo()
+        If ArquivoAnexo.ExtensaoBloqueada(nomeArqFinal) Then
+            lblMsg.Text = "Tipo de arquivo não permitido."
+            Exit Sub
+        End If
+        lblMsg.Text = ""
         txtImagem.PostedFile.SaveAs(Server.MapPath(".") + "\ImagensA\" + nomeArqFinal)
         lstArquivosAnexos.Items.Add(nomeArqFinal)
     End Sub

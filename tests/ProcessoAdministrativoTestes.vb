@@ -147,6 +147,8 @@ Public Class ProcessoAdministrativoTestes
         AdicionarInteressado(n, segunda)
         n.EnviarArquivo("txtImagem", "outro" & p.Numero & ".txt", Text.Encoding.UTF8.GetBytes("OUTRO"),
                         New Dictionary(Of String, String) From {{"__EVENTTARGET", "Linkbutton3"}, {"__EVENTARGUMENT", ""}})
+        Assert.Contains("Tipo de arquivo não permitido.", n.EnviarArquivo("txtImagem", "pagina" & p.Numero & ".aspx", Text.Encoding.UTF8.GetBytes("<%@ Page %>"),
+                        New Dictionary(Of String, String) From {{"__EVENTTARGET", "Linkbutton3"}, {"__EVENTARGUMENT", ""}}))
         Assert.Contains("Processo alterado com sucesso.", n.ClicarImagem("ImageButton1", New Dictionary(Of String, String) From {
             {"ddlUsuario", assessor}, {"txtObs", "alterado"}}))
         n.ClicarImagem("ImageButton2")
@@ -156,8 +158,26 @@ Public Class ProcessoAdministrativoTestes
         Assert.Contains("<td>" & segunda & "</td>", pagina)
         Assert.Contains("<td>anexo" & p.Numero & ".txt</td>", pagina)
         Assert.Contains("<td>outro" & p.Numero & ".txt</td>", pagina)
+        Assert.DoesNotContain("pagina" & p.Numero & ".aspx", pagina)
         Assert.Contains("id=""lblAssessorResp"">" & assessor & "<", pagina)
         Assert.Contains("id=""lblObs"">ALTERADO<", pagina)
+    End Sub
+
+    ''' <summary>Sair (Acesso.aspx) ends the login; the form still open in the browser then changes nothing.</summary>
+    <Fact>
+    Public Sub DepoisDeSairOFormularioAbertoNaoAltera()
+        Dim n = Navegador.ComoSupervisor()
+        Dim p = CriarProcesso(n)
+        Comando(n, p.Numero, "Alterar")
+        Dim formulario = (n.Pagina, n.Endereco)
+        n.Abrir("Acesso.aspx")
+        n.Pagina = formulario.Pagina
+        n.Endereco = formulario.Endereco
+        Assert.Contains("A SESSÃO EXPIROU FAVOR EFETUAR O LOGIN NOVAMENTE", n.ClicarImagem("ImageButton1", New Dictionary(Of String, String) From {{"txtObs", "alterado"}}))
+        n = Navegador.ComoSupervisor()
+        AbrirProcessos(n)
+        Pesquisar(n, p.Numero)
+        Assert.Contains("id=""lblObs"">PROCESSO DE TESTE<", Extrato(n, p.Numero))
     End Sub
 
     <Fact>
