@@ -25,6 +25,11 @@ Public Class AlterarProcJudicial
 #End Region
 
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load, Me.Load
+        If IsPostBack AndAlso Session("User") Is Nothing Then
+            Me.Controls.Clear()
+            Response.Write("A SESSÃO EXPIROU FAVOR EFETUAR O LOGIN NOVAMENTE")
+            Response.End()
+        End If
         If Not Page.IsPostBack Then
             If Not Session("User") Is Nothing Then
                 Dim objCript As New CLSSCPE.Criptografia
@@ -334,7 +339,11 @@ Public Class AlterarProcJudicial
                     anopro = 0
                 End If
                 NumOrdem = Me.txtNumOrdemControle.Text
-                ano = Convert.ToInt32(txtData.Text)
+                If Not txtData.Text = "" Then
+                    ano = Convert.ToInt32(txtData.Text)
+                Else
+                    ano = 0
+                End If
                 NomeForum = Me.ddlForumComarca.SelectedValue
                 CartorioVara = Me.txtCartorioVara.Text
                 Assunto = Me.ddlAssunto.SelectedValue
