@@ -77,8 +77,6 @@ Public Class AlterarPublicacaoImportada
         idPrefeitura = Prefeitura.PegaIDPrefeituraPorUsuario(Convert.ToInt32(lblIDUsuario.Text))
 
         auditoria.RegistrarAcaoEfetuada(idPrefeitura, "USUÁRIO INCLUIU OBSERV. DA PUBLICAÇÃO DO DIA " & (lblDtPublicacao.Text & " PROC. Nº " & (lblNumProcesso.Text)), Convert.ToInt32(lblIDUsuario.Text))
-
-        txtObs.Text = ""
     End Sub
 
     Private Sub ImageButton2_Click(ByVal sender As System.Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles ImageButton2.Click
