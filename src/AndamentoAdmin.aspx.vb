@@ -181,6 +181,12 @@ Public Class AndamentoAdmin
         'Lista os dados do processo
         dsProcesso = ObjProcAdmin.ListarProcessoAdmin(idPref, Convert.ToInt32(lblIDProcesso.Text))
 
+        If dsProcesso.TbProcessoAJU.Count = 0 Then
+            Me.Controls.Clear()
+            Response.Write("PROCESSO NÃO LOCALIZADO")
+            Exit Sub
+        End If
+
         'Carrega os dados do processo
         lblNumero.Text = dsProcesso.TbProcessoAJU(0).Numero
         If dsProcesso.TbProcessoAJU(0).IsDataNull Then
