@@ -24,6 +24,11 @@ Public Class AndamentoCorrespondencia
                 Dim IDPref As Integer
                 Dim objCript As New CLSSCPE.Criptografia
                 lblIDUsuario.Text = Session.Item("User").ToString
+                If Request.QueryString("idcorresp") Is Nothing Then
+                    Controls.Clear()
+                    Response.Write("CORRESPONDÊNCIA NÃO INFORMADA")
+                    Exit Sub
+                End If
                 lblIDCorresp.Text = objCript.DescriptografarURL(Request.QueryString("idcorresp").ToString(), "CHAVE_CRIPTOGRAFIA_URL")
                 Dim objPref As New CLSSCPE.Prefeitura
                 IDPref = objPref.PegaIDPrefeituraPorUsuario(CInt(lblIDUsuario.Text))
@@ -52,6 +57,11 @@ Public Class AndamentoCorrespondencia
         IDPref = objPref.PegaIDPrefeituraPorUsuario(Convert.ToInt32(lblIDUsuario.Text))
 
         objDsCorrespondencia = objCorrespondencia.ListarCorrespondencia(IDPref, Convert.ToInt32(lblIDCorresp.Text))
+        If objDsCorrespondencia.TbCorrespondenciaJU.Count = 0 Then
+            Controls.Clear()
+            Response.Write("CORRESPONDÊNCIA NÃO ENCONTRADA")
+            Exit Sub
+        End If
         IDRemetente = Convert.ToInt32(objDsCorrespondencia.TbCorrespondenciaJU(0).IDRemetente)
         objParte = New CLSSCPE.Parte
         lblRemetente.Text = objParte.PegaNomeParte(IDRemetente)
