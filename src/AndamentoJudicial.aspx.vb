@@ -171,6 +171,11 @@ Public Class AndamentoJudicial
         '************************************************************
         I_IDPrefeitura = objPrefeitura.PegaIDPrefeituraPorUsuario(System.Convert.ToInt32(lblIDUsuario.Text))
         dsProcessoJudic = objProcessoJudic.ListarProcessoJudic(I_IDPrefeitura, System.Convert.ToInt32(lblIDProcesso.Text))
+        If dsProcessoJudic.TbProcessoJJU.Count = 0 Then
+            Me.Controls.Clear()
+            Response.Write("PROCESSO NÃO LOCALIZADO")
+            Exit Sub
+        End If
 
         lblNumero.Text = dsProcessoJudic.TbProcessoJJU(0).Numero
         lblNumOrdem.Text = dsProcessoJudic.TbProcessoJJU(0).NumOrdem
