@@ -156,7 +156,7 @@ Public Class CadParte
                 Me.GridPartes.CurrentPageIndex = 0
                 PopulaDataGridParte()
             Else
-                Throw New Exception(ex.Message)
+                Throw
             End If
         End Try
 
