@@ -163,7 +163,7 @@ Public Class CadUsuario
         If txtOAB.Text = "" And ddlAcessor.SelectedValue = "SIM" Then
             xRetorno = False
         End If
-        If txtOAB.Text = "" And (txtCargo.Text = "ADVOGADO" Or txtCargo.Text = "PROCURADOR" Or txtCargo.Text = "PROCURADORA" Or txtCargo.Text = "PROCURADOR JURÍDICO" Or txtCargo.Text = "PROCURADORA JURIDICA" Or txtCargo.Text = "PROCURADOR JURIDICO") Then
+        If txtOAB.Text = "" And (txtCargo.Text.ToUpper = "ADVOGADO" Or txtCargo.Text.ToUpper = "PROCURADOR" Or txtCargo.Text.ToUpper = "PROCURADORA" Or txtCargo.Text.ToUpper = "PROCURADOR JURÍDICO" Or txtCargo.Text.ToUpper = "PROCURADORA JURIDICA" Or txtCargo.Text.ToUpper = "PROCURADOR JURIDICO") Then
             xRetorno = False
         End If
 
@@ -282,7 +282,7 @@ Public Class CadUsuario
     Private Sub GridUsuarios_ItemDataBound(ByVal sender As Object, ByVal e As System.Web.UI.WebControls.DataGridItemEventArgs) Handles GridUsuarios.ItemDataBound
         If Not e.Item.ItemType = ListItemType.Header And Not e.Item.ItemType = ListItemType.Footer Then
             Dim btnDelete As LinkButton = CType((e.Item.Cells(6).Controls(0)), LinkButton)
-            btnDelete.Attributes("onclick") = "javascript:return confirm('Tem certeza que deseja inativar o usuário : " & DataBinder.Eval(e.Item.DataItem, "Nome") & "? Para ativar novamente altere o cadastro.')"
+            btnDelete.Attributes("onclick") = "javascript:return confirm('Tem certeza que deseja inativar o usuário : " & HttpUtility.JavaScriptStringEncode(Convert.ToString(DataBinder.Eval(e.Item.DataItem, "Nome"))) & "? Para ativar novamente altere o cadastro.')"
         End If
     End Sub
 
