@@ -127,7 +127,7 @@ Partial Public Class Captcha1
         Private Sub SetFamilyName(ByVal familyName As String)
             ' Create a temporary Font object.
             Try
-                Dim font As New Font(Me.familyName, 12.0F)
+                Dim font As New Font(familyName, 12.0F)
                 Me.familyName = familyName
                 font.Dispose()
                 ' Set the font with the new specified font.
@@ -142,7 +142,7 @@ Partial Public Class Captcha1
             ' Create a new 32-bit bitmap image.
             Dim PB As New Bitmap(Me.m_width, Me.m_height, PixelFormat.Format32bppArgb)
             ' Create the font to use in the CAPTCHA image.
-            Dim font As Font
+            Dim font As Font = Nothing
             ' Create the layout information for the text.
             Dim format As StringFormat
             ' Create a graphics object from the image.
@@ -169,6 +169,7 @@ Partial Public Class Captcha1
                 ' Only the width is tested. If the text never fits, the size reaches 0 and the
                 ' Font constructor throws. Empty text fits on the first pass.
                 size = size - 1.0F
+                If font IsNot Nothing Then font.Dispose()
                 font = New Font(Me.familyName, size, FontStyle.Bold)
                 sizef = PG.MeasureString(Me.m_text, font)
             Loop Until sizef.Width <= rect.Width
@@ -195,6 +196,7 @@ Partial Public Class Captcha1
             CAPTCHA_PATH.Warp(points, rect, matrix, WarpMode.Perspective, 0.0F)
 
             ' Draw the text.
+            brush.Dispose()
             brush = New HatchBrush(HatchStyle.LargeConfetti, Color.LightGray, Color.DarkGray)
             ' The text is filled with the dark confetti brush, and the noise below reuses the same
             ' brush so the dots match the letters.
@@ -217,6 +219,9 @@ Partial Public Class Captcha1
             ' Clean up.
             font.Dispose()
             brush.Dispose()
+            CAPTCHA_PATH.Dispose()
+            matrix.Dispose()
+            format.Dispose()
             ' The Graphics is released, but the bitmap is kept and handed out through Image.
             PG.Dispose()
 
