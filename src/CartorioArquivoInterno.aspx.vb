@@ -135,7 +135,7 @@ Public Class CartorioArquivoInterno
         For Each dgi In DataGrid.Items
             chk = dgi.FindControl(Nome_Check)
             If Not IsNothing(chk) Then
-                If dgi.ItemIndex <= 0 Then
+                If dgi.ItemIndex < 0 Then
                     id = 0
                 Else
                     id = Convert.ToInt32(DataGrid.DataKeys(dgi.ItemIndex))
