@@ -260,7 +260,7 @@ Public Class CartorioPesquisar
                 Ck.Attributes.Add("onclick", "selecionarTodos(this);")
             End If
         End If
-        If e.Item.ItemType = ListItemType.Item Or ListItemType.AlternatingItem Then
+        If e.Item.ItemType = ListItemType.Item Or e.Item.ItemType = ListItemType.AlternatingItem Then
             Dim Ck As CheckBox = e.Item.FindControl("ckItem")
             If (Not IsNothing(Ck)) Then
                 Ck.Attributes.Add("onclick", "desselecionarTodos();")
