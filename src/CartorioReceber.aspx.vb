@@ -167,7 +167,7 @@ Public Class CartorioReceber
             'RECEBE A PK DOS REGISTROS
             If Not IsNothing(Check) Then
 
-                If Item.ItemIndex > 0 Then
+                If Item.ItemIndex >= 0 Then
                     Registro = Convert.ToInt32(DataGrid.DataKeys.Item(Item.ItemIndex))
                 Else
                     Registro = 0
@@ -216,7 +216,7 @@ Public Class CartorioReceber
             End If
         End If
 
-        If e.Item.ItemType = ListItemType.Item Or ListItemType.AlternatingItem Then
+        If e.Item.ItemType = ListItemType.Item Or e.Item.ItemType = ListItemType.AlternatingItem Then
 
             'Capturar a checkBox que esta na primeira célula
             Dim CheckBox As CheckBox = e.Item.FindControl("ckItem")
@@ -244,6 +244,7 @@ Public Class CartorioReceber
         Dim auditoria As New Auditoria
         Dim Pref As New Prefeitura
         Dim Pref_ID As Integer
+        Dim Recebeu As Boolean = False
 
         Pref_ID = Pref.PegaIDPrefeituraPorUsuario(Convert.ToInt32(lblIDUsuario.Text))
 
@@ -269,6 +270,7 @@ Public Class CartorioReceber
                     objCartorio.ReceberProcessoCartorario(int_IDProcesso, Convert.ToInt32(lblIDUsuario.Text))
 
                     auditoria.RegistrarAcaoEfetuada(Pref_ID, "USUÁRIO CARTÓRIO RECEBEU PROCESSO ADMINISTRATIVO Nº " & (txtNumProc), Convert.ToInt32(lblIDUsuario.Text))
+                    Recebeu = True
                 End If
 
             End If
@@ -276,7 +278,9 @@ Public Class CartorioReceber
 
         ' The message is set after the rebind because PopulaDataGrid overwrites lblMensagem.
         Me.PopulaDataGrid()
-        lblMensagem.Text = "Processo(s) recebido(s) com sucesso."
+        If Recebeu Then
+            lblMensagem.Text = "Processo(s) recebido(s) com sucesso."
+        End If
     End Sub
 
     Private Sub Imagebutton3_Click(ByVal sender As Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles Imagebutton3.Click
