@@ -114,12 +114,12 @@ Public Class ConsultaAnexos
         Dim novaJanela As String = ""
 
         If lblIDTipo.Text = "1" Then
-            novaJanela = "<script> window.open('ArquivoDaImagemA.aspx?img=" & e.Item.Cells(1).Text
+            novaJanela = "<script> window.open('ArquivoDaImagemA.aspx?img=" & HttpUtility.UrlEncode(e.Item.Cells(1).Text).Replace("'", "%27")
             novaJanela &= "', '', 'height=810, width=750, top=10, left=2, scrollbars=no, resizable=no')</script>"
         End If
 
         If lblIDTipo.Text = "2" Then
-            novaJanela = "<script> window.open('ArquivoDaImagemJ.aspx?img=" & e.Item.Cells(1).Text
+            novaJanela = "<script> window.open('ArquivoDaImagemJ.aspx?img=" & HttpUtility.UrlEncode(e.Item.Cells(1).Text).Replace("'", "%27")
             novaJanela &= "', '', 'height=810, width=750, top=10, left=2, scrollbars=no, resizable=no')</script>"
         End If
 
