@@ -21,6 +21,12 @@ Public Class ControleDeDocumentos
 #End Region
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
+        If Page.IsPostBack AndAlso Session("User") Is Nothing Then
+            Me.Controls.Clear()
+            Response.Write("A SESSÃO EXPIROU FAVOR EFETUAR O LOGIN NOVAMENTE")
+            Response.End()
+        End If
+
         'Proteção para garantir que as chamadas abaixo sejam executados 
         'apenas uma vez: carregamento da página (GET)
         If Not Page.IsPostBack Then
@@ -281,8 +287,17 @@ lblIDUsuario.Text = "11" Then
 
                 Me.lblSucesso.Text = ddlTipoDocumento.SelectedItem.Text + " Nº " + objD.AdicionaDocumento(ddlTipoDocumento.SelectedItem.Value, txtData.Text, txtAssunto.Text, Convert.ToInt32(lblIDUsuario.Text), txtDestinatario.Text, txtAndamento.Text, txtReferencia.Text, txtRecebido.Text, ddlOrgao.SelectedValue).ToString() + " adicionado(a) com sucesso."
                 Me.Label1.Text = ""
-                ' Rebinds the grid to the type just saved, whatever tab was showing.
+                ' Rebinds the grid to the type just saved and makes its tab the active one.
                 Call PopulaDocumentos(ddlTipoDocumento.SelectedItem.Value)
+                Me.lblIDTipo.Text = ddlTipoDocumento.SelectedItem.Value
+                VoltaBotoes()
+                Select Case Me.lblIDTipo.Text
+                    Case "1" : btnOficios.Attributes.Add("style", "background-color:#cccccc; border-bottom:solid 1px #ccc;")
+                    Case "2" : btnMemorandos.Attributes.Add("style", "background-color:#cccccc; border-bottom:solid 1px #ccc;")
+                    Case "3" : btnCirculares.Attributes.Add("style", "background-color:#cccccc; border-bottom:solid 1px #ccc;")
+                    Case "4" : btnRequisicoes.Attributes.Add("style", "background-color:#cccccc; border-bottom:solid 1px #ccc;")
+                    Case "5" : btnOrdensDeServicos.Attributes.Add("style", "background-color:#cccccc; border-bottom:solid 1px #ccc;")
+                End Select
                 ' With no selection, the list falls back to the blank first item.
                 Me.ddlTipoDocumento.SelectedIndex = -1
                 Me.txtData.Text = Now
