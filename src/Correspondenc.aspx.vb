@@ -134,6 +134,9 @@ Public Class Correspondenc
         Catch ex As Exception
             If ex.Message = "Invalid CurrentPageIndex value. It must be >= 0 and < the PageCount." Then
                 GridCorresp.CurrentPageIndex = 0
+                GridCorresp.DataBind()
+            Else
+                lblMsg.Text = "Erro ao listar as correspondências."
             End If
         End Try
     End Sub
@@ -204,6 +207,22 @@ Public Class Correspondenc
         If ddlEspecie.SelectedValue = "" Then
             lblMsg.Text = "Favor selecione a espécie do documento."
             Exit Sub
+        End If
+
+        If txtAnoProcesso.Text <> "" Then
+            Try
+                anop = Convert.ToInt32(txtAnoProcesso.Text)
+            Catch ex As Exception
+                lblMsg.Text = "Favor preencha o ano do processo corretamente."
+                Exit Sub
+            End Try
+        End If
+
+        If ddlTemAnexo.SelectedValue = "SIM" AndAlso txtImagem.Value <> "" Then
+            If CLSSCPE.ArquivoAnexo.ExtensaoBloqueada(System.IO.Path.GetFileName(txtImagem.PostedFile.FileName)) Then
+                lblMsg.Text = "Tipo de arquivo não permitido para anexo."
+                Exit Sub
+            End If
         End If
 
         objCorresp = New CLSSCPE.Correspondencia
