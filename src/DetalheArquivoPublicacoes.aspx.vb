@@ -73,7 +73,7 @@ Public Class DetalheArquivoPublicacoes
             Check = CType(Item.FindControl(Nome_Check), System.Web.UI.WebControls.CheckBox)
 
             If Not IsNothing(Check) Then
-                If Item.ItemIndex <= 0 Then
+                If Item.ItemIndex < 0 Then
                     IDGrid = 0
                 Else
                     IDGrid = Convert.ToInt32(DataGrid.DataKeys(Item.ItemIndex)) 'pega o valor do id do índice
@@ -203,7 +203,7 @@ Public Class DetalheArquivoPublicacoes
             End If
         End If
 
-        If (e.Item.ItemType = ListItemType.Item Or ListItemType.AlternatingItem) Then
+        If (e.Item.ItemType = ListItemType.Item Or e.Item.ItemType = ListItemType.AlternatingItem) Then
             Dim CheckItem As System.Web.UI.WebControls.CheckBox = CType(e.Item.FindControl("ckItem"), System.Web.UI.WebControls.CheckBox)
 
             If Not IsNothing(CheckItem) Then
@@ -269,15 +269,13 @@ Public Class DetalheArquivoPublicacoes
                 strbuilder += Link
                 strbuilder &= "<br /> Antes de imprimir, pense em sua responsabilidade com o MEIO AMBIENTE."
                 strbuilder &= "<br /> Este é um e-mail automático, por favor não responda."
-                Metodo3(strbuilder, txtEmail.Text)
-                Metodo1(strbuilder, txtEmail.Text)
                 Metodo2(strbuilder, txtEmail.Text)
                 lblMsg.Text = "Publicações enviadas."
             Else
                 lblMsg.Text = "Favor informe o e-mail."
             End If
         Catch ex As Exception
-            lblMsg.Text = "Publicações enviadas."
+            lblMsg.Text = "Não foi possível enviar as publicações."
         End Try
 
     End Sub

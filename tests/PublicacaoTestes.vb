@@ -175,7 +175,7 @@ Public Class PublicacaoTestes
     End Sub
 
     <Fact>
-    Public Sub EnviaAsPublicacoesDoDiaPorEmailDeTresManeiras()
+    Public Sub EnviaAsPublicacoesDoDiaPorEmailUmaVez()
         Dim n = Navegador.ComoSupervisor()
         AbrirDia(n, Inicio)
         Assert.Equal("Favor informe o e-mail.", Texto(ProcessoJudicialTestes.Evento(n, "Linkbutton1"), "lblMsg"))
@@ -183,10 +183,7 @@ Public Class PublicacaoTestes
         Assert.Equal("Publicações enviadas.", Texto(ProcessoJudicialTestes.Evento(n, "Linkbutton1", "txtEmail", email), "lblMsg"))
         Dim recebidas = Directory.GetFiles(Path.Combine(Environment.GetEnvironmentVariable("CORREIO"), "new")).
             Select(Function(f) File.ReadAllText(f)).Where(Function(t) t.Contains(email)).ToList()
-        Assert.Equal(3, recebidas.Count)
-        For Each remetente In {"processos@prefeitura.localhost", "noreply@portal.example", "contato@portal.example"}
-            Assert.Contains(recebidas, Function(t) t.Contains("X-MailFrom: " & remetente))
-        Next
+        Assert.Contains("X-MailFrom: contato@portal.example", Assert.Single(recebidas))
     End Sub
 
     <Fact>
