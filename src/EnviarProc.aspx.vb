@@ -101,6 +101,11 @@ Public Class EnviarProc
                 'Mostra o campo Responsável no Grid
 
                 GridAdmin.Columns(6).Visible = True
+                GridAdmin.Columns(7).Visible = True
+                If lblReceberPor.Visible Then
+                    GridAdmin.Columns(8).Visible = True
+                End If
+                GridAdmin.Columns(9).Visible = True
 
                 ' When several search fields are filled, each later non-empty field replaces the
                 ' earlier result. Interessado wins over Obs, Obs over Assunto, and Assunto over

@@ -16,6 +16,8 @@ Public Class CartorioTestes
         Dim numero = ProcessoAdministrativoTestes.CriarProcesso(n).Numero
         n.Abrir("Remessas.aspx")
         n.ClicarImagem("btnEnviar")
+        n.Postar("ddlProcessos", New Dictionary(Of String, String) From {{"ddlProcessos", "CORRESPONDÊNCIAS"}})
+        n.Postar("ddlProcessos", New Dictionary(Of String, String) From {{"ddlProcessos", "PROCESSO ADMINISTRATIVO"}})
         ProcessoAdministrativoTestes.Comando(n, numero, "Cartório")
         Assert.Contains("Processo despachado para o cartório, aguardando o recebimento.", n.Pagina)
         Return numero
