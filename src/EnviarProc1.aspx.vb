@@ -60,6 +60,8 @@ Public Class EnviarProc1
             If Me.ddlProcessos.SelectedValue = "PROCESSO ADMINISTRATIVO" Then
 
                 Me.GridAdmin.Columns(6).Visible = True
+                Me.GridAdmin.Columns(7).Visible = True
+                Me.GridAdmin.Columns(8).Visible = True
                 If Me.txtNumero.Text = "" Then
 
                     dsProcessoAJU = dsFiltroProc.ListarProcessoAdminPorUsuarioEnviar1(idusuario)
