@@ -166,7 +166,7 @@ Public Class EnviarProcEmLote
                 GridAdmin.CurrentPageIndex = 0
                 PopulaDataGrid()
             Else
-                Throw New Exception(ex.Message)
+                Throw
             End If
         End Try
     End Sub
@@ -201,7 +201,7 @@ Public Class EnviarProcEmLote
             chk = CType(dgi.FindControl(Nome_Check), WebControls.CheckBox)
             If IsNothing(chk) = False Then
                 Dim Item_Value As Integer
-                If dgi.ItemIndex <= 0 Then
+                If dgi.ItemIndex < 0 Then
                     Item_Value = 0
                 Else
                     Item_Value = Convert.ToInt32(DataGrid.DataKeys(dgi.ItemIndex))
@@ -274,6 +274,7 @@ Public Class EnviarProcEmLote
 #Region "Validar Campos"
     Private Function ValidarCampos() As Boolean
         Dim Erro As Boolean = True
+        Dim PrazoValido As Short
 
         ' Every failed check sets Erro to False, but a later message overwrites an earlier one, so
         ' only the last failure is shown.
@@ -285,7 +286,7 @@ Public Class EnviarProcEmLote
         If txtPrazo.Text = "" Then
             Erro = False
             lblMsg.Text = "Favor informe o prazo."
-        ElseIf Not IsNumeric(txtPrazo.Text) Then
+        ElseIf Not Short.TryParse(txtPrazo.Text, PrazoValido) Then
             Erro = False
             lblMsg.Text = "Favor informe o prazo corretamente."
         End If
@@ -353,9 +354,8 @@ Public Class EnviarProcEmLote
 
                                 If clsCart.VerificaSeProcessoEstaNoCartorio(Convert.ToInt32(dgi.Cells(0).Text)) = False Then
 
-                                    ' The already-dispatched check uses the signed-in user, not
-                                    ' IDRemetente.
-                                    If clsProcessos.VerificaSeProcessoAdminJaFoiEnviado(Convert.ToInt32(dgi.Cells(0).Text), Convert.ToInt32(lblIDUsuario.Text)) = False Then
+                                    ' The already-dispatched check uses the sender, IDRemetente.
+                                    If clsProcessos.VerificaSeProcessoAdminJaFoiEnviado(Convert.ToInt32(dgi.Cells(0).Text), IDRemetente) = False Then
 
                                         clsProcessos.IncluirRemessaProcessoAdmin(Convert.ToInt32(dgi.Cells(0).Text), IDRemetente, IDUser, Providencia, Prazo, DataFinal, strReuDesiste, strSegJusta, "NÃO")
                                         TotalReg = TotalReg + 1
@@ -475,7 +475,10 @@ Public Class EnviarProcEmLote
         If txtPrazo.Text <> "" Then
             ' This is only a preview of the date. It counts from midnight today, without the 07:00
             ' added at dispatch, and it is never stored.
-            lblPrazoData.Text = CStr(Date.Today.AddDays(Convert.ToDouble(txtPrazo.Text)))
+            Dim Dias As Double
+            If Double.TryParse(txtPrazo.Text, Dias) Then
+                lblPrazoData.Text = CStr(Date.Today.AddDays(Dias))
+            End If
         End If
 
     End Sub
