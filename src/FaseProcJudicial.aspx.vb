@@ -89,9 +89,9 @@ Public Class FaseProcJudicial
         idPref = pref.PegaIDPrefeituraPorUsuario(Convert.ToInt32(lblIDUsuario.Text))
 
         Dim dspubl As New DsPublicacaoJU
-        GridPublic.PageSize = dspubl.TbPublicacaoJU.Count + 1
 
         dspubl = publicacoes.ListarPublicacao(Convert.ToInt32(lblIDProcesso.Text))
+        GridPublic.PageSize = dspubl.TbPublicacaoJU.Count + 1
 
         GridPublic.DataSource = dspubl
         GridPublic.DataMember = "TbPublicacaoJU"
