@@ -91,9 +91,9 @@ Public Class FaseProcJudicial1
 
         idpref = objPref.PegaIDPrefeituraPorUsuario(Convert.ToInt32(lblIDUsuario.Text))
         ds = New CLSSCPE.DsPublicacaoJU
-        GridPublic.PageSize = ds.TbPublicacaoJU.Count + 1
 
         ds = objPubl.ListarPublicacao(Convert.ToInt32(lblIDProcesso.Text))
+        GridPublic.PageSize = ds.TbPublicacaoJU.Count + 1
 
         GridPublic.DataSource = ds
         GridPublic.DataMember = "TbPublicacaoJU"
@@ -123,7 +123,7 @@ Public Class FaseProcJudicial1
         ' ESSE PARAMETO PODERA SER PASSADO NULL CASO
         ' DESEJE TRAZER TODAS AS PARTES'
         ds = obj.ListarPartesDoProcesso(Convert.ToInt32(lblIDProcesso.Text), 2)
-        GridPublic.PageSize = ds.TbParteJU.Count + 1
+        gridRequeridos.PageSize = ds.TbParteJU.Count + 1
         gridRequeridos.DataSource = ds
         gridRequeridos.DataMember = "TbParteJU"
         gridRequeridos.DataBind()
