@@ -154,7 +154,7 @@ Public Class LerPublicacaoImportada
         Response.AddHeader("content-disposition", "attachment;filename=ArquivoPublicacao.doc")
         Response.Charset = ""
         Response.Cache.SetCacheability(HttpCacheability.NoCache)
-        Response.ContentType = "application/vnd.word"
+        Response.ContentType = "application/msword"
         Dim stringWrite As New System.IO.StringWriter()
         Dim htmlWrite As New System.Web.UI.HtmlTextWriter(stringWrite)
         Me.DataGrid1.RenderControl(htmlWrite)
