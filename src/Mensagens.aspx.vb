@@ -112,12 +112,12 @@ Partial Class Mensagens
 
         Catch ex As Exception
             'se quando for para o última linha, quando já for a ultima pagina, ai vai dar erro e vai entrar aqui na unica vez 
-            If ex.Message = "Invalid CurrentPageIndex value. It must be >= 0 and < the PageCount." Then
+            If TypeOf ex Is System.Web.HttpException AndAlso GridMensagens.CurrentPageIndex <> 0 Then
                 GridMensagens.CurrentPageIndex = 0
                 PopulaGridMensagem()
 
             Else
-                Throw New Exception(ex.Message)
+                Throw
             End If
         End Try
 
