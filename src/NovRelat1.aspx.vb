@@ -143,7 +143,7 @@ Public Class NovRelat1
     Private Sub GerarRelatorio()
 
         Dim Query As String = "SELECT tp.idprocessoa,tp.numero,data=convert(varchar,data,3),interessado=Left((min(tj.Nome)),20)+'...',assunto,"
-        Query += " UsuarioAtual=login,Prazo=max(convert(varchar,prazodata,3)),"
+        Query += " UsuarioAtual=login,Prazo=convert(varchar,max(prazodata),3),"
         Query += " MAX(IDREMESSA),CARTORIO=tp.Cartorio, AssessorResp FROM tbprocessoaju tp inner join TbInteressadoJU ti "
         Query += " on ti.idprocessoA = tp.idprocessoa  inner join tbparteju tj on tj.idparte = ti.idparte  inner join tbusuarioju tu on tu.idusuario = tp.idatual left outer join tbremessaaju tr on tp.idprocessoa = tr.idprocessoa WHERE tp.Tipo='PRINCIPAL' "
 
@@ -161,14 +161,15 @@ Public Class NovRelat1
                 Query += " AND PrazoData BETWEEN '" & Format(CDate(txtPrazo1.Text), "MM/dd/yyyy") & "' AND '" & Format(CDate(txtPrazo2.Text), "MM/dd/yyyy") & "' "
             End If
         End If
-        If txtDia.Text <> "" Then
-            Query += " AND DAY(tp.DataHora)=" & CInt(txtDia.Text)
+        Dim valorFiltro As Integer
+        If txtDia.Text <> "" AndAlso Integer.TryParse(txtDia.Text, valorFiltro) Then
+            Query += " AND DAY(tp.DataHora)=" & valorFiltro
         End If
-        If txtMes.Text <> "" Then
-            Query += " AND MONTH(tp.DataHora)=" & CInt(txtMes.Text)
+        If txtMes.Text <> "" AndAlso Integer.TryParse(txtMes.Text, valorFiltro) Then
+            Query += " AND MONTH(tp.DataHora)=" & valorFiltro
         End If
-        If txtAno.Text <> "" Then
-            Query += " AND YEAR(tp.DataHora)=" & CInt(txtAno.Text)
+        If txtAno.Text <> "" AndAlso Integer.TryParse(txtAno.Text, valorFiltro) Then
+            Query += " AND YEAR(tp.DataHora)=" & valorFiltro
         End If
         If ddlUsuario.SelectedValue <> "TODOS" Then
             Query += " AND Login='" & ddlUsuario.SelectedValue.Replace("'", "''") & "' "
@@ -202,7 +203,7 @@ Public Class NovRelat1
             Query += " ORDER BY Year(data),tp.numero asc "
         End If
         If ddlOrdenar.SelectedValue = "2" Then
-            Query += " ORDER BY convert(varchar,data,3) "
+            Query += " ORDER BY max(data) "
         End If
         If ddlOrdenar.SelectedValue = "3" Then
             Query += " ORDER BY Left((min(tj.Nome)),20) "
@@ -211,7 +212,7 @@ Public Class NovRelat1
             Query += " ORDER BY assunto "
         End If
         If ddlOrdenar.SelectedValue = "5" Then
-            Query += " ORDER BY max(convert(varchar,prazodata,3)) "
+            Query += " ORDER BY max(prazodata) "
         End If
         If ddlOrdenar.SelectedValue = "6" Then
             Query += " ORDER BY tp.Cartorio "

@@ -63,7 +63,7 @@ Public Class RelatorioTestes1a9
     Private Shared Sub ConfereOrdens(n As Navegador, coluna As Dictionary(Of String, Integer), Optional datas As String = "")
         For Each ordem In coluna
             Dim valores = Linhas(Postar(n, "ddlOrdenar", "ddlOrdenar", ordem.Key)).Select(Function(l) l(ordem.Value)).ToList()
-            If datas.Contains(ordem.Key) Then valores = valores.Select(Function(v) If(v = "", "", v.Substring(6) & v.Substring(3, 2) & v.Substring(0, 2))).ToList()
+            If datas.Contains(ordem.Key) Then valores = valores.Select(Function(v) If(v = "", "", Date.ParseExact(v.Split(" "c)(0), {"dd/MM/yyyy", "dd/MM/yy"}, Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None).ToString("yyyyMMdd"))).ToList()
             Crescente(valores)
         Next
     End Sub
@@ -97,7 +97,7 @@ Public Class RelatorioTestes1a9
         Assert.Equal({p("numero"), "10/03/24", Left(p("parte").ToUpper(), 20) & "...", p("assunto").ToUpper(), "usuario",
                       Date.Today.AddDays(5).ToString("dd\/MM\/yy"), "NÃO", ""}, Linha(pagina, p("numero")).Skip(1).Take(8))
         Assert.Equal("Total  de processos : " & Linhas(pagina).Count, Rotulo(pagina, "lblTotal"))
-        ConfereOrdens(n, New Dictionary(Of String, Integer) From {{"2", 2}, {"3", 3}, {"4", 4}, {"5", 6}, {"6", 7}, {"7", 8}})
+        ConfereOrdens(n, New Dictionary(Of String, Integer) From {{"2", 2}, {"3", 3}, {"4", 4}, {"5", 6}, {"6", 7}, {"7", 8}}, "25")
         ' 1: the year of the date, then the number.
         Crescente(Linhas(Postar(n, "ddlOrdenar", "ddlOrdenar", "1")).Select(Function(l) Date.ParseExact(l(2), "dd/MM/yy", Nothing).Year & " " & l(1)).ToList())
         Clicar(n, p("numero"), "Andamento")
