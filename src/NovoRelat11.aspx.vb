@@ -74,7 +74,7 @@ Partial Public Class NovoRelat11
             Resumo.Visible = True
 
         Catch ex As Exception
-            Throw New Exception(ex.Message)
+            Throw
         End Try
     End Sub
 
