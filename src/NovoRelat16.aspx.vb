@@ -178,7 +178,9 @@ Partial Class NovoRelat16
     End Sub
     Protected Sub ddlOrdenar_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles ddlOrdenar.SelectedIndexChanged
 
-        GeraRelatorio()
+        If ValidaFiltros() Then
+            GeraRelatorio()
+        End If
 
     End Sub
 End Class
