@@ -216,7 +216,7 @@ Public Class NovoRelat2
         'DATA DA FASE 
         If Not DtInicio1.Text = "" And Not DtFim1.Text = "" Then
             If IsDate(DtInicio1.Text) And IsDate(DtFim1.Text) Then
-                ssql += " AND pj.DataHora BETWEEN '" & _
+                ssql += " AND t4.DataHoraEnvio BETWEEN '" & _
                         Format(CDate(DtInicio1.Text), "MM/dd/yyyy") & "' AND '" & _
                         Format(CDate(DtFim1.Text), "MM/dd/yyyy") & "' "
             End If

@@ -164,7 +164,7 @@ Public Class RelatorioTestes1a9
     End Sub
 
     <Theory>
-    <InlineData("DtInicio1={hoje};DtFim1={amanha}", True)>
+    <InlineData("DtInicio1={hoje};DtFim1={amanha}", False)>
     <InlineData("DtInicio1={hoje};DtFim1={hoje}", False)>
     <InlineData("txtDtInicio=15/03/{Ano};txtDtFim=15/03/{Ano}", True)>
     <InlineData("txtDtInicio=16/03/{Ano};txtDtFim=31/12/{Ano}", False)>
@@ -193,6 +193,17 @@ Public Class RelatorioTestes1a9
         Dim pagina = n.ClicarImagem("btnPesquisar", Campos(filtro, valores))
         Assert.Equal(presente, Linha(pagina, d("Numero")) IsNot Nothing)
         Assert.Equal("Total  de processos : " & Linhas(pagina).Count, Rotulo(pagina, "lblTotal"))
+    End Sub
+
+    <Fact>
+    Public Sub NovoRelat2FiltraPelaDataDaUltimaFase()
+        Dim n = Navegador.ComoSupervisor()
+        Dim d = ProcessoJudicialTestes.CriarProcesso(n)
+        FaseProcessoJudicialTestes.AbrirFases(n, d("Numero"))
+        FaseProcessoJudicialTestes.Incluir(n, "andamento do relatorio", data:="10/03/2025")
+        n.Abrir("Relatorio/NovoRelat2.aspx")
+        Dim pagina = n.ClicarImagem("btnPesquisar", New Dictionary(Of String, String) From {{"DtInicio1", "10/03/2025"}, {"DtFim1", "11/03/2025"}})
+        Assert.NotNull(Linha(pagina, d("Numero")))
     End Sub
 
     <Fact>

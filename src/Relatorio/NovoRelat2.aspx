@@ -12,7 +12,7 @@
         <h3>Relatório de Processos Judiciais</h3>
         <p>Usuário: <asp:Label ID="lblLogin" runat="server" /> <asp:Label ID="lblPrefeitura" runat="server" /></p>
         <table>
-            <tr><td>Cadastrados de:</td><td><asp:TextBox ID="DtInicio1" runat="server" MaxLength="10" Width="90px" /> até <asp:TextBox ID="DtFim1" runat="server" MaxLength="10" Width="90px" /></td></tr>
+            <tr><td>Data da fase de:</td><td><asp:TextBox ID="DtInicio1" runat="server" MaxLength="10" Width="90px" /> até <asp:TextBox ID="DtFim1" runat="server" MaxLength="10" Width="90px" /></td></tr>
             <tr><td>Distribuídos de:</td><td><asp:TextBox ID="txtDtInicio" runat="server" MaxLength="10" Width="90px" /> até <asp:TextBox ID="txtDtFim" runat="server" MaxLength="10" Width="90px" /></td></tr>
             <tr><td>Cadastrados por:</td><td><asp:DropDownList ID="ddlUsuario" runat="server" /></td></tr>
             <tr><td>Advogado:</td><td><asp:DropDownList ID="ddlAdvogado" runat="server" /></td></tr>
