@@ -33,6 +33,11 @@ Public Partial Class NovoRelat28
                 Me.Controls.Clear()
                 Response.Write("A SESSÃO EXPIROU FAVOR EFETUAR O LOGIN NOVAMENTE")
             End If
+        ElseIf Session("User") Is Nothing Then
+            ' On a postback, stops the request here so no search or sort event queries the report.
+            Me.Controls.Clear()
+            Response.Write("A SESSÃO EXPIROU FAVOR EFETUAR O LOGIN NOVAMENTE")
+            Response.End()
         End If
     End Sub
 
