@@ -74,6 +74,13 @@ Public Class NovoRelat6
 
     Private Sub GeraRelatorio()
 
+        ' A missing session user clears the page and shows only the expiry message.
+        If Session("User") Is Nothing Then
+            Me.Controls.Clear()
+            Response.Write("A SESSÃO EXPIROU FAVOR EFETUAR O LOGIN NOVAMENTE")
+            Exit Sub
+        End If
+
         Try
             Dim objRelat As New CLSSCPE.Relatorio
             Dim dsProd As New CLSSCPE.DsProducaoAdmin
