@@ -174,7 +174,7 @@ Public Class Precatorio
         Else
             ' The replacement is written back to the text box, so the user sees it after the
             ' postback. The typed text is the precatório's order number.
-            txtPesquisa.Text = txtPesquisa.Text.Replace("-", " ")
+            txtPesquisa.Text = txtPesquisa.Text.Replace("-", "")
             ObjDsProcesso = ObjProcesso.ListarPrecatoriosPorNumero(IdentPref, txtPesquisa.Text)
         End If
 
@@ -243,13 +243,18 @@ Public Class Precatorio
     Function CarregaGrid(ByVal Campo1 As Integer, ByVal Campo2 As Integer, ByVal Campo3 As Double, ByVal Campo4 As String, ByVal Campo5 As Double, ByVal Campo6 As String) As Boolean
         ' lblNumItens acts as a row counter that starts at "1", and a fresh table is built only at
         ' that value. It must be reset to "1" whenever the Session entry is abandoned. If it is
-        ' not "1" and the Session entry has expired, DsItens is Nothing and NewRow throws.
+        ' not "1" and the Session entry has expired, a fresh table is built as well.
         If lblNumItens.Text = "1" Then
             TbItens = CriaTabela()
             DsItens = New DataSet
             DsItens.Tables.Add(TbItens)
         Else
             DsItens = Session(lblTentativa.Text)
+            If DsItens Is Nothing Then
+                TbItens = CriaTabela()
+                DsItens = New DataSet
+                DsItens.Tables.Add(TbItens)
+            End If
         End If
         Dim NovaLinha As DataRow
         NovaLinha = DsItens.Tables("TbItens").NewRow
@@ -315,8 +320,12 @@ Public Class Precatorio
 
                         NumOrdem = txtNumOrdem.Text 'Campo Obrigatorio
                         NumOrdemTrib = txtNumOrdemTrib.Text
-                        ' Year fields are not checked above, and Convert.ToInt32 throws
-                        ' FormatException on empty or non-numeric text.
+                        ' Year fields are checked here first, so Convert.ToInt32 below does not
+                        ' meet empty or non-numeric text.
+                        If Not (Integer.TryParse(txtAnoOrdemTrib.Text, AnoOrdemTrib) And Integer.TryParse(txtAnoExec.Text, AnoProcExecucao) And Integer.TryParse(txtAnoProcJudic.Text, AnoProcJudic) And Integer.TryParse(txtAnoOrdemProcJudic.Text, AnoOrdemProcJudic) And Integer.TryParse(txtAnoProcAdmin.Text, AnoProcAdmin)) Then
+                            lblMsg.Text = "Favor preencha os campos de ano corretamente."
+                            Exit Sub
+                        End If
                         AnoOrdemTrib = Convert.ToInt32(txtAnoOrdemTrib.Text)
                         NumExecucao = txtNumExecucao.Text
                         AnoProcExecucao = Convert.ToInt32(txtAnoExec.Text)
@@ -480,10 +489,16 @@ Public Class Precatorio
     End Function
 
     Private Sub lkbIncluir_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lkbIncluir.Click
-        ' All six fields must be non-empty. Validacampos checks only the value and date fields, so
-        ' the parcel number and year go straight to Convert.ToInt32.
+        ' All six fields must be non-empty. Validacampos checks only the value and date fields;
+        ' the parcel number and year are checked below before Convert.ToInt32.
         If (txtNumParc.Text <> "") And (txtAnoPag.Text <> "") And (txtValorPago.Text <> "") And (txtDataPgto.Text <> "") And (txtValorDep.Text <> "") And (txtNumDocto.Text <> "") Then
             If Validacampos() Then
+                Dim NumParc As Integer
+                Dim AnoPag As Integer
+                If Not (Integer.TryParse(txtNumParc.Text, NumParc) And Integer.TryParse(txtAnoPag.Text, AnoPag)) Then
+                    lblMsg.Text = "Favor preencha os campos Parcela e Ano corretamente."
+                    Exit Sub
+                End If
                 CarregaGrid(Convert.ToInt32(txtNumParc.Text), Convert.ToInt32(txtAnoPag.Text), Convert.ToDouble(txtValorPago.Text), txtDataPgto.Text, Convert.ToDouble(txtValorDep.Text), txtNumDocto.Text)
 
                 'LIMPA
