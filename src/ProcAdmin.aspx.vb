@@ -126,6 +126,9 @@ Public Class ProcAdmin
         Catch ex As Exception
             If ex.Message = "Invalid CurrentPageIndex value. It must be >= 0 and < the PageCount." Then
                 GridProcessos.CurrentPageIndex = 0
+                GridProcessos.DataBind()
+            Else
+                Throw
             End If
         End Try
     End Sub
@@ -265,7 +268,12 @@ Public Class ProcAdmin
                                 AnoProcPrincipal = 0
                             Else
                                 NumProcPrincipal = txtNumProcPrincipal.Text
-                                AnoProcPrincipal = Convert.ToInt16(txtAnoPP.Text)
+                                Dim anoPP As Short
+                                If Not Short.TryParse(txtAnoPP.Text, anoPP) Then
+                                    lblMsg.Text = "Favor informe os dados do Processo Principal (Número e Ano)."
+                                    Exit Sub
+                                End If
+                                AnoProcPrincipal = anoPP
                             End If
                             Assunto2 = lblAssuntoSelecionado.Text
                             If txtObs.Text <> "" Then
@@ -481,7 +489,16 @@ Public Class ProcAdmin
     End Sub
 
     Private Sub Linkbutton3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Linkbutton3.Click
+        If txtImagem.PostedFile Is Nothing OrElse txtImagem.PostedFile.FileName = "" Then
+            lblMsg.Text = "Favor selecione o arquivo a anexar."
+            Exit Sub
+        End If
         PegaArquivo()
+        If ArquivoAnexo.ExtensaoBloqueada(nomeArqFinal) Then
+            lblMsg.Text = "Tipo de arquivo não permitido."
+            Exit Sub
+        End If
+        lblMsg.Text = ""
         'Salva anexo na pasta
         txtImagem.PostedFile.SaveAs(Server.MapPath(".") & "\ImagensA\" & nomeArqFinal)
 
