@@ -15,6 +15,13 @@ Public Class Publicacoes
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         'Insere código de usuário sobre página para inicializar a página
 
+        If Session("User") Is Nothing Then
+            Me.Controls.Clear()
+            Response.Write("A SESSÃO EXPIROU FAVOR EFETUAR O LOGIN NOVAMENTE")
+            Response.End()
+        Else
+            lblIDUsuario.Text = Session("User")
+        End If
 
         If Not IsPostBack Then
 
@@ -65,7 +72,11 @@ Public Class Publicacoes
 
         If ddlFiltro.SelectedValue = "Nº Processo Judicial:" Then
             Dim numProcess As String = txtNumProcesso.Text
-            Dim anoProces As Integer = Convert.ToInt32(txtAno.Text)
+            Dim anoProces As Integer
+            If Not Integer.TryParse(txtAno.Text, anoProces) Then
+                lblMensagem.Text = "Ano inválido."
+                Exit Sub
+            End If
 
             Dim idProcJudic As Integer = proc.PegaIDProcessoJudic(idPrefeitura, numProcess, anoProces)
             dsPublicacao = publ.ListarPublicacao(idProcJudic)
