@@ -230,9 +230,10 @@ Public Class ReceberProc
             End If
         Catch ex As Exception
             ' After receipts shrink the list, the stored page index can pass the last page. The
-            ' binding is then retried from page 0. This case is recognised only by its exact
-            ' message text, and any other exception is rethrown carrying only its message.
-            If ex.Message = "Invalid CurrentPageIndex value. It must be >= 0 and < the PageCount." Then
+            ' binding is then retried from page 0. This case is recognised as an HttpException
+            ' raised while a page other than 0 is selected, and any other exception is rethrown
+            ' carrying only its message.
+            If TypeOf ex Is System.Web.HttpException AndAlso GridAdmin.CurrentPageIndex > 0 Then
                 GridAdmin.CurrentPageIndex = 0
                 PopulaDataGrid()
             Else
@@ -331,7 +332,7 @@ Public Class ReceberProc
             End If
         End If
 
-        If e.Item.ItemType = ListItemType.Item Or ListItemType.AlternatingItem Then
+        If e.Item.ItemType = ListItemType.Item Or e.Item.ItemType = ListItemType.AlternatingItem Then
             Dim ck As CheckBox = CType(e.Item.FindControl("ckItem"), CheckBox)
             If Not IsNothing(ck) Then
                 ck.Attributes.Add("onclick", "desselecionarTodos();")
