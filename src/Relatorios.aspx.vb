@@ -116,9 +116,9 @@ Partial Public Class Relatorios
         ' unless a later block also matches.
         If txtNumProcInicial.Text <> "" And txtNumProcFinal.Text <> "" Then
 
-            ' This compares text, not numbers: "10" >= "2" is False, so a range of 2 to 10 falls
-            ' through to a lookup of process 2 alone, while 10 to 9 goes to the range query.
-            If txtNumProcFinal.Text >= txtNumProcInicial.Text Then
+            ' This compares numbers, not text: a range of 2 to 10 goes to the range query, while
+            ' 10 to 9 falls through to a lookup of process 10 alone.
+            If Val(txtNumProcFinal.Text) >= Val(txtNumProcInicial.Text) Then
                 ds = objProcAdmin.ListarDadosRelatorioProcAdminPorFaixa(IDPref, txtNumProcInicial.Text, txtNumProcFinal.Text, intOrder)
             Else
                 ds = objProcAdmin.ListarDadosRelatorioProcAdminPorNumero(IDPref, txtNumProcInicial.Text)
@@ -207,9 +207,15 @@ Partial Public Class Relatorios
     End Sub
 
     Private Sub Imagebutton1_Click(ByVal sender As System.Object, ByVal e As System.Web.UI.ImageClickEventArgs) Handles Imagebutton1.Click
+        If txtDataInicio0.Text <> "" And txtDataFinal0.Text <> "" Then
+            If IsDate(txtDataInicio0.Text) = False Or IsDate(txtDataFinal0.Text) = False Then
+                Me.lblTot.Text = "Favor preencha o(s) campo(s) de Data(s) corretamente."
+                Exit Sub
+            End If
+        End If
         If txtDataInicio.Text <> "" And txtDataFinal.Text <> "" Then
-            ' Only the txtDataInicio pair is checked with IsDate; the txtDataInicio0 pair goes to
-            ' the query unchecked.
+            ' The txtDataInicio0 pair is checked above; here the txtDataInicio pair is checked
+            ' with IsDate.
             If IsDate(txtDataInicio.Text) = True And IsDate(txtDataFinal.Text) = True Then
                 PopulaDatagrid()
                 ' Text filters are cleared after binding, but ddlUsuario and ddlClassifica keep
