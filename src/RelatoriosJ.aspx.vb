@@ -26,8 +26,14 @@ Public Class RelatoriosJ
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         'Put user code to initialize the page here
 
+        If IsPostBack And Session("User") Is Nothing Then
+            Me.Controls.Clear()
+            Response.Write("A SESSÃO EXPIROU FAVOR EFETUAR O LOGIN NOVAMENTE")
+            Response.End()
+        End If
+
         If Not IsPostBack Then
-            ' This check runs only on the first GET. Postbacks read the user id from lblIDUsuario,
+            ' The session is checked on every request. Postbacks read the user id from lblIDUsuario,
             ' whose text is kept across postbacks.
             If Not Session("User") Is Nothing Then
                 lblIDUsuario.Text = CStr(Session("User"))
