@@ -851,6 +851,11 @@ Public Class ProcJudicial
     Private Sub Linkbutton12_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Linkbutton12.Click
         If txtImagem.Value <> "" Then
             PegaArquivo()
+            If CLSSCPE.ArquivoAnexo.ExtensaoBloqueada(nomeArqFinal) Then
+                lblMsg.Text = "Tipo de arquivo não permitido."
+                Exit Sub
+            End If
+            lblMsg.Text = ""
             txtImagem.PostedFile.SaveAs(Server.MapPath(".") & "\ImagensJ\" & nomeArqFinal)
             lstArquivosAnexos.Items.Add(nomeArqFinal)
         End If
