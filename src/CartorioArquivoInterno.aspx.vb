@@ -227,7 +227,7 @@ Public Class CartorioArquivoInterno
             ' selecionarTodos and desselecionarTodos must exist in the page's client script.
             If Not IsNothing(chk) Then chk.Attributes.Add("onclick", "selecionarTodos(this);")
         End If
-        If (e.Item.ItemType = ListItemType.Item Or ListItemType.AlternatingItem) Then
+        If (e.Item.ItemType = ListItemType.Item Or e.Item.ItemType = ListItemType.AlternatingItem) Then
             Dim chk As CheckBox = e.Item.FindControl("ckItem")
             If Not IsNothing(chk) Then chk.Attributes.Add("onclick", "desselecionarTodos();")
         End If

@@ -506,7 +506,7 @@ Public Class EnviarProcEmLote
 
         End If
 
-        If e.Item.ItemType = ListItemType.Item Or ListItemType.AlternatingItem Then
+        If e.Item.ItemType = ListItemType.Item Or e.Item.ItemType = ListItemType.AlternatingItem Then
 
             Dim chk As WebControls.CheckBox = CType(e.Item.FindControl("ckItem"), WebControls.CheckBox)
 
