@@ -126,7 +126,7 @@ Public Class ImprimirPublicacaoImportada
         Response.AddHeader("content-disposition", "attachment;filename=ArquivoPublicacao.doc")
         Response.Charset = ""
         Response.Cache.SetCacheability(HttpCacheability.NoCache)
-        Response.ContentType = "application/vnd.word" ' mimetype para word
+        Response.ContentType = "application/msword" ' mimetype para word
 
         Dim stringWrite As New System.IO.StringWriter()
         Dim htmlWrite As New HtmlTextWriter(stringWrite)
