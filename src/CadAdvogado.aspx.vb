@@ -139,7 +139,7 @@ Public Class CadAdvogado
                 Me.GridAdvogados.CurrentPageIndex = 0
                 PopulaDataGridAdvogado()
             Else
-                Throw New Exception(ex.Message)
+                Throw
             End If
         End Try
     End Sub

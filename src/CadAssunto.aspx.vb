@@ -91,7 +91,7 @@ Partial Class CadAssunto
                 GridAssuntos.CurrentPageIndex = 0
                 PopulaDataGridAssunto()
             Else
-                Throw New Exception(ex.Message)
+                Throw
             End If
 
 

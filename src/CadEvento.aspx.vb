@@ -73,7 +73,7 @@ Public Class CadEvento
                 GridEvento.CurrentPageIndex = 0
                 PopulaDataGridEvento()
             Else
-                Throw New Exception(ex.Message)
+                Throw
             End If
 
         End Try

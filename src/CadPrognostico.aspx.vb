@@ -44,7 +44,7 @@ Public Class CadPrognostico
                 Me.GridPrognostico.CurrentPageIndex = 0
                 PopulaDataGridPrognostico()
             Else
-                Throw New Exception(ex.Message)
+                Throw
             End If
         End Try
     End Sub

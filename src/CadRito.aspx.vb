@@ -44,7 +44,7 @@ Public Class CadRito
                 Me.GridRito.CurrentPageIndex = 0
                 PopulaDataGridRito()
             Else
-                Throw New Exception(ex.Message)
+                Throw
             End If
         End Try
     End Sub

@@ -133,7 +133,7 @@ Public Class CadUsuario
                 GridUsuarios.CurrentPageIndex = 0
                 PopulaDataGridUsuarios()
             Else
-                Throw New Exception(ex.Message)
+                Throw
             End If
         End Try
 

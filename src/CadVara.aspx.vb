@@ -88,8 +88,8 @@ Public Class CadVara
                 GridVara.CurrentPageIndex = 0
                 PopulaDataGridVara()
             Else
-                ' Other errors are rethrown as a plain Exception carrying only the message.
-                Throw New Exception(ex.Message)
+                ' Other errors are rethrown.
+                Throw
             End If
         End Try
     End Sub

@@ -73,7 +73,7 @@ Public Class ConsultaSolicitacao
                 GridSolicitacao.CurrentPageIndex = 0
                 PopulaGridSolicitacao()
             Else
-                Throw New Exception(ex.Message)
+                Throw
             End If
         End Try
     End Sub

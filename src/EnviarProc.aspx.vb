@@ -176,12 +176,12 @@ Public Class EnviarProc
         Catch ex As Exception
             ' When a filter shrinks the result below the current page, binding fails with this
             ' exact message. Resetting to page 0 makes the retry succeed, so the recursion goes
-            ' only one level deep. Any other error is thrown again with only its message text.
+            ' only one level deep. Any other error is thrown again.
             If ex.Message = "Invalid CurrentPageIndex value. It must be >= 0 and < the PageCount." Then
                 GridAdmin.CurrentPageIndex = 0
                 PopulaDataGrid()
             Else
-                Throw New Exception(ex.Message)
+                Throw
             End If
         End Try
     End Sub

@@ -103,12 +103,12 @@ Public Class EnviarProc1
         Catch ex As Exception
             ' A new filter can leave CurrentPageIndex past the new PageCount. This message is
             ' matched by its exact text, the index is reset to 0 and the grid is bound again. Any
-            ' other exception is thrown again as a new Exception carrying only the message.
+            ' other exception is thrown again.
             If ex.Message = "Invalid CurrentPageIndex value. It must be >= 0 and < the PageCount." Then
                 Me.GridAdmin.CurrentPageIndex = 0
                 PopulaDataGrid()
             Else
-                Throw New Exception(ex.Message)
+                Throw
             End If
 
         End Try

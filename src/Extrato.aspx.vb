@@ -228,7 +228,7 @@ Public Class Extrato
                 GridProcessos.CurrentPageIndex = 0
                 PopulaDataGridProcesso()
             Else
-                Throw New Exception(ex.Message)
+                Throw
             End If
         End Try
     End Sub

@@ -137,7 +137,7 @@ Public Class NovRelat1
             lblDataHora.Text = DateTime.Now.ToString
             Resumo.Visible = True
         Catch ex As Exception
-            Throw New Exception(ex.Message)
+            Throw
         End Try
     End Sub
     Private Sub GerarRelatorio()

@@ -119,9 +119,7 @@ Partial Public Class NovoRelat10
             Resumo.Visible = True
 
         Catch ex As Exception
-            ' Callers get a plain Exception with only the message; the original type and stack
-            ' trace are dropped.
-            Throw New Exception(ex.Message)
+            Throw
         End Try
     End Sub
 

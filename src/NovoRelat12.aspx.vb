@@ -75,7 +75,7 @@ Public Class NovoRelat12
             Resumo.Visible = True
 
         Catch ex As Exception
-            Throw New Exception(ex.Message)
+            Throw
         End Try
     End Sub
 

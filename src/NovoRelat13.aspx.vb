@@ -62,7 +62,7 @@ Public Class NovoRelat13
             Resumo.Visible = True
 
         Catch ex As Exception
-            Throw New Exception(ex.Message)
+            Throw
         End Try
     End Sub
 

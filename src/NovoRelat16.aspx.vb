@@ -146,7 +146,7 @@ Partial Class NovoRelat16
 
 
         Catch ex As Exception
-            Throw New Exception(ex.Message)
+            Throw
         End Try
 
 

@@ -88,7 +88,7 @@ Public Class NovoRelat17
 
             Me.Resumo.Visible = True
         Catch ex As Exception
-            Throw New Exception(ex.Message)
+            Throw
         End Try
     End Sub
 

@@ -68,7 +68,7 @@ Public Class NovoRelat18
             Me.lblDataHora.Text = Date.Now.ToString
             Me.Resumo.Visible = True
         Catch ex As Exception
-            Throw New Exception(ex.Message)
+            Throw
         End Try
     End Sub
 

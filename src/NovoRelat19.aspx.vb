@@ -95,7 +95,7 @@ Public Class NovoRelat19
             Resumo.Visible = True
 
         Catch ex As Exception
-            Throw New Exception(ex.Message)
+            Throw
         End Try
     End Sub
 

@@ -188,7 +188,7 @@ Public Class NovoRelat2
             lblDataHora.Text = Date.Now.ToString
             Resumo.Visible = True
         Catch ex As Exception
-            Throw New Exception(ex.Message)
+            Throw
         End Try
     End Sub
     Private Function TratarTexto(ByVal valor As String) As String

@@ -92,7 +92,7 @@ Public Class NovoRelat20
 
             Resumo.Visible = True
         Catch ex As Exception
-            Throw New Exception(ex.Message)
+            Throw
         End Try
     End Sub
 

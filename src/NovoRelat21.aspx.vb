@@ -98,7 +98,7 @@ Public Class NovoRelat21
 
             Resumo.Visible = True
         Catch ex As Exception
-            Throw New Exception(ex.Message)
+            Throw
         End Try
     End Sub
 

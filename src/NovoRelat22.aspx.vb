@@ -69,7 +69,7 @@ Public Class NovoRelat22
             Me.lblDataHora.Text = DateTime.Now.ToString
             Me.Resumo.Visible = True
         Catch ex As Exception
-            Throw New Exception(ex.Message)
+            Throw
         End Try
     End Sub
 

@@ -45,7 +45,7 @@ Public Class NovoRelat23
             Me.lblDataHora.Text = DateTime.Now.ToString
             Me.Resumo.Visible = True
         Catch ex As Exception
-            Throw New Exception(ex.Message)
+            Throw
         End Try
     End Sub
 

@@ -69,7 +69,7 @@ Partial Class NovoRelat24
             Me.Resumo.Visible = True
 
         Catch ex As Exception
-            Throw New Exception(ex.Message)
+            Throw
         End Try
     End Sub
 

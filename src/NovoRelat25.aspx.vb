@@ -68,7 +68,7 @@ Partial Class NovoRelat25
             Me.Resumo.Visible = True
 
         Catch ex As Exception
-            Throw New Exception(ex.Message)
+            Throw
         End Try
     End Sub
 

@@ -85,9 +85,7 @@ Public Partial Class NovoRelat3
             Resumo.Visible = True
 
         Catch ex As Exception
-            ' Only the message is passed on. Callers receive a plain Exception without the
-            ' original type or stack.
-            Throw New Exception(ex.Message)
+            Throw
         End Try
 
 

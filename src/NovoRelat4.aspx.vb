@@ -83,7 +83,7 @@ Public Class NovoRelat4
             lblDataHora.Text = DateTime.Now.ToString
             Resumo.Visible = True
         Catch ex As Exception
-            Throw New Exception(ex.Message)
+            Throw
         End Try
     End Sub
 

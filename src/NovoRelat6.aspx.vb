@@ -129,7 +129,7 @@ Public Class NovoRelat6
 
             Resumo.Visible = True
         Catch ex As Exception
-            Throw New Exception(ex.Message)
+            Throw
         End Try
 
     End Sub

@@ -91,9 +91,7 @@ Public Class NovoRelatGestor
             lblDataHora.Text = DateTime.Now.ToString()
             Resumo.Visible = True
         Catch ex As Exception
-            ' Only the message is passed on. Callers get a plain Exception without the original
-            ' type or stack trace.
-            Throw New Exception(ex.Message)
+            Throw
         End Try
     End Sub
 

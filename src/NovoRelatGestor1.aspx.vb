@@ -76,7 +76,7 @@ Public Class NovoRelatGestor1 : Inherits System.Web.UI.Page
             Resumo.Visible = True
 
         Catch ex As Exception
-            Throw New Exception(ex.Message)
+            Throw
         End Try
     End Sub
 

@@ -231,14 +231,13 @@ Public Class ReceberProc
         Catch ex As Exception
             ' After receipts shrink the list, the stored page index can pass the last page. The
             ' binding is then retried from page 0. This case is recognised as an HttpException
-            ' raised while a page other than 0 is selected, and any other exception is rethrown
-            ' carrying only its message.
+            ' raised while a page other than 0 is selected, and any other exception is rethrown.
             If TypeOf ex Is System.Web.HttpException AndAlso GridAdmin.CurrentPageIndex > 0 Then
                 GridAdmin.CurrentPageIndex = 0
                 PopulaDataGrid()
             Else
                 'erro genérico
-                Throw New Exception(ex.Message)
+                Throw
             End If
         End Try
 

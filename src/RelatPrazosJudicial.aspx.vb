@@ -85,7 +85,7 @@ Partial Public Class NovoRelat15
             Resumo.Visible = True
 
         Catch ex As Exception
-            Throw New Exception(ex.Message)
+            Throw
         End Try
     End Sub
 
