@@ -48,6 +48,11 @@ Public Class AlterarAdvogado
 
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         'Put user code to initialize the page here
+        If IsPostBack AndAlso Session("User") Is Nothing Then
+            Me.Controls.Clear()
+            Response.Write("A SESSÃO EXPIROU FAVOR EFETUAR O LOGIN NOVAMENTE")
+            Response.End()
+        End If
         If Not IsPostBack Then
 
             If Not Session("User") Is Nothing Then

@@ -24,6 +24,11 @@ Partial Public Class AlterarCorrespondenc
 #End Region
 
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load, Me.Load
+        If IsPostBack AndAlso Session("User") Is Nothing Then
+            Me.Controls.Clear()
+            Response.Write("A SESSÃO EXPIROU FAVOR EFETUAR O LOGIN NOVAMENTE")
+            Response.End()
+        End If
         If IsPostBack = False Then
             If Not Session("User") Is Nothing Then
                 'OBJETO PARA CRIPTOGRAFAR OS VALORES

@@ -18,6 +18,11 @@ Public Class AndamentoCorrespondencia
     End Sub
 
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load, Me.Load
+        If IsPostBack AndAlso Session("User") Is Nothing Then
+            Me.Controls.Clear()
+            Response.Write("A SESSÃO EXPIROU FAVOR EFETUAR O LOGIN NOVAMENTE")
+            Response.End()
+        End If
         If Not IsPostBack Then
             If Session.Item("User") IsNot Nothing Then
                 '******IDENTIFICAO DO USUARIO******

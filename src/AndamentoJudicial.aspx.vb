@@ -22,6 +22,11 @@ Public Class AndamentoJudicial
 
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load, Me.Load
         'Coloque aqui o código de usuário para inicializar a página
+        If IsPostBack AndAlso Session("User") Is Nothing Then
+            Me.Controls.Clear()
+            Response.Write("A SESSÃO EXPIROU FAVOR EFETUAR O LOGIN NOVAMENTE")
+            Response.End()
+        End If
         Dim I_IDPrefeitura As Integer
 
         If Not Page.IsPostBack Then

@@ -13,6 +13,11 @@ Public Class AndamentoPrecatorio
     End Sub
 
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        If IsPostBack AndAlso Session("User") Is Nothing Then
+            Me.Controls.Clear()
+            Response.Write("A SESSÃO EXPIROU FAVOR EFETUAR O LOGIN NOVAMENTE")
+            Response.End()
+        End If
         If IsPostBack = False Then 'se for carregar a página pela primeira vez
             If Session("User") IsNot Nothing Then
                 Dim idPref As Integer

@@ -11,6 +11,11 @@ Public Class ArquivoPublicacoes
     Inherits System.Web.UI.Page
 
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        If IsPostBack AndAlso Session("User") Is Nothing Then
+            Me.Controls.Clear()
+            Response.Write("A SESSÃO EXPIROU FAVOR EFETUAR O LOGIN NOVAMENTE")
+            Response.End()
+        End If
         If Not IsPostBack Then
             If Not Session("User") Is Nothing Then
                 lblIDUsuario.Text = Session("User")

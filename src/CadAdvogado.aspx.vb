@@ -58,6 +58,11 @@ Public Class CadAdvogado
 #End Region
 
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load, Me.Load
+        If IsPostBack AndAlso Session("User") Is Nothing Then
+            Me.Controls.Clear()
+            Response.Write("A SESSÃO EXPIROU FAVOR EFETUAR O LOGIN NOVAMENTE")
+            Response.End()
+        End If
         If Not Page.IsPostBack Then
             ' The user id is kept in a label so later postbacks can read it. Every handler
             ' converts it with Convert.ToInt32.

@@ -23,6 +23,11 @@ Partial Public Class CadAgenda
 #End Region
 
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load, Me.Load
+        If IsPostBack AndAlso Session("User") Is Nothing Then
+            Me.Controls.Clear()
+            Response.Write("A SESSÃO EXPIROU FAVOR EFETUAR O LOGIN NOVAMENTE")
+            Response.End()
+        End If
 
         ' Runs only on the first request. Postbacks rely on view state to keep the grid, the user
         ' ID label and the key masks.

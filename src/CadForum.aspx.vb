@@ -35,6 +35,11 @@ Public Class CadForum
 
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load, Me.Load
         'Verifica se já está populado
+        If IsPostBack AndAlso Session("User") Is Nothing Then
+            Me.Controls.Clear()
+            Response.Write("A SESSÃO EXPIROU FAVOR EFETUAR O LOGIN NOVAMENTE")
+            Response.End()
+        End If
         If Not Me.IsPostBack Then
             If Not Session("User") Is Nothing Then
                 lblIDUsuario.Text = CType(Session("User"), String)

@@ -26,6 +26,11 @@ Public Class CadVara
 
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         'Coloque aqui o código de usuário para inicializar a página
+        If IsPostBack AndAlso Session("User") Is Nothing Then
+            Me.Controls.Clear()
+            Response.Write("A SESSÃO EXPIROU FAVOR EFETUAR O LOGIN NOVAMENTE")
+            Response.End()
+        End If
         If IsPostBack = False Then
             ' Every step below needs the user id from the session. If there is none, the page is
             ' emptied and only the expiry message is written.

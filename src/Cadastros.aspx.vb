@@ -41,6 +41,11 @@ Public Class Cadastros
     Private Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         ' Setup runs only on the first request, so postbacks repeat neither the session check nor
         ' the city hall lookup.
+        If IsPostBack AndAlso Session("User") Is Nothing Then
+            Me.Controls.Clear()
+            Response.Write("A SESSÃO EXPIROU FAVOR EFETUAR O LOGIN NOVAMENTE")
+            Response.End()
+        End If
         If Not IsPostBack Then
             If Not Session("User") Is Nothing Then
                 Me.lblIDUsuario.Text = Session("User")

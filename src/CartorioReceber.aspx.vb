@@ -31,6 +31,11 @@ Public Class CartorioReceber
     ''' lblIDUsuario must hold the numeric user id before any handler or PopulaDataGrid reads it.
     ''' </summary>
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load, Me.Load
+        If IsPostBack AndAlso Session("User") Is Nothing Then
+            Me.Controls.Clear()
+            Response.Write("A SESSÃO EXPIROU FAVOR EFETUAR O LOGIN NOVAMENTE")
+            Response.End()
+        End If
         If Not IsPostBack Then
             If Not Session("User") Is Nothing Then
                 lblIDUsuario.Text = Session("User")

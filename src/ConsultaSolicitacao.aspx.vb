@@ -29,6 +29,11 @@ Public Class ConsultaSolicitacao
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Only the first request checks the session. Postbacks rely on lblIDUsuario keeping the
         ' user id through view state.
+        If IsPostBack AndAlso Session("User") Is Nothing Then
+            Me.Controls.Clear()
+            Response.Write("A SESSÃO EXPIROU FAVOR EFETUAR O LOGIN NOVAMENTE")
+            Response.End()
+        End If
         If Not IsPostBack Then
             If Not Session("User") Is Nothing Then
                 lblIDUsuario.Text = CStr(Session("User"))

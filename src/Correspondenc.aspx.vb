@@ -58,6 +58,11 @@ Public Class Correspondenc
     Dim sArquivo, nomeArqFinal, sExtensao As String
 
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load, Me.Load
+        If IsPostBack AndAlso Session("User") Is Nothing Then
+            Me.Controls.Clear()
+            Response.Write("A SESSÃO EXPIROU FAVOR EFETUAR O LOGIN NOVAMENTE")
+            Response.End()
+        End If
         If Not IsPostBack Then
             If Not Session("User") Is Nothing Then 'é preciso verificar pq a sessão pode expirar
                 lblIDUsuario.Text = Session("User") 'obtém o id do usuário conectado

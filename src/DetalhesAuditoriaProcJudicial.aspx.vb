@@ -6,6 +6,11 @@ Public Class DetalhesAuditoriaProcJudicial
     ''' Runs only on the first request; the back button's postback reads the ids from the labels.
     ''' </summary>
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        If IsPostBack AndAlso Session("User") Is Nothing Then
+            Me.Controls.Clear()
+            Response.Write("A SESSÃO EXPIROU FAVOR EFETUAR O LOGIN NOVAMENTE")
+            Response.End()
+        End If
         If (Not IsPostBack) Then
             If Not Session("User") Is Nothing Then
                 Dim cript As New Criptografia

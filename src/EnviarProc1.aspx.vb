@@ -30,6 +30,11 @@ Public Class EnviarProc1
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load, Me.Load
         ' The grid is bound only on the first request. After that, each handler binds it again
         ' when it needs to.
+        If IsPostBack AndAlso Session("User") Is Nothing Then
+            Me.Controls.Clear()
+            Response.Write("A SESSÃO EXPIROU FAVOR EFETUAR O LOGIN NOVAMENTE")
+            Response.End()
+        End If
         If Not Page.IsPostBack Then
             If Session("User") IsNot Nothing Then
                 Me.lblIDUsuario.Text = Session("User")

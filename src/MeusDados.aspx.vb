@@ -6,6 +6,11 @@ Public Class MeusDados
     Inherits System.Web.UI.Page
 
     Private Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        If IsPostBack AndAlso Session("User") Is Nothing Then
+            Me.Controls.Clear()
+            Response.Write("A SESSÃO EXPIROU FAVOR EFETUAR O LOGIN NOVAMENTE")
+            Response.End()
+        End If
         If Not IsPostBack Then
             If Session("User") Is Nothing Then
                 Me.Controls.Clear()

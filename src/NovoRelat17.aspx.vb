@@ -23,6 +23,11 @@ Public Class NovoRelat17
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Setup runs only on the first request; later postbacks read the user and city ids back
         ' from these labels' view state.
+        If IsPostBack AndAlso Session("User") Is Nothing Then
+            Me.Controls.Clear()
+            Response.Write("A SESSÃO EXPIROU FAVOR EFETUAR O LOGIN NOVAMENTE")
+            Response.End()
+        End If
         If Not IsPostBack Then
             If Session("User") IsNot Nothing Then
                 Dim cPref As New CLSSCPE.Prefeitura

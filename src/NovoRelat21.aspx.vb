@@ -32,6 +32,11 @@ Public Class NovoRelat21
     ''' Runs only on the first request. Sort postbacks rely on the labels kept in view state.
     ''' </summary>
     Private Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        If IsPostBack AndAlso Session("User") Is Nothing Then
+            Me.Controls.Clear()
+            Response.Write("A SESSÃO EXPIROU FAVOR EFETUAR O LOGIN NOVAMENTE")
+            Response.End()
+        End If
         If Not IsPostBack Then
             If Not (Session("User") Is Nothing) Then
 

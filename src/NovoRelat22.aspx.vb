@@ -23,6 +23,11 @@ Public Class NovoRelat22
 
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         'Colocar o código de usuário para inicializar a página aqui
+        If IsPostBack AndAlso Session("User") Is Nothing Then
+            Me.Controls.Clear()
+            Response.Write("A SESSÃO EXPIROU FAVOR EFETUAR O LOGIN NOVAMENTE")
+            Response.End()
+        End If
         If (Not (IsPostBack)) Then
             If (Not (Session("User") Is Nothing)) Then
                 Dim cripto As New Criptografia

@@ -25,6 +25,11 @@ Public Partial Class NovoRelat3
 
 
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load, Me.Load
+        If IsPostBack AndAlso Session("User") Is Nothing Then
+            Me.Controls.Clear()
+            Response.Write("A SESSÃO EXPIROU FAVOR EFETUAR O LOGIN NOVAMENTE")
+            Response.End()
+        End If
         If Not IsPostBack Then
             If (Not Session("User") Is Nothing) Then
                 Dim oPrefeitura As New CLSSCPE.Prefeitura

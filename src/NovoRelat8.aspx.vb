@@ -35,6 +35,11 @@ Public Class NovoRelat8
         '-----------------------------------------------------------------------------
         'Inclui o método para carregamento da página apenas se não for Post-back
         '-----------------------------------------------------------------------------
+        If IsPostBack AndAlso Session("User") Is Nothing Then
+            Me.Controls.Clear()
+            Response.Write("A SESSÃO EXPIROU FAVOR EFETUAR O LOGIN NOVAMENTE")
+            Response.End()
+        End If
         If (Not Page.IsPostBack) Then
             ' Without a session user, the whole control tree is removed and only a plain notice is
             ' written.

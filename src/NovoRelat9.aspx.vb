@@ -30,6 +30,11 @@ Public Class NovoRelat9
         '-----------------------------------------------------------------------------
         'Inclui o método para carregamento da página apenas se não for Post-back
         '-----------------------------------------------------------------------------
+        If IsPostBack AndAlso Session("User") Is Nothing Then
+            Me.Controls.Clear()
+            Response.Write("A SESSÃO EXPIROU FAVOR EFETUAR O LOGIN NOVAMENTE")
+            Response.End()
+        End If
         If (Not Page.IsPostBack) Then
             If Not (Session.Item("User") Is Nothing) Then
                 Dim clsPrefeitura As New CLSSCPE.Prefeitura()

@@ -12,6 +12,11 @@ Public Class NovoRelatGestor
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         ' Counts are queried only on the first request. Postbacks from the link buttons keep the
         ' label and button texts from view state, so no query runs again.
+        If IsPostBack AndAlso Session("User") Is Nothing Then
+            Me.Controls.Clear()
+            Response.Write("A SESSÃO EXPIROU FAVOR EFETUAR O LOGIN NOVAMENTE")
+            Response.End()
+        End If
         If Not (IsPostBack) Then
             If Not Session("User") Is Nothing Then
                 Dim clsPref As New Prefeitura

@@ -7,6 +7,11 @@ Public Class NovoRelatGestor1 : Inherits System.Web.UI.Page
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         ' Everything is filled on the first request only. Link-click postbacks keep the labels
         ' through view state, including lblIDPrefeitura, which GeraRelatorio reads.
+        If IsPostBack AndAlso Session("User") Is Nothing Then
+            Me.Controls.Clear()
+            Response.Write("A SESSÃO EXPIROU FAVOR EFETUAR O LOGIN NOVAMENTE")
+            Response.End()
+        End If
         If Not IsPostBack Then
             If Not Session("User") Is Nothing Then
                 Dim objPreft As New Prefeitura

@@ -98,6 +98,11 @@ Public Class Precatorio
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load, Me.Load
         ' Setup runs only on the first request. After that, lblIDUsuario keeps the user id in view
         ' state for every later postback, and all handlers read it from there.
+        If IsPostBack AndAlso Session("User") Is Nothing Then
+            Me.Controls.Clear()
+            Response.Write("A SESSÃO EXPIROU FAVOR EFETUAR O LOGIN NOVAMENTE")
+            Response.End()
+        End If
         If Not IsPostBack Then
             If Not Session("User") Is Nothing Then
                 lblIDUsuario.Text = Session("User")

@@ -21,6 +21,11 @@ Partial Public Class NovoRelat15
 #End Region
 
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        If IsPostBack AndAlso Session("User") Is Nothing Then
+            Me.Controls.Clear()
+            Response.Write("A SESSÃO EXPIROU FAVOR EFETUAR O LOGIN NOVAMENTE")
+            Response.End()
+        End If
         Dim objPrefeitura As CLSSCPE.Prefeitura
         Dim objUsuario As CLSSCPE.Usuario
         If IsPostBack = False Then

@@ -9,6 +9,11 @@ Partial Public Class SolicitarPrazo
     Inherits System.Web.UI.Page
 
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+        If IsPostBack AndAlso Session("User") Is Nothing Then
+            Me.Controls.Clear()
+            Response.Write("A SESSÃO EXPIROU FAVOR EFETUAR O LOGIN NOVAMENTE")
+            Response.End()
+        End If
         If Not IsPostBack Then
             If Session("User") IsNot Nothing Then
                 Dim criptografia As New CLSSCPE.Criptografia
