@@ -274,7 +274,7 @@ Public Class DetalheArquivoPublicacoes
                 strbuilder += Link
                 strbuilder &= "<br /> Antes de imprimir, pense em sua responsabilidade com o MEIO AMBIENTE."
                 strbuilder &= "<br /> Este é um e-mail automático, por favor não responda."
-                Metodo2(strbuilder, txtEmail.Text)
+                EnviarPorSmtp(strbuilder, txtEmail.Text)
                 lblMsg.Text = "Publicações enviadas."
             Else
                 lblMsg.Text = "Favor informe o e-mail."
@@ -285,7 +285,7 @@ Public Class DetalheArquivoPublicacoes
 
     End Sub
 
-    Public Sub Metodo1(ByVal Mensagem As String, ByVal Destino As String)
+    Public Sub EnviarPorCDO(ByVal Mensagem As String, ByVal Destino As String)
         Dim objEmail As New CDO.Message
         With objEmail
             .From = "noreply@portal.example"
@@ -296,7 +296,7 @@ Public Class DetalheArquivoPublicacoes
         End With
     End Sub
 
-    Public Sub Metodo2(ByVal Mensagem As String, ByVal Destino As String)
+    Public Sub EnviarPorSmtp(ByVal Mensagem As String, ByVal Destino As String)
         Dim objMail As New System.Web.Mail.MailMessage
         objMail.Fields("http://schemas.microsoft.com/cdo/configuration/smtpserver") = "smtp.portal.example"
         objMail.Fields("http://schemas.microsoft.com/cdo/configuration/smtpserverport") = 25
@@ -318,7 +318,7 @@ Public Class DetalheArquivoPublicacoes
     End Sub
 
 
-    Public Sub Metodo3(ByVal Mensagem As String, ByVal Destino As String)
+    Public Sub EnviarPorEnvioSMS(ByVal Mensagem As String, ByVal Destino As String)
         Dim s As New CLSSCPE.EnvioSMS
         s.EnviarPublicacao(Mensagem, Destino)
     End Sub
