@@ -15,12 +15,10 @@ Public Class Publicacoes
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         'Insere código de usuário sobre página para inicializar a página
 
-        If Session("User") Is Nothing Then
+        If IsPostBack AndAlso Session("User") Is Nothing Then
             Me.Controls.Clear()
             Response.Write("A SESSÃO EXPIROU FAVOR EFETUAR O LOGIN NOVAMENTE")
             Response.End()
-        Else
-            lblIDUsuario.Text = Session("User")
         End If
 
         If Not IsPostBack Then
