@@ -26,21 +26,22 @@ Public Class Mensagem
         Return ds
     End Function
 
-    ''' <summary>The city hall's messages whose subject (filtro 1) or sender's name (3) contains the text, or sent on that day (2).</summary>
-    Public Function ListarMensagemPorFiltro(ByVal idPrefeitura As Integer, ByVal texto As String, ByVal filtro As Integer) As DsMensagemJU
+    ''' <summary>The user's received (tipo 1) or sent (tipo 2) messages whose subject (filtro 1) or sender's name (3) contains the text, or sent on that day (2).</summary>
+    Public Function ListarMensagemPorFiltro(ByVal idUsuario As Integer, ByVal texto As String, ByVal filtro As Integer, ByVal tipo As Integer) As DsMensagemJU
         Dim ds As New DsMensagemJU
+        Dim dono As String = If(tipo = 1, "m.IDDestinatario", "m.IDRemetente") & " = @id AND "
         Dim ordem As String = " ORDER BY m.DataEnvio DESC, m.IDMensagem DESC"
         Select Case filtro
             Case 1
-                banco.Preencher(ds.TbMensagemJU, Colunas & "WHERE m.IDPrefeitura = @pref AND m.Assunto LIKE @texto" & ordem, "@pref", idPrefeitura, "@texto", "%" & texto & "%")
+                banco.Preencher(ds.TbMensagemJU, Colunas & "WHERE " & dono & "m.Assunto LIKE @texto" & ordem, "@id", idUsuario, "@texto", "%" & texto & "%")
             Case 2
                 Dim dia As Date
                 If Date.TryParse(texto, New CultureInfo("pt-BR"), DateTimeStyles.None, dia) Then
-                    banco.Preencher(ds.TbMensagemJU, Colunas & "WHERE m.IDPrefeitura = @pref AND m.DataEnvio >= @dia AND m.DataEnvio < @seguinte" & ordem,
-                                    "@pref", idPrefeitura, "@dia", dia.Date, "@seguinte", dia.Date.AddDays(1))
+                    banco.Preencher(ds.TbMensagemJU, Colunas & "WHERE " & dono & "m.DataEnvio >= @dia AND m.DataEnvio < @seguinte" & ordem,
+                                    "@id", idUsuario, "@dia", dia.Date, "@seguinte", dia.Date.AddDays(1))
                 End If
             Case 3
-                banco.Preencher(ds.TbMensagemJU, Colunas & "WHERE m.IDPrefeitura = @pref AND r.Nome LIKE @texto" & ordem, "@pref", idPrefeitura, "@texto", "%" & texto & "%")
+                banco.Preencher(ds.TbMensagemJU, Colunas & "WHERE " & dono & "r.Nome LIKE @texto" & ordem, "@id", idUsuario, "@texto", "%" & texto & "%")
         End Select
         Return ds
     End Function

@@ -10,11 +10,11 @@ Public Class Publicacao
         Return ds
     End Function
 
-    ''' <summary>The publications of the day (dd/MM/yyyy).</summary>
-    Public Function ListarPublicacaoPorData(ByVal data As String) As DsPublicacaoJU
+    ''' <summary>The city hall's publications of the day (dd/MM/yyyy).</summary>
+    Public Function ListarPublicacaoPorData(ByVal idPrefeitura As Integer, ByVal data As String) As DsPublicacaoJU
         Dim ds As New DsPublicacaoJU
-        banco.Preencher(ds.TbPublicacaoJU, ConsultaPublicacaoProcesso & "WHERE Data >= @ini AND Data < @fim ORDER BY IDPublicacao DESC",
-                        "@ini", BancoDados.Data(data), "@fim", BancoDados.DiaSeguinte(data))
+        banco.Preencher(ds.TbPublicacaoJU, ConsultaPublicacaoProcesso & "WHERE IDPrefeitura = @pref AND Data >= @ini AND Data < @fim ORDER BY IDPublicacao DESC",
+                        "@pref", idPrefeitura, "@ini", BancoDados.Data(data), "@fim", BancoDados.DiaSeguinte(data))
         Return ds
     End Function
 

@@ -23,7 +23,7 @@ Partial Public Class AlterarCorrespondenc
 
 #End Region
 
-    Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load, Me.Load
+    Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         If IsPostBack AndAlso Session("User") Is Nothing Then
             Me.Controls.Clear()
             Response.Write("A SESSÃO EXPIROU FAVOR EFETUAR O LOGIN NOVAMENTE")
@@ -33,7 +33,7 @@ Partial Public Class AlterarCorrespondenc
             If Not Session("User") Is Nothing Then
                 'OBJETO PARA CRIPTOGRAFAR OS VALORES
                 Dim crip As New Criptografia
-                lblIDUsuario.Text = crip.DescriptografarURL(Request.QueryString("iduser").ToString, "CHAVEURL")
+                lblIDUsuario.Text = CStr(Session("User"))
                 lblIDCorresp.Text = crip.DescriptografarURL(Request.QueryString("idcorresp").ToString, "CHAVEURL")
 
                 ListarPartes()

@@ -23,12 +23,17 @@ Public Class AlterarFaseProcJudicial
 
 
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        If Session("User") Is Nothing Then
+            Me.Controls.Clear()
+            Response.Write("A SESSÃO EXPIROU FAVOR EFETUAR O LOGIN NOVAMENTE")
+            Response.End()
+        End If
         'Put user code to initialize the page here
         If Not IsPostBack Then
 
             Dim cFunc As New CLSSCPE.Criptografia
 
-            lblIDUsuario.Text = cFunc.DescriptografarURL(Request.QueryString("iduser").ToString(), "XXXXXXXX")
+            lblIDUsuario.Text = CStr(Session("User"))
             lblIDProcesso.Text = cFunc.DescriptografarURL(Request.QueryString("idproc").ToString(), "XXXXXXXX")
             lblIDFase.Text = cFunc.DescriptografarURL(Request.QueryString("idfase").ToString(), "XXXXXXXX")
 

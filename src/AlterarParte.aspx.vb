@@ -102,7 +102,7 @@ Public Class AlterarParte
 
 #Region "EVENTOS"
 
-    Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load, Me.Load
+    Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         If IsPostBack AndAlso Session("User") Is Nothing Then
             Me.Controls.Clear()
             Response.Write("A SESSÃO EXPIROU FAVOR EFETUAR O LOGIN NOVAMENTE")
@@ -113,7 +113,7 @@ Public Class AlterarParte
 
                 'Instancia a Classe de Criptografia
                 Dim clsCript As New CLSSCPE.Criptografia
-                lblIDUsuario.Text = clsCript.DescriptografarURL(Request.QueryString("iduser").ToString, "CHAVE_URL_PLACEHOLDER")
+                lblIDUsuario.Text = CStr(Session("User"))
 
                 lblIDParte.Text = clsCript.DescriptografarURL(Request.QueryString("idparte").ToString, "CHAVE_URL_PLACEHOLDER")
 

@@ -94,7 +94,7 @@ Public Class AlterarPrecatorio
         If Not IsPostBack Then
             If Not Session("User") Is Nothing Then
                 Dim objCrip As New CLSSCPE.Criptografia
-                lblIDUsuario.Text = objCrip.DescriptografarURL(Request.QueryString("iduser").ToString, "URL_KEY_PLACEHOLDER")
+                lblIDUsuario.Text = CStr(Session("User"))
                 lblIDPrecatorio.Text = objCrip.DescriptografarURL(Request.QueryString("idprocesso").ToString, "URL_KEY_PLACEHOLDER")
                 ListarPartes()
                 PopulaComboMoeda()

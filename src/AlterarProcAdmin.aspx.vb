@@ -41,7 +41,7 @@ Public Class AlterarProcAdmin
 
                 'BEGIN CORREÇÃO - 31/08/2015
                 Dim oCriptografar As New Criptografia
-                lblIDUsuario.Text = oCriptografar.DescriptografarURL(Request.QueryString("iduser").ToString, "#!$a36?@")
+                lblIDUsuario.Text = CStr(Session("User"))
                 lblIDProc.Text = oCriptografar.DescriptografarURL(Request.QueryString("idproc").ToString, "#!$a36?@")
                 'END CORREÇÃO - 31/08/2015
                 txtData.Attributes.Add("OnKeyPress", "formatar(this, '##/##/####')")

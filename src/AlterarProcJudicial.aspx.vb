@@ -24,7 +24,7 @@ Public Class AlterarProcJudicial
 
 #End Region
 
-    Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load, Me.Load
+    Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         If IsPostBack AndAlso Session("User") Is Nothing Then
             Me.Controls.Clear()
             Response.Write("A SESSÃO EXPIROU FAVOR EFETUAR O LOGIN NOVAMENTE")
@@ -33,7 +33,7 @@ Public Class AlterarProcJudicial
         If Not Page.IsPostBack Then
             If Not Session("User") Is Nothing Then
                 Dim objCript As New CLSSCPE.Criptografia
-                lblIDUsuario.Text = objCript.DescriptografarURL(Request.QueryString("iduser").ToString, "KEY_HERE")
+                lblIDUsuario.Text = CStr(Session("User"))
                 lblIDProc.Text = objCript.DescriptografarURL(Request.QueryString("idproc").ToString, "KEY_HERE")
                 ListarAdvogado()
                 ListarAssuntos()

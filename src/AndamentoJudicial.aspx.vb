@@ -20,7 +20,7 @@ Public Class AndamentoJudicial
 
 #End Region
 
-    Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load, Me.Load
+    Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         'Coloque aqui o código de usuário para inicializar a página
         If IsPostBack AndAlso Session("User") Is Nothing Then
             Me.Controls.Clear()

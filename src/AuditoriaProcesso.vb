@@ -31,7 +31,7 @@ Public MustInherit Class AuditoriaProcesso
         If Not IsPostBack Then
             If Not Session("User") Is Nothing Then
                 Dim cript As New Criptografia
-                lblIDUsuario.Text = cript.DescriptografarURL(Request.QueryString("iduser").ToString, "#!$a36?@")
+                lblIDUsuario.Text = CStr(Session("User"))
                 lblIDProc.Text = cript.DescriptografarURL(Request.QueryString("idproc").ToString, "#!$a36?@")
                 lblProcessoNumero.Text = NumeroProcesso(IDPrefeitura(), Convert.ToInt32(lblIDProc.Text))
                 PopulaGrid()

@@ -33,7 +33,7 @@ Public Class CadForum
 
 #End Region
 
-    Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load, Me.Load
+    Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         'Verifica se já está populado
         If IsPostBack AndAlso Session("User") Is Nothing Then
             Me.Controls.Clear()

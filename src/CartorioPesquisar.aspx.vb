@@ -23,7 +23,7 @@ Public Class CartorioPesquisar
 
 #End Region
 
-    Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load, Me.Load
+    Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         'Put user code to initialize the page here
         If IsPostBack AndAlso Session("User") Is Nothing Then
             Me.Controls.Clear()

@@ -30,7 +30,7 @@ Public Class CartorioReceber
     ''' Setup runs only on the first request. Later postbacks reuse the label values, so
     ''' lblIDUsuario must hold the numeric user id before any handler or PopulaDataGrid reads it.
     ''' </summary>
-    Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load, Me.Load
+    Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         If IsPostBack AndAlso Session("User") Is Nothing Then
             Me.Controls.Clear()
             Response.Write("A SESSÃO EXPIROU FAVOR EFETUAR O LOGIN NOVAMENTE")

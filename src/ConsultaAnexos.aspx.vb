@@ -35,10 +35,15 @@ Public Class ConsultaAnexos
 #End Region
 
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        If Session("User") Is Nothing Then
+            Me.Controls.Clear()
+            Response.Write("A SESSÃO EXPIROU FAVOR EFETUAR O LOGIN NOVAMENTE")
+            Response.End()
+        End If
         If IsPostBack = False Then
             Dim Criptografia As New CLSSCPE.Criptografia
 
-            lblIDUsuario.Text = Criptografia.DescriptografarURL(Request.QueryString("iduser").ToString, "<chave-url>")
+            lblIDUsuario.Text = CStr(Session("User"))
             lblIDProcesso.Text = Criptografia.DescriptografarURL(Request.QueryString("idprocesso").ToString, "<chave-url>")
             lblIDTipo.Text = Criptografia.DescriptografarURL(Request.QueryString("idtipo").ToString, "<chave-url>")
 

@@ -7,9 +7,14 @@ Public Class ConsultaAnexosPublicacao
     Inherits System.Web.UI.Page
 
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        If Session("User") Is Nothing Then
+            Me.Controls.Clear()
+            Response.Write("A SESSÃO EXPIROU FAVOR EFETUAR O LOGIN NOVAMENTE")
+            Response.End()
+        End If
         If IsPostBack = False Then
             Dim Criptografia As New CLSSCPE.Criptografia
-            lblIDUsuario.Text = Criptografia.DescriptografarURL(Request.QueryString("iduser"), "<CHAVE_CRIPTOGRAFIA_URL>")
+            lblIDUsuario.Text = CStr(Session("User"))
             lblIDPublicacao.Text = Criptografia.DescriptografarURL(Request.QueryString("idpublic"), "<CHAVE_CRIPTOGRAFIA_URL>")
 
             Dim objPublicacao As New CLSSCPE.Publicacao

@@ -12,12 +12,17 @@ Public Class ConsultaDadosAdvogado
         InitializeComponent()
     End Sub
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        If Session("User") Is Nothing Then
+            Me.Controls.Clear()
+            Response.Write("A SESSÃO EXPIROU FAVOR EFETUAR O LOGIN NOVAMENTE")
+            Response.End()
+        End If
         If Not IsPostBack Then
 
             Dim objCripto As New Criptografia
 
             lblIDAdvogado.Text = objCripto.DescriptografarURL(Request.QueryString("idadvogado").ToString, "#!$a36?@")
-            lblIDUsuario.Text = objCripto.DescriptografarURL(Request.QueryString("iduser").ToString, "#!$a36?@")
+            lblIDUsuario.Text = CStr(Session("User"))
 
             PopulaDados()
         End If

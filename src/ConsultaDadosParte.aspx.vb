@@ -8,6 +8,11 @@ Public Class ConsultaDadosParte
         InitializeComponent()
     End Sub
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        If Session("User") Is Nothing Then
+            Me.Controls.Clear()
+            Response.Write("A SESSÃO EXPIROU FAVOR EFETUAR O LOGIN NOVAMENTE")
+            Response.End()
+        End If
 
 
         If Not IsPostBack Then
@@ -15,7 +20,7 @@ Public Class ConsultaDadosParte
             Dim objCripto As New Criptografia
 
             lblIDParte.Text = objCripto.DescriptografarURL(Request.QueryString("idparte").ToString, "CHAVE_CRIPTO_URL")
-            lblIDUsuario.Text = objCripto.DescriptografarURL(Request.QueryString("iduser").ToString, "CHAVE_CRIPTO_URL")
+            lblIDUsuario.Text = CStr(Session("User"))
 
 
             PopulaDados()

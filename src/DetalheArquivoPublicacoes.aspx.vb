@@ -22,7 +22,7 @@ Public Class DetalheArquivoPublicacoes
 
 #End Region
 
-    Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load, Me.Load
+    Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         If IsPostBack AndAlso Session("User") Is Nothing Then
             Me.Controls.Clear()
             Response.Write("A SESSÃO EXPIROU FAVOR EFETUAR O LOGIN NOVAMENTE")
@@ -303,7 +303,7 @@ Public Class DetalheArquivoPublicacoes
         objMail.Fields("http://schemas.microsoft.com/cdo/configuration/sendusing") = 2
         objMail.Fields("http://schemas.microsoft.com/cdo/configuration/smtpauthenticate") = 1
         objMail.Fields("http://schemas.microsoft.com/cdo/configuration/sendusername") = "contato@portal.example"
-        objMail.Fields("http://schemas.microsoft.com/cdo/configuration/sendpassword") = "SENHA_SMTP"
+        objMail.Fields("http://schemas.microsoft.com/cdo/configuration/sendpassword") = ConfigurationManager.AppSettings("SenhaSmtp")
 
         With objMail
             .To = Destino

@@ -17,7 +17,7 @@ Public Class DetalhesAuditoriaProcJudicial
                 ' A missing parameter makes ToString throw on Nothing.
                 lblIDProc.Text = cript.DescriptografarURL(Request.QueryString("idproc").ToString, "CHAVE_URL_PLACEHOLDER")
                 lblIDAcao.Text = cript.DescriptografarURL(Request.QueryString("idacao").ToString, "CHAVE_URL_PLACEHOLDER")
-                lblIDUsuario.Text = cript.DescriptografarURL(Request.QueryString("iduser").ToString, "CHAVE_URL_PLACEHOLDER")
+                lblIDUsuario.Text = CStr(Session("User"))
                 lblProcessoNumero.Text = cript.DescriptografarURL(Request.QueryString("numproc").ToString, "CHAVE_URL_PLACEHOLDER")
                 lblData.Text = cript.DescriptografarURL(Request.QueryString("data").ToString, "CHAVE_URL_PLACEHOLDER")
                 PopulaGrid()

@@ -27,7 +27,7 @@ Public Class EnviarProc1
 
 #End Region
 
-    Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load, Me.Load
+    Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The grid is bound only on the first request. After that, each handler binds it again
         ' when it needs to.
         If IsPostBack AndAlso Session("User") Is Nothing Then

@@ -37,12 +37,17 @@ Public Class FaseProcJudicial
     End Sub
 
 #End Region
-    Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load, Me.Load
+    Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        If Session("User") Is Nothing Then
+            Me.Controls.Clear()
+            Response.Write("A SESSÃO EXPIROU FAVOR EFETUAR O LOGIN NOVAMENTE")
+            Response.End()
+        End If
         'Introduzir aqui o código do usuário para inicializar a página
         If Not Page.IsPostBack Then
             Dim r As New CLSSCPE.Criptografia
 
-            lblIDUsuario.Text = r.DescriptografarURL(Request.QueryString("iduser").ToString, "#!$a36?@")
+            lblIDUsuario.Text = CStr(Session("User"))
             lblIDProcesso.Text = r.DescriptografarURL(Request.QueryString("idprocesso").ToString, "#!$a36?@")
             lk.Text = Request.QueryString("lk").ToString
 

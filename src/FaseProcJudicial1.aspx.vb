@@ -51,7 +51,7 @@ Public Class FaseProcJudicial1
         InitializeComponent()
     End Sub
 
-    Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load, Me.Load
+    Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         If IsPostBack AndAlso Session("User") Is Nothing Then
             Me.Controls.Clear()
             Response.Write("A SESSÃO EXPIROU FAVOR EFETUAR O LOGIN NOVAMENTE")
@@ -66,7 +66,7 @@ Public Class FaseProcJudicial1
 
                 Cripto = New CLSSCPE.Criptografia
 
-                lblIDUsuario.Text = Cripto.DescriptografarURL(CType(Request.QueryString("iduser").ToString, String), "CHAVE_URL_PLACEHOLDER")
+                lblIDUsuario.Text = CStr(Session("User"))
                 lblIDProcesso.Text = Cripto.DescriptografarURL(CType(Request.QueryString("idprocesso").ToString, String), "CHAVE_URL_PLACEHOLDER")
                 ListarDadosProcesso()
                 CarregaDadosRequerente()

@@ -25,7 +25,12 @@ Public Class ImprimirPublicacaoImportada
 
 #End Region
 
-    Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load, Me.Load
+    Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        If Session("User") Is Nothing Then
+            Me.Controls.Clear()
+            Response.Write("A SESSÃO EXPIROU FAVOR EFETUAR O LOGIN NOVAMENTE")
+            Response.End()
+        End If
 
         If Not IsPostBack Then
             Dim objDATACRIPTOGRAFA As New CLSSCPE.Criptografia
@@ -34,7 +39,7 @@ Public Class ImprimirPublicacaoImportada
             txtDataInicio.Text = objDATACRIPTOGRAFA.DescriptografarURL(Request.QueryString("dtpublicacao"), "#!$a36?@")
             txtDataFinal.Text = txtDataInicio.Text
 
-            lblIDUsuario.Text = objDATACRIPTOGRAFA.DescriptografarURL(Request.QueryString("iduser"), "#!$a36?@")
+            lblIDUsuario.Text = CStr(Session("User"))
 
             Dim objPrefeitura As New CLSSCPE.Prefeitura
 

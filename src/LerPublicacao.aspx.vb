@@ -23,7 +23,12 @@ Public Class LerPublicacao
 
 #End Region
 
-    Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load, Me.Load
+    Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        If Session("User") Is Nothing Then
+            Me.Controls.Clear()
+            Response.Write("A SESSÃO EXPIROU FAVOR EFETUAR O LOGIN NOVAMENTE")
+            Response.End()
+        End If
 
 
         If Not IsPostBack Then
@@ -31,7 +36,7 @@ Public Class LerPublicacao
             Dim idPrefeitura As Integer
 
             lblIDPublicacao.Text = objDATACRIPTOGRAFA.DescriptografarURL(Request.QueryString("idpublicacao"), "#!$a36?@")
-            lblIDUsuario.Text = objDATACRIPTOGRAFA.DescriptografarURL(Request.QueryString("iduser"), "#!$a36?@")
+            lblIDUsuario.Text = CStr(Session("User"))
 
             Dim objPrefeitura As New CLSSCPE.Prefeitura
 

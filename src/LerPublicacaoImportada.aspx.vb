@@ -38,13 +38,18 @@ Public Class LerPublicacaoImportada
 
 #End Region
 
-    Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load, Me.Load
+    Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        If Session("User") Is Nothing Then
+            Me.Controls.Clear()
+            Response.Write("A SESSÃO EXPIROU FAVOR EFETUAR O LOGIN NOVAMENTE")
+            Response.End()
+        End If
         If IsPostBack = False Then
 
             Dim c As New CLSSCPE.Criptografia
 
             Me.lblIDArquivo.Text = c.DescriptografarURL(Request.QueryString("iddetalhe"), "CHAVE_URL_PLACEHOLDER")
-            Me.lblIDUsuario.Text = c.DescriptografarURL(Request.QueryString("iduser"), "CHAVE_URL_PLACEHOLDER")
+            Me.lblIDUsuario.Text = CStr(Session("User"))
             Me.lblProcJudicial.Text = c.DescriptografarURL(Request.QueryString("processo"), "CHAVE_URL_PLACEHOLDER")
 
 

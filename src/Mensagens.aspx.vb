@@ -23,7 +23,7 @@ Partial Class Mensagens
 
 #End Region
 
-    Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load, Me.Load
+    Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         'Put user code to initialize the page here
         If IsPostBack AndAlso Session("User") Is Nothing Then
             Me.Controls.Clear()
@@ -92,16 +92,16 @@ Partial Class Mensagens
             Else
 
                 If ddlFiltro.SelectedValue = "Assunto" Then
-                    'Aqui serve para qualquer tipo de mensagem
-                    objDs = objMSG.ListarMensagemPorFiltro(intIDCidade, txtPesquisa.Text, 1)
+                    'Aqui serve para o tipo de mensagem escolhido (recebidas ou enviadas)
+                    objDs = objMSG.ListarMensagemPorFiltro(Convert.ToInt32(lblIDUsuario.Text), txtPesquisa.Text, 1, TipoMsg)
                 End If
                 If ddlFiltro.SelectedValue = "Data" Then
-                    'Aqui serve para qualquer tipo de mensagem
-                    objDs = objMSG.ListarMensagemPorFiltro(intIDCidade, txtPesquisa.Text, 2)
+                    'Aqui serve para o tipo de mensagem escolhido (recebidas ou enviadas)
+                    objDs = objMSG.ListarMensagemPorFiltro(Convert.ToInt32(lblIDUsuario.Text), txtPesquisa.Text, 2, TipoMsg)
                 End If
                 If ddlFiltro.SelectedValue = "Remetente" Then
-                    'Aqui serve para qualquer tipo de mensagem
-                    objDs = objMSG.ListarMensagemPorFiltro(intIDCidade, txtPesquisa.Text, 3)
+                    'Aqui serve para o tipo de mensagem escolhido (recebidas ou enviadas)
+                    objDs = objMSG.ListarMensagemPorFiltro(Convert.ToInt32(lblIDUsuario.Text), txtPesquisa.Text, 3, TipoMsg)
                 End If
 
             End If

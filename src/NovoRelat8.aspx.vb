@@ -31,7 +31,7 @@ Public Class NovoRelat8
     ''' Session data is read only on the first request. Later handlers read the user and city hall
     ''' ids from the labels filled here.
     ''' </summary>
-    Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load, Me.Load
+    Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         '-----------------------------------------------------------------------------
         'Inclui o método para carregamento da página apenas se não for Post-back
         '-----------------------------------------------------------------------------

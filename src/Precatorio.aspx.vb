@@ -95,7 +95,7 @@ Public Class Precatorio
     Dim DsItens As DataSet
     Dim TbItens As DataTable
 
-    Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load, Me.Load
+    Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Setup runs only on the first request. After that, lblIDUsuario keeps the user id in view
         ' state for every later postback, and all handlers read it from there.
         If IsPostBack AndAlso Session("User") Is Nothing Then

@@ -87,7 +87,7 @@ Public Class Publicacoes
             ' The date filter reuses the process-number text box. Its text is passed on as typed,
             ' in the dd/mm/yyyy mask applied when this filter is chosen.
             Dim data As String = txtNumProcesso.Text
-            dsPublicacao = publ.ListarPublicacaoPorData(data)
+            dsPublicacao = publ.ListarPublicacaoPorData(idPrefeitura, data)
 
         End If
 

@@ -23,13 +23,18 @@ Partial Public Class RemessaCorresp
 #End Region
 
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        If Session("User") Is Nothing Then
+            Me.Controls.Clear()
+            Response.Write("A SESSÃO EXPIROU FAVOR EFETUAR O LOGIN NOVAMENTE")
+            Response.End()
+        End If
 
         If Not IsPostBack Then
 
             Dim cr As New CLSSCPE.Criptografia
 
             'PEGA A VARIÁVEL NA URL
-            lblIDUsuario.Text = cr.DescriptografarURL(Request.QueryString("iduser").ToString, "CHAVE_URL")
+            lblIDUsuario.Text = CStr(Session("User"))
             lblIDProcesso.Text = cr.DescriptografarURL(Request.QueryString("idprocesso").ToString, "CHAVE_URL")
             lbllk.Text = Request.QueryString("lk")
 

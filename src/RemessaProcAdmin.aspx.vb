@@ -53,10 +53,15 @@ Public Class RemessaProcAdmin
 #End Region
 
 
-    Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load, Me.Load
+    Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        If Session("User") Is Nothing Then
+            Me.Controls.Clear()
+            Response.Write("A SESSÃO EXPIROU FAVOR EFETUAR O LOGIN NOVAMENTE")
+            Response.End()
+        End If
         If Not IsPostBack Then
             Dim obj As New CLSSCPE.Criptografia
-            lblIDUsuario.Text = obj.DescriptografarURL(Request.QueryString("iduser").ToString, "<CHAVE_URL>")
+            lblIDUsuario.Text = CStr(Session("User"))
             lblIDProcesso.Text = obj.DescriptografarURL(Request.QueryString("idprocesso").ToString, "<CHAVE_URL>")
             lbllk.Text = Request.QueryString("lk")
             lblReceberPor.Text = obj.DescriptografarURL(Request.QueryString("receberpor").ToString, "<CHAVE_URL>")

@@ -35,8 +35,12 @@ Public Class AcessoTestes
     <Fact>
     Public Sub PaginaSemLoginMostraSessaoExpirada()
         Dim n As New Navegador
-        For Each pagina In {"MenuPrincipal.aspx", "Cadastros.aspx", "Remessas.aspx", "Pesquisas.aspx"}
-            Assert.Contains(Expirou, n.Abrir(pagina))
+        For Each pagina In {"MenuPrincipal.aspx", "Cadastros.aspx", "Remessas.aspx", "Pesquisas.aspx", "Cadastros/CadAgenda.aspx",
+                            "Processos/FaseProcJudicial.aspx", "Processos/AlterarFaseProcJudicial.aspx", "Processos/ConsultaAnexos.aspx",
+                            "Processos/RemessaCorresp.aspx", "Processos/RemessaProcAdmin.aspx", "Consultas/LerPublicacao.aspx",
+                            "Consultas/LerPublicacaoImportada.aspx", "Consultas/ImprimirPublicacaoImportada.aspx",
+                            "Consultas/ConsultaAnexosPublicacao.aspx", "Consultas/ConsultaDadosAdvogado.aspx", "Consultas/ConsultaDadosParte.aspx"}
+            Assert.Single(Regex.Matches(n.Abrir(pagina), Expirou))
             Assert.DoesNotContain("<form", n.Pagina)
         Next
     End Sub

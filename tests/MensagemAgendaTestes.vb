@@ -88,6 +88,11 @@ Public Class MensagemAgendaTestes
         terceiro.Entrar("documentos", "documentos123")
         Assert.DoesNotContain(assunto, terceiro.Abrir("Remessas/Mensagens.aspx"))
         Assert.DoesNotContain(assunto, Enviadas(terceiro))
+        Dim pesquisa As New Dictionary(Of String, String) From {{"ddlFiltro", "Assunto"}, {"txtPesquisa", assunto}}
+        Assert.DoesNotContain("<td>" & assunto & "</td>", terceiro.ClicarImagem("Imagebutton4", pesquisa))
+        Dim recebe = Navegador.ComoNivel2()
+        recebe.Abrir("Remessas/Mensagens.aspx")
+        Assert.Contains("<td>" & assunto & "</td>", recebe.ClicarImagem("Imagebutton4", pesquisa))
     End Sub
 
     <Fact>

@@ -154,6 +154,9 @@ Public Class PublicacaoTestes
         AbrirDia(u, Fim)
         ProcessoJudicialTestes.Comando(u, "0001005-55.2010.8.26.0100", "Ler")
         Assert.DoesNotContain("lkbAlterar", Popup(u))
+        ProcessoJudicialTestes.Comando(n, "0001005-55.2010.8.26.0100", "Ler")
+        Popup(n)
+        Assert.DoesNotContain("lkbAlterar", u.Abrir(n.Endereco.AbsoluteUri))
     End Sub
 
     <Fact>
