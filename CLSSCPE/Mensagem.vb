@@ -18,10 +18,15 @@ Public Class Mensagem
                        "@pref", idPrefeitura, "@rem", idRemetente, "@assunto", assunto, "@mensagem", mensagem, "@data", Date.Now, "@nome", destinatario)
     End Sub
 
+    ''' <summary>The column that holds the user: the recipient for received messages (tipo 1), the sender for sent ones (tipo 2).</summary>
+    Private Shared Function ColunaDoUsuario(ByVal tipo As Integer) As String
+        Return If(tipo = 1, "m.IDDestinatario", "m.IDRemetente")
+    End Function
+
     ''' <summary>The user's received (tipo 1) or sent (tipo 2) messages, newest first.</summary>
     Public Function ListarMensagem(ByVal idUsuario As Integer, ByVal tipo As Integer) As DsMensagemJU
         Dim ds As New DsMensagemJU
-        banco.Preencher(ds.TbMensagemJU, Colunas & "WHERE " & If(tipo = 1, "m.IDDestinatario", "m.IDRemetente") & " = @id ORDER BY m.DataEnvio DESC, m.IDMensagem DESC",
+        banco.Preencher(ds.TbMensagemJU, Colunas & "WHERE " & ColunaDoUsuario(tipo) & " = @id ORDER BY m.DataEnvio DESC, m.IDMensagem DESC",
                         "@id", idUsuario)
         Return ds
     End Function
@@ -29,7 +34,7 @@ Public Class Mensagem
     ''' <summary>The user's received (tipo 1) or sent (tipo 2) messages whose subject (filtro 1) or sender's name (3) contains the text, or sent on that day (2).</summary>
     Public Function ListarMensagemPorFiltro(ByVal idUsuario As Integer, ByVal texto As String, ByVal filtro As Integer, ByVal tipo As Integer) As DsMensagemJU
         Dim ds As New DsMensagemJU
-        Dim dono As String = If(tipo = 1, "m.IDDestinatario", "m.IDRemetente") & " = @id AND "
+        Dim dono As String = ColunaDoUsuario(tipo) & " = @id AND "
         Dim ordem As String = " ORDER BY m.DataEnvio DESC, m.IDMensagem DESC"
         Select Case filtro
             Case 1

@@ -65,9 +65,6 @@ Partial Class Mensagens
     Private Sub PopulaGridMensagem()
 
         Try
-            Dim objPrefeitura As New Prefeitura
-            Dim intIDCidade As Integer = objPrefeitura.PegaIDPrefeituraPorUsuario(Convert.ToInt32(lblIDUsuario.Text))
-
             Dim TipoMsg As Integer
             Dim objMSG As New Mensagem
             Dim objDs As New DsMensagemJU
