@@ -333,7 +333,11 @@ Public Class AlterarProcJudicial
                 End If
                 If Not txtNumProcOrigem.Text = "" Then
                     NPro = Me.txtNumProcOrigem.Text
-                    anopro = Convert.ToInt32(Me.txtAnoPO.Text)
+                    If Not txtAnoPO.Text = "" Then
+                        anopro = Convert.ToInt32(Me.txtAnoPO.Text)
+                    Else
+                        anopro = 0
+                    End If
                 Else
                     NPro = "0"
                     anopro = 0
@@ -354,7 +358,11 @@ Public Class AlterarProcJudicial
 
                 If Not txtNumProcAdmin.Text = "" Then
                     NumProcAdmin = Me.txtNumProcAdmin.Text
-                    anoadmin = Convert.ToInt32(txtAnoProcAdmin1.Text)
+                    If Not txtAnoProcAdmin1.Text = "" Then
+                        anoadmin = Convert.ToInt32(txtAnoProcAdmin1.Text)
+                    Else
+                        anoadmin = 0
+                    End If
                 Else
                     NumProcAdmin = "0"
                     anoadmin = "0"

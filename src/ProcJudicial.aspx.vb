@@ -540,7 +540,11 @@ Public Class ProcJudicial
                                         End If
                                         If txtNumProcOrigem.Text <> "" Then
                                             strNumProcOrigem = txtNumProcOrigem.Text
-                                            intAnoProcOrigem = txtAnoPO.Text
+                                            If txtAnoPO.Text <> "" Then
+                                                intAnoProcOrigem = txtAnoPO.Text
+                                            Else
+                                                intAnoProcOrigem = 0
+                                            End If
                                         Else
                                             strNumProcOrigem = "0"
                                             intAnoProcOrigem = "0"

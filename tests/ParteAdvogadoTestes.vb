@@ -17,7 +17,7 @@ Public Class ParteAdvogadoTestes
 
     Private Shared Function IncluirParte(n As Navegador, nome As String, Optional cpf As String = "123.456.789-00") As String
         Return n.ClicarImagem("ImageButton1", New Dictionary(Of String, String) From {
-            {"txtNome", nome}, {"txtCPF", cpf}, {"txtCidade", "Campinas"}, {"ddlEstado", "SP"}, {"txtContato", "Maria"}, {"txtEmail", "Parte@Exemplo.com"}})
+            {"txtNome", nome}, {"txtCPF", cpf}, {"txtCidade", "Campinas"}, {"ddlEstado", "SP"}, {"txtContato", "Maria"}, {"txtEmail", "Parte@Exemplo.com"}, {"ddlPermite", "NÃO"}, {"TextBox1", "DADO 1"}})
     End Function
 
     Private Shared Function IncluirAdvogado(n As Navegador, nome As String, Optional oab As String = "123456") As String
@@ -85,6 +85,8 @@ Public Class ParteAdvogadoTestes
         Assert.Contains("value=""123.456.789-00""", n.Pagina)
         Assert.Contains("value=""MARIA""", n.Pagina)
         Assert.Contains("<option selected=""selected"" value=""SP"">", n.Pagina)
+        Assert.Contains("<option selected=""selected"" value=""NÃO"">", n.Pagina)
+        Assert.Contains("value=""DADO 1""", n.Pagina)
         n.Postar("rbtJuridica", New Dictionary(Of String, String) From {{"rbtJuridica", "rbtJuridica"}})
         Dim novo = nome & " LTDA"
         Assert.Contains("Os dados da Parte foram alterados com sucesso.", n.ClicarImagem("ImageButton1", New Dictionary(Of String, String) From {{"txtNome", novo}, {"txtCPF", "98.765.432/0001-10"}}))

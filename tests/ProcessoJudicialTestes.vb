@@ -245,8 +245,10 @@ Public Class ProcessoJudicialTestes
         Evento(n, "lstAssunto", "lstAssunto", d("Assunto"))
         Assert.Equal("ERRO: O Processo já está incluso", Mensagem(n.ClicarImagem("ImageButton1")))
         Dim novo = Digitos(12)
+        ' An apenso whose origin number is given without its year.
+        Evento(n, "rbtApenso", "rbtApenso", "rbtApenso")
         Assert.Equal("Processo incluído com sucesso. Você deve incluir um andamento.",
-                     Mensagem(n.ClicarImagem("ImageButton1", New Dictionary(Of String, String) From {{"txtNumProcesso", novo}})))
+                     Mensagem(n.ClicarImagem("ImageButton1", New Dictionary(Of String, String) From {{"txtNumProcesso", novo}, {"txtNumProcOrigem", "123"}, {"txtAnoPO", ""}})))
         Assert.Contains(">" & d("Orgao") & "<", Linha(n.Pagina, novo))
     End Sub
 
@@ -276,8 +278,12 @@ Public Class ProcessoJudicialTestes
         Dim anexo = "alteracao" & Digitos(8) & ".txt"
         n.EnviarArquivo("txtImagem", anexo, Encoding.UTF8.GetBytes("alterado"),
                         New Dictionary(Of String, String) From {{"__EVENTTARGET", "Linkbutton12"}, {"__EVENTARGUMENT", ""}})
+        ' It becomes an apenso, and gets an administrative process; both numbers are given without their years.
+        Evento(n, "rbtApenso", "rbtApenso", "rbtApenso")
+        Evento(n, "ddlProc", "ddlProc", "SIM")
         Assert.Equal("Processo alterado com sucesso.", Mensagem(n.ClicarImagem("ImageButton1", New Dictionary(Of String, String) From {
-            {"txtObs", "OBSERVAÇÃO ALTERADA"}, {"ddlTemAnexo", "SIM"}})))
+            {"txtObs", "OBSERVAÇÃO ALTERADA"}, {"ddlTemAnexo", "SIM"}, {"txtNumProcOrigem", "123"}, {"txtAnoPO", ""},
+            {"txtNumProcAdmin", "55"}, {"txtAnoProcAdmin1", ""}})))
         AbrirProcJudicial(n)
         Evento(n, "lkbPesquisar", "txtPesquisa", numero)
         Comando(n, numero, "Alterar")
